@@ -1,0 +1,57 @@
+Partial Class frmProjectConversionResults
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ImageList3 As System.Windows.Forms.ImageList
+    Friend WithEvents splcMain As SplitContainer
+    Friend WithEvents splcMainTop As SplitContainer
+    Friend WithEvents tvProjectFiles As TreeView
+    Friend WithEvents tcBottom As TabControl
+    Friend WithEvents tpVbFiles As TabPage
+    Friend WithEvents tpProblems As TabPage
+    Friend WithEvents pnlVbCSharpLabels As Panel
+    Friend WithEvents lblCSharpCode As Label
+    Friend WithEvents lblVbCode As Label
+    Friend WithEvents tpNotes As TabPage
+    Friend WithEvents tpErrors As TabPage
+    Friend WithEvents splcCode As SplitContainer
+    Friend WithEvents seVb As ActiproSoftware.SyntaxEditor.SyntaxEditor
+    Friend WithEvents seCSharp As ActiproSoftware.SyntaxEditor.SyntaxEditor
+    Friend WithEvents VbSyntaxLanguage1 As ActiproSoftware.SyntaxEditor.Addons.VB.VBSyntaxLanguage
+    Friend WithEvents CSharpSyntaxLanguage1 As ActiproSoftware.SyntaxEditor.Addons.CSharp.CSharpSyntaxLanguage
+    Friend WithEvents MenuStrip1 As MenuStrip
+    Friend WithEvents FileToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents mnuExit As ToolStripMenuItem
+    Friend WithEvents lvFiles As ReportListView.ReportListView
+    Friend WithEvents lvProblems As ReportListView.ReportListView
+    Friend WithEvents lvErrors As ReportListView.ReportListView
+    Friend WithEvents ilProjectTree As ImageList
+    Friend WithEvents Label3 As Label
+    Friend WithEvents OptionsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents mnuCodeLayout As ToolStripMenuItem
+    Friend WithEvents mnuVbOnTop As ToolStripMenuItem
+    Friend WithEvents mnuVbOnBottom As ToolStripMenuItem
+    Friend WithEvents lblCSharpCodeHorizontal As Label
+    Friend WithEvents ColumnHeader1 As ColumnHeader
+    Friend WithEvents ColumnHeader2 As ColumnHeader
+    Friend WithEvents ColumnHeader3 As ColumnHeader
+    Friend WithEvents ColumnHeader4 As ColumnHeader
+    Friend WithEvents ColumnHeader5 As ColumnHeader
+    Friend WithEvents ColumnHeader6 As ColumnHeader
+    Friend WithEvents ColumnHeader7 As ColumnHeader
+    Friend WithEvents splcProblems As SplitContainer
+    Friend WithEvents chProblemSeverity As ColumnHeader
+    Friend WithEvents chProblemDescription As ColumnHeader
+    Friend WithEvents chProblemFile As ColumnHeader
+    Friend WithEvents chProblemVbLine As ColumnHeader
+    Friend WithEvents lvNotes As ReportListView.ReportListView
+    Friend WithEvents chNoteSeverity As ColumnHeader
+    Friend WithEvents chNoteDescription As ColumnHeader
+    Friend WithEvents chNoteFile As ColumnHeader
+    Friend WithEvents chNoteVbLine As ColumnHeader
+    Friend WithEvents chNoteCsLine As ColumnHeader
+    Friend WithEvents lblProblemDescription As Label
+    Friend WithEvents llProblemDetails As LinkLabel
+    Friend WithEvents lblProblemHeader As Label
+    Friend WithEvents splcNotes As SplitContainer
+    Friend WithEvents lblNoteHeader As Label
+End Class

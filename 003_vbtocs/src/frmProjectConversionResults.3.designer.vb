@@ -1,0 +1,55 @@
+Partial Class frmProjectConversionResults
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents llNoteDetails As System.Windows.Forms.LinkLabel
+    Friend WithEvents lblNoteDescription As System.Windows.Forms.Label
+    Friend WithEvents chErrorCode As System.Windows.Forms.ColumnHeader
+    Friend WithEvents chErrorFileName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents chErrorVbLine As System.Windows.Forms.ColumnHeader
+    Friend WithEvents chErrorCsLine As System.Windows.Forms.ColumnHeader
+    Friend WithEvents splcErrors As System.Windows.Forms.SplitContainer
+    Friend WithEvents chErrorText As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lblCompilerErrorHeader As System.Windows.Forms.Label
+    Friend WithEvents llCompilerErrorDetails As LinkLabel
+    Friend WithEvents lblCompilerErrorDescription As Label
+    Friend WithEvents seVbProblem As ActiproSoftware.SyntaxEditor.SyntaxEditor
+    Friend WithEvents seCSharpNote As ActiproSoftware.SyntaxEditor.SyntaxEditor
+    Friend WithEvents seVbNote As ActiproSoftware.SyntaxEditor.SyntaxEditor
+    Friend WithEvents seCSharpError As ActiproSoftware.SyntaxEditor.SyntaxEditor
+    Friend WithEvents lblVbCodeProblem As Label
+    Friend WithEvents lblCSharpCodeNote As Label
+    Friend WithEvents lblVbCodeNote As Label
+    Friend WithEvents lblCSharpCodeError As Label
+    Friend WithEvents lblVbCodeError As Label
+    Friend WithEvents seVbError As ActiproSoftware.SyntaxEditor.SyntaxEditor
+    Friend WithEvents cmProblems As ContextMenuStrip
+    Friend WithEvents ShowProblemInCodePanesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ProblemDetailsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents cmNotes As ContextMenuStrip
+    Friend WithEvents mnuNoteShowInCodePanes As ToolStripMenuItem
+    Friend WithEvents mnuNoteDetails As ToolStripMenuItem
+    Friend WithEvents cmErrors As ContextMenuStrip
+    Friend WithEvents mnuErrorShowInCodePanes As ToolStripMenuItem
+    Friend WithEvents mnuErrorDetails As ToolStripMenuItem
+    Friend WithEvents llErrorShowInCodePanes As LinkLabel
+    Friend WithEvents llNoteShowInCodePanes As LinkLabel
+    Friend WithEvents llProblemShowInCodePanes As LinkLabel
+    Friend WithEvents ToolStrip1 As ToolStrip
+    Friend WithEvents btnCheckProject As ToolStripButton
+    Friend WithEvents StatusStrip1 As StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As ToolStripStatusLabel
+    Friend WithEvents btnConvert As ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents btnOpenVBProject As ToolStripButton
+    Friend WithEvents btnOpenCSharpProject As ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents btnCodeLayout As ToolStripDropDownButton
+    Friend WithEvents mnuVbBottom As ToolStripMenuItem
+    Friend WithEvents mnuVbLeft As ToolStripMenuItem
+    Friend WithEvents mnuSeperatorRightCodeLayout As ToolStripSeparator
+    Friend WithEvents btnNextIssue As ToolStripButton
+    Friend WithEvents btnPreviousIssue As ToolStripButton
+    Friend WithEvents mnuVbTop As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents mnuVbRight As ToolStripMenuItem
+End Class

@@ -1,0 +1,108 @@
+Option Explicit On
+
+Module modAutosizeComboBox
+    Private Declare Function SendMessageLong Lib "user32" Alias "SendMessageA" ( _
+            ByVal hwnd As Long, _
+            ByVal wMsg As Long, _
+            ByVal wParam As Long, _
+            ByVal lParam As Long) As Long
+    
+    Private Declare Function DrawText Lib "user32" Alias "DrawTextA" ( _
+            ByVal hdc As Long, _
+            ByVal lpStr As String, _
+            ByVal nCount As Long, _
+            ByVal lpRect As RECT, _
+            ByVal wFormat As Long) As Long
+    
+    Private Structure RECT
+            Public Left As Long
+            Public Top As Long
+            Public Right As Long
+            Public Bottom As Long
+    End Structure
+    
+    Private Const CB_SETDROPPEDWIDTH As Integer = 352
+    Private Const CB_GETDROPPEDWIDTH As Integer = 351
+    Private Const DT_CALCRECT As Integer = 1024
+    
+    ''' <summary>
+    ''' Returns True when the drop-down is already wider than the longest entry or was widened. It
+    ''' returns False for a non-ComboBox, a zero DC, an empty list, or an error before the result is
+    ''' set.
+    ''' </summary>
+    Public Function AutoSizeDropDownWidth(Combo As Object) As Boolean
+        Dim iItemIndex As Long
+        Dim lDC As Long
+        Dim lRet As Long, rcText As RECT, lWidth As Long, lMaxWidth As Long
+        Dim lDrpWidth As Single
+        
+        On Error GoTo CleanUp
+        If TypeOf Combo Is ComboBox Then
+            lDC = Combo.Parent.hdc
+            
+            ' Returns without touching the parent's font.
+            If lDC = 0 Then Exit Function
+        
+            Dim lngCount As Long
+            lngCount = Combo.ListCount
+        
+            If lngCount = 0 Then Exit Function
+        
+            Dim strFontName As String, lngFontSize As Single, blnFontBold As Boolean, blnFontItalic As Boolean, blnFontUnderline As Boolean
+            ' The parent's font is saved and replaced by the combo's so that DrawText measures
+            ' entries in the list's font.
+            With Combo.Parent
+                strFontName = .FontName
+                lngFontSize = .FontSize
+                blnFontBold = .FontBold
+                blnFontItalic = .FontItalic
+                blnFontUnderline = .FontUnderline
+            
+                .FontName = Combo.FontName
+                .FontSize = Combo.FontSize
+                .FontBold = Combo.FontBold
+                .FontItalic = Combo.FontItalic
+                .FontUnderline = Combo.FontUnderline
+            End With
+        
+            Dim blnResetFont As Boolean
+            blnResetFont = True
+            For iItemIndex = 0 To lngCount - 1
+                ' A count of -1 means the string is null-terminated. DT_CALCRECT measures without
+                ' drawing.
+                DrawText(lDC, Combo.List(iItemIndex), -1, rcText, DT_CALCRECT)
+                ' Adds 20 of padding, e.g. Left 0 and Right 130 give 150.
+                lWidth = rcText.Right - rcText.Left + 20
+            
+                If lWidth > lMaxWidth Then lMaxWidth = lWidth
+            Next iItemIndex
+        
+            'Get the current drop-down width
+            lDrpWidth = SendMessageLong(Combo.hwnd, CB_GETDROPPEDWIDTH, 0, 0)
+            ' An equal width is still sent again.
+            If lDrpWidth > lMaxWidth Then
+                'If the current width is larger than the max string width, don't change it
+                AutoSizeDropDownWidth = True
+            Else
+                'Otherwise set it to the maximum width
+                lRet = SendMessageLong(Combo.hwnd, CB_SETDROPPEDWIDTH, lMaxWidth, 0)
+                ' CB_SETDROPPEDWIDTH returns the new width on success and CB_ERR (-1) on failure.
+                AutoSizeDropDownWidth = (lRet > 0)
+            End If
+        
+CleanUp:
+            ' Errors are ignored so that one failing property still lets the others be restored.
+            On Error Resume Next
+            If blnResetFont Then
+                With Combo.Parent
+                    .FontName = strFontName
+                    .FontSize = lngFontSize
+                    .FontUnderline = blnFontUnderline
+                    .FontBold = blnFontBold
+                    .FontItalic = blnFontItalic
+                End With
+            End If
+        End If
+    End Function
+
+End Module

@@ -1,0 +1,22 @@
+Option Strict Off
+Option Explicit On
+
+''' <summary>
+''' Only binds this error code; reporting and fixing follow the VBCompilerError defaults.
+''' </summary>
+Public Class CompilerErrorBC30184
+    Inherits VBCompilerError
+    'Line: If Compare(ColNameI, "PageBreaks", 1) Then
+
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ce As System.CodeDom.Compiler.CompilerError, project As VBProjectFile)
+        MyBase.New(ce, project)
+    End Sub
+
+
+    Public Overrides Function ErrorNumber() As String
+        Return "BC30184"
+    End Function
+End Class

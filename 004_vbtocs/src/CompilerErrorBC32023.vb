@@ -1,0 +1,21 @@
+Option Strict Off
+Option Explicit On
+
+''' <summary>
+''' Only binds this error code; reporting and fixing follow the VBCompilerError defaults.
+''' </summary>
+Public Class CompilerErrorBC32023
+    Inherits VBCompilerError
+    'Line: FSI.CreateStream             (vbStream) #### Line length unknown
+
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ce As System.CodeDom.Compiler.CompilerError, project As VBProjectFile)
+        MyBase.New(ce, project)
+    End Sub
+
+    Public Overrides Function ErrorNumber() As String
+        Return "BC32023"
+    End Function
+End Class

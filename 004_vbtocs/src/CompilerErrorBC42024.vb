@@ -1,0 +1,26 @@
+''' <summary>
+''' Ties code BC42024 to VBCompilerWarning; only ErrorNumber is overridden, so every other behaviour
+''' is inherited unchanged.
+''' </summary>
+Public Class CompilerErrorBC42024
+    Inherits VBCompilerWarning
+
+    Public Overrides Function ErrorNumber() As String
+        Return "BC42024"
+    End Function
+    ''' <summary>
+    ''' Create a new instance of this object.
+    ''' </summary>
+    Public Sub New()
+        MyBase.New()
+    End Sub
+    ''' <summary>
+    ''' Create a new instance and set some properties
+    ''' </summary>
+    ''' <param name="ce"></param>
+    ''' <param name="project"></param>
+    Public Sub New(ce As CodeDom.Compiler.CompilerError, project As VBProjectFile)
+        MyBase.New(ce, project)
+    End Sub
+
+End Class

@@ -1,0 +1,21 @@
+Public NotInheritable Class LessThanOrEqualToken
+    Inherits GreaterOrLessThanToken
+
+    Public Overrides Function IsLessThanOrEqualToken() As Boolean
+        Return True
+    End Function
+
+    Public Overrides ReadOnly Property Keyword As String
+        Get
+            Return "<="
+        End Get
+
+    End Property
+
+    ''' <summary>
+    ''' Appended to a string comparison result, so a &lt;= b tests for "&lt;= 0".
+    ''' </summary>
+    Public Overrides Function StringCompareCondition() As String
+        Return "<= 0"
+    End Function
+End Class

@@ -1,0 +1,64 @@
+'***************************************************************************************
+'File: LineContinuationToken
+'
+'Written On: 5/4/11
+'
+'Purpose: Represents a Chr(95) character
+'***************************************************************************************
+Public NotInheritable Class LineContinuationToken
+    Inherits SpecialCharacterToken
+
+    '*************************************************************************************
+    'New
+    '
+    'Written On: 5/4/11
+    '
+    'Purpose: Create the object
+    '*************************************************************************************
+    Public Sub New()
+        ' The parameterless form leaves the token detached from any logical line or position.
+        MyBase.New()
+    End Sub
+
+    '*************************************************************************************
+    'New
+    '
+    'Written On: 5/4/11
+    '
+    'Purpose: Create the object
+    '*************************************************************************************
+    Public Sub New(ByVal logicalLineTokenCollection As LogicalLineTokenCollection, ByVal logicalLineIndex As Integer,
+                   ByVal isInAttribute As Boolean, ByVal pos As Integer)
+
+        MyBase.New(logicalLineTokenCollection, logicalLineIndex, isInAttribute, pos)
+
+    End Sub
+
+    '*************************************************************************************
+    'Keyword
+    '
+    'Written On: 5/4/11
+    '
+    'Purpose: Return the token keyword
+    '*************************************************************************************
+    Public Overrides ReadOnly Property Keyword() As String
+        Get
+            ' The keyword is the literal underscore text this token stands for.
+            Return "_"
+        End Get
+    End Property
+
+    '*************************************************************************************
+    'IsLineContinuationToken
+    '
+    'Written On: 5/4/11
+    '
+    'Purpose: Returns true if this token is a line continuation token
+    '*************************************************************************************
+    Public Overrides Function IsLineContinuationToken() As Boolean
+        ' Overridden so callers can recognize this token through the base-class test instead of a
+        ' type check.
+        Return True
+    End Function
+
+End Class

@@ -1,0 +1,292 @@
+Imports Microsoft.VisualBasic.ApplicationServices
+Imports System.Reflection
+Imports System.Security
+
+Partial Public Module ModMain
+
+#Region "Utility Functions"
+
+    ''' <summary>
+    ''' Scores how well an argument of numeric type argTypeStr fits a parameter of type defTypeStr,
+    ''' from 3 to 5, higher being better. 5 means the same type under any alias. 4 and 3 rank the
+    ''' other pairings: INTEGER to LONG scores 4 and INTEGER to SHORT scores 3. Matching is exact,
+    ''' so both names must be upper-case and carry no "SYSTEM." prefix.
+    ''' </summary>
+    Private Function ScoreNumericConversion(ByVal argTypeStr As String, ByVal defTypeStr As String) As Integer
+        Select Case argTypeStr
+            Case "INT", "INT32", "INTEGER"
+                Select Case defTypeStr
+                    Case "INT", "INT32", "INTEGER"
+                        Return 5
+                    Case "INT16", "UINT16", "SHORT", "USHORT"
+                        Return 3
+                    Case "INT64", "UINT64", "UINT32", "LONG", "ULONG", "SINGLE", "FLOAT", "DOUBLE", "DECIMAL"
+                        Return 4
+                    Case Else
+                        ' An unlisted parameter type is reported but still scores 4, so the
+                        ' scoring carries on.
+                        ShouldntGetHere()
+                        Return 4
+                End Select
+            Case "INT16", "SHORT"
+                If defTypeStr = "INT16" OrElse defTypeStr = "SHORT" Then
+                    Return 5
+                Else
+                    Return 4
+                End If
+            Case "UINT16", "USHORT"
+                Select Case defTypeStr
+                    Case "UINT16", "USHORT"
+                        Return 5
+                    Case "INT16", "SHORT"
+                        Return 3
+                    Case Else
+                        Return 4
+                End Select
+            ' A DOUBLE argument scores 3 against every parameter type, DOUBLE included.
+            Case "DOUBLE"
+                Return 3
+            Case "FLOAT", "SINGLE"
+                Select Case defTypeStr
+                    Case "INT", "INT32", "INTEGER", "UINT16", "USHORT", "LONG", "FLOAT", "DECIMAL", "UINT32", "UINT64", "ULONG", "INT64"
+                        Return 3
+                    Case "DOUBLE"
+                        Return 4
+                    Case Else
+                        ShouldntGetHere()
+                        Return 4
+                End Select
+            Case "LONG", "INT64"
+                Select Case defTypeStr
+                    Case "LONG", "INT64"
+                        Return 5
+                    Case "FLOAT", "DOUBLE", "SINGLE", "DECIMAL"
+                        Return 4
+                    Case Else
+                        Return 3
+                End Select
+            Case "DECIMAL"
+                Select Case defTypeStr
+                    Case "FLOAT", "DOUBLE", "SINGLE"
+                        Return 4
+                    Case Else
+                        Return 3
+                End Select
+            Case "UINT", "UINT32"
+                Select Case defTypeStr
+                    Case "FLOAT", "DOUBLE", "SINGLE", "DECIMAL", "UINT64", "LONG"
+                        Return 4
+                    Case Else
+                        Return 3
+                End Select
+            Case "UINT64", "ULONG"
+                Select Case defTypeStr
+                    Case "UINT64", "ULONG"
+                        Return 5
+                    Case "FLOAT", "DOUBLE", "SINGLE", "DECIMAL"
+                        Return 4
+                    Case Else
+                        Return 3
+                End Select
+            Case Else
+                ' An unlisted argument type, including any lower-case or "SYSTEM."-prefixed name,
+                ' is reported and then scores 4.
+                ShouldntGetHere()
+                Return 4
+        End Select
+    End Function
+    Public Function IsStringType(ByVal typeStr As String) As Boolean
+
+        ' Matching is exact and case-sensitive, with no prefix stripping, so "String" or "STRING"
+        ' gives False.
+        Select Case typeStr
+            Case "System.String", "string"
+                Return True
+            Case Else
+                Return False
+        End Select
+    End Function
+
+    Public Function IsBooleanType(ByVal typeStr As String) As Boolean
+        Select Case typeStr
+            ' Case-sensitive: "Boolean" matches but "BOOLEAN" does not.
+            Case "System.Boolean", "bool", "Boolean"
+                Return True
+            Case Else
+                Return False
+        End Select
+    End Function
+
+    Public Function IsObjectType(ByVal typeStr As String) As Boolean
+        ' Nothing gives False.
+        If typeStr Is Nothing Then Return False
+        Select Case typeStr
+            Case "System.Object", "object"
+                Return True
+            Case Else
+                Return False
+        End Select
+    End Function
+
+    Public Function IsDateType(ByVal typeStr As String) As Boolean
+        ' ToUpper throws on Nothing, because this function has no null check, unlike
+        ' IsIntegerType.
+        typeStr = typeStr.ToUpper
+        ' The prefix is stripped only when something follows it. Mid is 1-based, so Mid(typeStr,
+        ' 8) drops the seven characters of "SYSTEM.". For example, "System.DateTime" becomes
+        ' "DATETIME".
+        If typeStr.Length > 7 Then
+            If typeStr.Substring(0, 7) = "SYSTEM." Then
+                typeStr = Mid(typeStr, 8)
+            End If
+        End If
+        Select Case typeStr
+            ' Accepts DATE as well as DATETIME, whereas IsDateTimeType accepts DATETIME only.
+            Case "DATETIME", "DATE"
+                Return True
+            Case Else
+                Return False
+        End Select
+    End Function
+
+    Public Function IsDecimalType(ByVal typeStr As String) As Boolean
+        Select Case typeStr
+            ' Case-sensitive with no prefix stripping, unlike IsFloatingPointType, which accepts
+            ' any casing of DECIMAL.
+            Case "System.Decimal", "decimal"
+                Return True
+            Case Else
+                Return False
+        End Select
+    End Function
+
+    Public Function IsSingleType(ByVal typeStr As String) As Boolean
+        typeStr = typeStr.ToUpper
+        If typeStr.Length > 7 Then
+            If typeStr.Substring(0, 7) = "SYSTEM." Then
+                typeStr = Mid(typeStr, 8)
+            End If
+        End If
+        Select Case typeStr
+            Case "FLOAT", "SINGLE"
+                Return True
+            Case Else
+                Return False
+        End Select
+    End Function
+
+    Public Function IsDoubleType(ByVal typeStr As String) As Boolean
+        typeStr = typeStr.ToUpper
+        If typeStr.Length > 7 Then
+            If typeStr.Substring(0, 7) = "SYSTEM." Then
+                typeStr = Mid(typeStr, 8)
+            End If
+        End If
+        Select Case typeStr
+            Case "DOUBLE"
+                Return True
+            Case Else
+                Return False
+        End Select
+    End Function
+
+    Public Function IsFloatingPointType(ByVal typeStr As String) As Boolean
+        typeStr = typeStr.ToUpper
+        If typeStr.Length > 7 Then
+            If typeStr.Substring(0, 7) = "SYSTEM." Then
+                typeStr = Mid(typeStr, 8)
+            End If
+        End If
+        Select Case typeStr
+            ' DECIMAL counts as floating point here.
+            Case "FLOAT", "SINGLE", "DOUBLE", "DECIMAL"
+                Return True
+            Case Else
+                Return False
+        End Select
+    End Function
+
+    Public Function IsByteType(ByVal typeStr As String) As Boolean
+        typeStr = typeStr.ToUpper
+        If typeStr.Length > 7 Then
+            If typeStr.Substring(0, 7) = "SYSTEM." Then
+                typeStr = Mid(typeStr, 8)
+            End If
+        End If
+        Select Case typeStr
+            Case "BYTE"
+                Return True
+            Case Else
+                Return False
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' Returns True for any built-in kind checked below, text included. Nothing passes
+    ''' IsIntegerType and IsBooleanType as False but then throws in IsDoubleType at ToUpper.
+    ''' </summary>
+    Public Function IsValueType(ByVal typeStr As String) As Boolean
+        If IsIntegerType(typeStr) Then Return True
+        If IsBooleanType(typeStr) Then Return True
+        If IsDoubleType(typeStr) Then Return True
+        If IsCharType(typeStr) Then Return True
+        If IsByteType(typeStr) Then Return True
+        If IsFloatingPointType(typeStr) Then Return True
+        If IsSingleType(typeStr) Then Return True
+        If IsDecimalType(typeStr) Then Return True
+        If IsDateType(typeStr) Then Return True
+        If IsStringType(typeStr) Then Return True
+        If IsNumericType(typeStr) Then Return True
+        Return False
+    End Function
+
+    Public Function IsIntegerType(ByVal typeStr As String) As Boolean
+
+        ' Nothing gives False rather than throwing at ToUpper.
+        If typeStr Is Nothing Then Return False
+        typeStr = typeStr.ToUpper
+        If typeStr.Length > 7 Then
+            If typeStr.Substring(0, 7) = "SYSTEM." Then
+                typeStr = Mid(typeStr, 8)
+            End If
+        End If
+        Select Case typeStr
+            Case "INT", "INT16", "INT32", "INT64", "INTEGER", "LONG", "UINT", "UINT16", "UINT32", "UINT64", "SHORT", "USHORT", "ULONG"
+                Return True
+            Case Else
+                Return False
+        End Select
+    End Function
+
+    Public Function IsCharType(ByVal typeStr As String) As Boolean
+        typeStr = typeStr.ToUpper
+        If typeStr.Length > 7 Then
+            If typeStr.Substring(0, 7) = "SYSTEM." Then
+                typeStr = Mid(typeStr, 8)
+            End If
+        End If
+        Select Case typeStr
+            Case "CHAR"
+                Return True
+            Case Else
+                Return False
+        End Select
+    End Function
+
+    Public Function IsDateTimeType(ByVal typeStr As String) As Boolean
+        typeStr = typeStr.ToUpper
+        If typeStr.Length > 7 Then
+            If typeStr.Substring(0, 7) = "SYSTEM." Then
+                typeStr = Mid(typeStr, 8)
+            End If
+        End If
+        Select Case typeStr
+            Case "DATETIME"
+                Return True
+            Case Else
+                Return False
+        End Select
+    End Function
+#End Region
+
+End Module
