@@ -168,6 +168,9 @@ Public Class ReportListView
             If Items.Count > 0 Then
                 ' Each column gets one comparer type, in column order.
                 m_ListMgr = New ListViewSortManager.ListViewSortManager(Me, Comparers())
+                ' The manager sorts in its own ColumnClick handler; the stripes are redone after it.
+                RemoveHandler ColumnClick, AddressOf ReportListView_ColumnClick
+                AddHandler ColumnClick, AddressOf ReportListView_ColumnClick
             End If
         Catch
         End Try

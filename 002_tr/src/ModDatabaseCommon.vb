@@ -18,11 +18,11 @@ Public Module ModDatabaseCommon
         ' Links are removed before the group row, so no projectgroupproject row is left pointing
         ' at a removed group. Id 0 means no group and nothing is touched.
         DeleteProjectGroupProjects(projectGroupId)
-        ExecSql(" FROM projectgroup WHERE id = " & projectGroupId)
+        ExecSql(DELETE_COMMAND & " FROM projectgroup WHERE id = " & projectGroupId)
     End Sub
 
     Sub DeleteProjectGroupProjects(projectGroupId As Integer)
-        ExecSql(" FROM projectgroupproject WHERE projectgroupid = " & projectGroupId)
+        ExecSql(DELETE_COMMAND & " FROM projectgroupproject WHERE projectgroupid = " & projectGroupId)
     End Sub
 
     Function GetProjectGroupName(projectGroupId As Integer) As String
@@ -101,11 +101,11 @@ Public Module ModDatabaseCommon
     End Sub
 
     Sub DeleteProjectGroupProject(projectGroupId As Integer, projectId As Integer)
-        ExecSql(" FROM projectgroupproject WHERE projectgroupid = " & projectGroupId & " And projectid = " & projectId)
+        ExecSql(DELETE_COMMAND & " FROM projectgroupproject WHERE projectgroupid = " & projectGroupId & " And projectid = " & projectId)
     End Sub
 
     ' With optional parameter con, run the given sql inside a current transaction 
-    Function ExecSqlReturnFirstInt(sql As String, Optional ByVal con As OleDb.OleDbConnection = Nothing) As Integer
+    Function ExecSqlReturnFirstInt(sql As String, Optional ByVal con As Mono.Data.Sqlite.SqliteConnection = Nothing) As Integer
         Try
             Dim dt As DataTable
             If con Is Nothing Then

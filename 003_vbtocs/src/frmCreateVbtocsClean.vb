@@ -29,7 +29,7 @@ Public Class frmCreateVbtocsClean
             System.IO.File.Copy(Me.lblSourceDatabase.Text, Me.lblTargetDatabase.Text, True)
             ' This path repeats VBTOCS_CLEAN_FILENAME and the compact arguments; all three must
             ' change together.
-            Con = New System.Data.OleDb.OleDbConnection("Data Source=""c:\v\vbtocs\bin\vbtocs_clean.mdb"";Provider=""Microsoft.Jet.OLEDB.4.0"";User ID=Admin")
+            Con = New Mono.Data.Sqlite.SqliteConnection("Data Source=""c:\v\vbtocs\bin\vbtocs_clean.mdb""")
             Con.Open()
 
             Status("Deleting SideBySideCode rows")

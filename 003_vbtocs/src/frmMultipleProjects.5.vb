@@ -196,7 +196,7 @@ Partial Public Class frmMultipleProjects
         Do
             If projects.Count = 0 Then Exit Sub
             Dim versionsMissingDotNetFramework As List(Of VisualStudioVersionEnum) =
-                    VersionsMissingDotNetFramework(projects)
+                    Me.VersionsMissingDotNetFramework(projects)
             If versionsMissingDotNetFramework.Count > 0 Then
                 Dim frm As New frmDotNetVersionNotInstalled(versionsMissingDotNetFramework)
                 frm.ShowDialog()

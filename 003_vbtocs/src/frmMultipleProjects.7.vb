@@ -120,7 +120,7 @@ Partial Public Class frmMultipleProjects
                     result = CompileResult.Not_Compiled
                 End If
                 Select Case result
-                    Case CompileResult.Succeeded
+                    Case CompileResult.Success
                         Item.SubItems(colIndex).Text = "Succeeded"
                         iSuccesses += 1
                         Item.BackColor = Color.White
@@ -405,7 +405,7 @@ Partial Public Class frmMultipleProjects
             ' do nothing
         Else
             ' run next command in queue. )Command is removed from the queue
-            Command = Commands.Dequeue.[Function]
+            Command = Commands.Dequeue.Name
             Select Case Command
                 Case "CONVERT_ALL"
                     ConvertProjects()

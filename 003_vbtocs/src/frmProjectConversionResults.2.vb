@@ -21,7 +21,7 @@ Partial Public Class frmProjectConversionResults
     ''' </summary>
     Private DocumentChanged As Boolean = False
     Private CSharpFileChanged As Boolean = False
-    Private Loading As Boolean = False
+    Friend Loading As Boolean = False
     Private _extensionImageIndexes As New Dictionary(Of String, Integer)
     Private vbSelecting As Boolean = False
     Private csSelecting As Boolean = False

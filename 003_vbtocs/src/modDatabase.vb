@@ -318,14 +318,14 @@ Public Module ModDatabase
     End Function
 
     ''' <summary>
-    ''' A value of -1 means no limit. Any other value, including 0, is emitted as "Top n".
+    ''' A value of -1 means no limit. Any other value, including 0, is emitted as "LIMIT n".
     ''' </summary>
     Public Function GetMostRecentlyConvertedProjects(Optional ByVal maxProjects As Integer = -1) As DataRowCollection
         Return ExecSqlReturnDataRows("select " _
-            & IIf(maxProjects = -1, "", "Top " & maxProjects) _
             & " Id, NameWithoutDirectory, LastConvertedDate, VSVersion, VBLinesOfCode," _
             & "CSLinesOfCode, Notes, Problems, Errors, Name" _
-            & " from Project order by LastConvertedDate desc")
+            & " from Project order by LastConvertedDate desc" _
+            & IIf(maxProjects = -1, "", " LIMIT " & maxProjects))
     End Function
 
     ''' <summary>
@@ -356,14 +356,14 @@ Public Module ModDatabase
     End Function
 
     ''' <summary>
-    ''' The LIKE wildcard differs between the stores: SQL Server uses "%" and Access uses "*". Build
-    ''' patterns with this function instead of a literal wildcard.
+    ''' The LIKE wildcard of the store: SQL Server and SQLite both use "%". Build patterns with this
+    ''' function instead of a literal wildcard.
     ''' </summary>
     Public Function LikeCharacter() As String
         If ApplicationSettings.IsSqlServer Then
             Return "%"
         Else
-            Return "*"
+            Return "%"
         End If
     End Function
 

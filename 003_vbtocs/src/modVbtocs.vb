@@ -616,6 +616,7 @@ Public Module modVbtocs
     End Function
     Public Sub DeleteProject(ByVal projectId As Integer, Optional ByVal removeTargetDirectory As Boolean = False, Optional ByVal removeXmlFiles As Boolean = False)
         'remove from Database
+        Dim projectRow As Hashtable = GetRow("Project", projectId)
         ExecSql("delete from projectfile where projectid=" & CStr(projectId))
         ExecSql("delete from compilererror where projectid=" & CStr(projectId))
         ExecSql("delete from conversionnote where projectid=" & CStr(projectId))
@@ -625,7 +626,7 @@ Public Module modVbtocs
         ExecSql("delete from project where id=" & CStr(projectId))
 
         If removeTargetDirectory Then
-            Dim r As DataRow = GetRow("Project", projectId)
+            Dim r As Hashtable = projectRow
             Dim targetDirectory As String = CStr(r("TargetDirectory"))
             Try
                 If Directory.Exists(targetDirectory) Then

@@ -147,7 +147,7 @@ Public NotInheritable Class AddressOfToken
             Next
             If LogicalLine.IsAssignmentLine Then
                 Dim lst As AssignmentLeftSideTokenCollection = CType(LogicalLine, AssignmentLine).LeftSideTokens
-                Dim tn As ITypeName = lst.Type
+                Dim tn As IIdentifierDefinition = lst.Type
                 If tn IsNot Nothing Then
                     tn = tn.Type
                     If tn IsNot Nothing AndAlso tn.IsTypeNameToken AndAlso CType(tn, TypeNameToken).IsFuncToken Then Return True

@@ -12,7 +12,7 @@ Public NotInheritable Class AggregateClause
         MyBase.New(tc, startPos, endPos, linqKeywordToken)
     End Sub
 
-    Public Property IntoClause() As IntoClause
+    Public Property IntoClause() As IntoClause Implements IGroupingClause.IntoClause
         Get
             Return Me._IntoClause
         End Get

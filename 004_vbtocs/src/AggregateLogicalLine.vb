@@ -407,7 +407,7 @@ Public MustInherit Class AggregateLogicalLine
         Get
             Dim tc As TokenCollection = MyBase.Item(type)
             For Each LogicalLine As LogicalLine In Me.LogicalLines.Contents
-                For Each token In LogicalLine.Item(type).Contents
+                For Each token As Token In LogicalLine.Item(type).Contents
                     tc.Add(token)
                 Next token
             Next LogicalLine

@@ -193,7 +193,7 @@ Public Class ArgumentDefinition
     Public Function ShouldAddRef() As Boolean
         Try
             If (Me.IsByRef() AndAlso TargetByRef <> "") Then
-                If (ApplicationSettings.ChangeByRefToByVal()) Then
+                If (ApplicationSettings.ChangeByRefToByVal) Then
                     ' Without a routine line the argument's usage can't be analysed, so ref is
                     ' kept.
                     If (Line Is Nothing) Then
@@ -515,7 +515,7 @@ Public Class ArgumentDefinition
                     Catch ex As Exception
                     End Try
                     Do While (Not p Is Nothing)
-                        If (p.IsNamedAggregateLogicalLine() AndAlso CType(p, NamedAggregrateLogicalLine).Name() IsNot Nothing) Then
+                        If (p.IsNamedAggregateLogicalLine() AndAlso CType(p, NamedAggregrateLogicalLine).Name IsNot Nothing) Then
                             Dim nal As NamedAggregrateLogicalLine = CType(p, NamedAggregrateLogicalLine)
                             If callingArg.LogicalLine IsNot Nothing AndAlso callingArg.LogicalLine.ParentLinesContainName(nal.Name.Value) Then
                                 Exit Do

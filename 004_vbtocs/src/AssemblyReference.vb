@@ -80,7 +80,7 @@ Public NotInheritable Class AssemblyReference
             'Then try anywhere
             Dim solutionFile = Project.SolutionFile
             If Not solutionFile Is Nothing Then
-                Dim refProject = FindProject(solutionFile, PackageGuid, ProjectGuid)
+                Dim refProject = ModMain.FindProject(solutionFile, PackageGuid, ProjectGuid)
                 If Not refProject Is Nothing Then
                     Dim outputFile As String = refProject.OutputFileName
                     If File.Exists(outputFile) Then
@@ -604,7 +604,13 @@ SearchForDll:
     ''' failed search is not repeated until ReloadAssembly clears both fields. Reads with True also
     ''' run the extension method scan; that scan reads Me(False), so it does not call itself again.
     ''' </summary>
-    Default Public ReadOnly Property Assembly(Optional ByVal ShouldLoadExtensionMethods As Boolean = True) As ExternalAssembly
+    Public ReadOnly Property Assembly() As ExternalAssembly
+        Get
+            Return Item(True)
+        End Get
+    End Property
+
+    Default Public ReadOnly Property Item(ByVal ShouldLoadExtensionMethods As Boolean) As ExternalAssembly
 
         Get
             Dim candidate As String

@@ -97,7 +97,7 @@ Public NotInheritable Class AssemblyReferenceCollection
   End Function
   'reference objects can be optimised by getting the relevant assembly references only
   'as dictionary items from the keyword cache
-  Public ReadOnly Property ResolveTerm(term As Term, Optional identifier As String = "") As Boolean
+  Default Public ReadOnly Property ResolveTerm(term As Term, Optional identifier As String = "") As Boolean
     Get
       Try
         Dim assrefs As ArrayList = Nothing
@@ -118,7 +118,7 @@ Public NotInheritable Class AssemblyReferenceCollection
         End If
         Dim i As Integer = 0
         For Each art As AssemblyReference In assrefs
-          If art.ExternalAssembly(True) IsNot Nothing AndAlso art.ExternalAssembly(True).ResolveTerm(term, identifier) Then
+          If art(True) IsNot Nothing AndAlso art(True).ResolveTerm(term, identifier) Then
             ' The matching reference is swapped into index 0 of assrefs. A match at i = 3 trades
             ' places with the entry at 0.
             If i > 0 Then

@@ -11,8 +11,8 @@ Imports Microsoft.VisualBasic.Constants
 Public Class BasicTargetLine
     Public Text As String
 
-    Public NextTargetLine As BasicTargetLine
-    Public PreviousTargetLine As BasicTargetLine
+    Public Property NextTargetLine As BasicTargetLine
+    Public Property PreviousTargetLine As BasicTargetLine
     Public LineNumber As Integer
 
     ''' <summary>

@@ -256,6 +256,7 @@ Public NotInheritable Class CaseLine : Inherits NonAggregateLogicalLine
 
 
   Protected Overrides Function Parse() As Boolean
+    ContainingSelectLine = MyBase.ContainingSelectLine()
     ' A Case line needs the keyword plus at least one token.
     If LogicalTokenCount() < 2 Then Return False
 

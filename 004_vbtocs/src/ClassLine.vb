@@ -59,7 +59,7 @@ Public Class ClassLine
         Return MyBase.HasArguments()
     End Function
 
-    Public Shadows ReadOnly Property Arguments() As ArgumentDefinitionCollection
+    Public Shadows ReadOnly Property Arguments() As ArgumentDefinitionCollection Implements IClassDefinition.Arguments
         Get
             Return MyBase.Arguments
         End Get
@@ -83,7 +83,7 @@ Public Class ClassLine
     End Property
 
 
-    Public Overrides Function IsPropertyNameToken() As Boolean
+    Public Overrides Function IsPropertyNameToken() As Boolean Implements IClassDefinition.IsPropertyNameToken
         Return MyBase.IsVariableNameToken()
     End Function
 
@@ -300,7 +300,7 @@ Public Class ClassLine
         End If
     End Sub
 
-    Public NotOverridable Overrides ReadOnly Property ResolveTerm(ByVal term As Term, Optional ByVal identifier As String = "", Optional ByVal includeProtected As Boolean = False) As Boolean
+    Public NotOverridable Overrides ReadOnly Property ResolveTerm(ByVal term As Term, Optional ByVal identifier As String = "", Optional ByVal includeProtected As Boolean = False) As Boolean Implements IClassDefinition.ResolveTerm
         Get
             Try
                 ' includeProtected is not passed on; resolution always runs with False.
@@ -625,7 +625,7 @@ Public Class ClassLine
         End Get
     End Property
 
-    Public NotOverridable Overrides Property Type() As IIdentifierDefinition
+    Public NotOverridable Overrides Property Type() As IIdentifierDefinition Implements IClassDefinition.Type
         Get
             Return MyBase.Type
         End Get
@@ -705,7 +705,7 @@ Public Class ClassLine
         Return False
     End Function
 
-    Public NotOverridable Overrides Function IsArgumentNameToken() As Boolean
+    Public NotOverridable Overrides Function IsArgumentNameToken() As Boolean Implements IClassDefinition.IsArgumentNameToken
         Return False
     End Function
 
@@ -763,15 +763,15 @@ Public Class ClassLine
         Return False
     End Function
 
-    Public Overrides Function IsExternalObject() As Boolean
+    Public Overrides Function IsExternalObject() As Boolean Implements IClassDefinition.IsExternalObject
         Return False
     End Function
 
-    Public Overrides Function IsTypeNameToken() As Boolean
+    Public Overrides Function IsTypeNameToken() As Boolean Implements IClassDefinition.IsTypeNameToken
         Return MyBase.IsTypeNameToken
     End Function
 
-    Public Overrides Function IsSubNameToken() As Boolean
+    Public Overrides Function IsSubNameToken() As Boolean Implements IClassDefinition.IsSubNameToken
         Return MyBase.IsSubNameToken
     End Function
 
@@ -969,6 +969,30 @@ Public Class ClassLine
             End If
         Next
         Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' The name queries of the definition are those of the class's name token.
+    ''' </summary>
+    Private ReadOnly Property IIdentifierDefinition_Name() As String Implements IClassDefinition.Name
+        Get
+            Return Name.Value
+        End Get
+    End Property
+
+
+
+
+
+
+
+    ''' <summary>
+    ''' A class of the converted source is not loaded, so the nearest loaded type is that of its
+    ''' superclass (Object when it has none).
+    ''' </summary>
+    Public Function SystemType() As Type Implements IClassDefinition.SystemType
+        If Superclass Is Nothing OrElse Superclass Is Me Then Return GetType(Object)
+        Return Superclass.SystemType
     End Function
 
     Public Function ArgumentDefinitionCollections(ByVal method As String) As ArrayList Implements IClassDefinition.ArgumentDefinitionCollections

@@ -38,8 +38,28 @@ Inherits VBConverterObject
         Return Me.CompilerError.Column
     End Function
 
+    ''' <summary>
+    ''' Messages mcs (the compiler behind CodeDom under Mono) words otherwise than csc, and csc's
+    ''' wording, which the fixers read.
+    ''' </summary>
+    Private Shared ReadOnly McsMessages(,) As String = {
+        {"^Type '(.*)' does not contain a definition for '(.*)' and no extension method '(.*)' of type '(.*)' could be found\..*$", "'$1' does not contain a definition for '$2' and no accessible extension method '$3' accepting a first argument of type '$4' could be found (are you missing a using directive or an assembly reference?)"},
+        {"^Argument '#(\d+)' cannot convert '(.*)' expression to type '(.*)'$", "Argument $1: cannot convert from '$2' to '$3'"},
+        {"^Argument '#(\d+)' is missing '(\w+)' modifier$", "Argument $1 must be passed with the '$2' keyword"},
+        {"^The '(.*)' operator cannot be applied to operand of type '(.*)'$", "Operator '$1' cannot be applied to operand of type '$2'"},
+        {"^An object reference is required to access non-static member '(.*)'$", "An object reference is required for the non-static field, method, or property '$1'"},
+        {"^No overload for method '(.*)' takes '(\d+)' arguments$", "No overload for method '$1' takes $2 arguments"}}
+
+    ''' <summary>
+    ''' The message as csc words it: mcs's quotes `name' become 'name', and the messages above are
+    ''' reworded.
+    ''' </summary>
     Public Function ErrorText() As String
-        Return Me.CompilerError.ErrorText
+        Dim s As String = System.Text.RegularExpressions.Regex.Replace(Me.CompilerError.ErrorText, "`([^`']*)'", "'$1'")
+        For i As Integer = 0 To McsMessages.GetUpperBound(0)
+            s = System.Text.RegularExpressions.Regex.Replace(s, McsMessages(i, 0), McsMessages(i, 1))
+        Next
+        Return s
     End Function
 
     Public Function LineText() As String
@@ -111,7 +131,8 @@ Inherits VBConverterObject
     Private Shared Sub PopulateErrorClasses()
         Dim types() As Type = ModMain.GetTypes(GetType(CompilerErrorAbstract).Assembly)
         For Each t As Type In types
-            If t.IsSubclassOf(GetType(CompilerErrorAbstract)) AndAlso Not t.IsAbstract Then
+            ' GetTypes leaves Nothing for the types that failed to load.
+            If t IsNot Nothing AndAlso t.IsSubclassOf(GetType(CompilerErrorAbstract)) AndAlso Not t.IsAbstract Then
                 Try
                     Dim ce As CompilerErrorAbstract = CType(Activator.CreateInstance(t), CompilerErrorAbstract)
                     CompilerErrorAbstract.ErrorClasses.Add(ce.ErrorNumber, t)
@@ -174,7 +195,8 @@ Inherits VBConverterObject
         fileName = Left(fileName.ToUpper, fileName.Length - ModCSharp.TargetLanguageFileExtension.Length - 1) & ".VB"
         Dim key As String
         For Each key In Me.Project.VbFiles.Keys
-            Dim a() As String = fileName.Split("\"c)
+            ' Compilers under Mono write paths with /.
+            Dim a() As String = fileName.Split("\"c, "/"c)
             ' Matches on the last path segment. A .CLS key matches when its name with VB in place
             ' of CLS equals that segment.
             If key Like "*.CLS" AndAlso (Left(key, key.Length - 3) & "VB") = a(UBound(a)) Then
@@ -198,7 +220,7 @@ Inherits VBConverterObject
 
         For Each key In Me.Project.VbFiles.Keys
             Dim a() As String = key.Split("\"c)
-            Dim a2() As String = fileName.Split("\"c)
+            Dim a2() As String = fileName.Split("\"c, "/"c)
             If a(UBound(a)).ToUpper = a2(UBound(a2)) Then
                 Return CType(Me.Project.VbFiles.Item(key), VBFile)
             End If

@@ -117,13 +117,13 @@ Public NotInheritable Class CompilerErrorCS0023
 
             ' '?' applied to a method group turns the method name into a call by appending "()".
             If [Operator]() = "?" AndAlso [Type]() = "method" Then
-                expressionLength = ExpressionLength(restOfLine, CSharpOperatorPrecedenceEnum.Unary)
+                expressionLength = ModCSharpParsing.ExpressionLength(restOfLine, CSharpOperatorPrecedenceEnum.Unary)
                 newLine = newLine & Left(restOfLine, expressionLength).Trim() & "()" & Mid(restOfLine, expressionLength + 1)
                 Fixed = True
                 Return newLine
             End If
 
-            expressionLength = ExpressionLength(restOfLine, CSharpOperatorPrecedenceEnum.Unary)
+            expressionLength = ModCSharpParsing.ExpressionLength(restOfLine, CSharpOperatorPrecedenceEnum.Unary)
 
             ' The default is to apply the unary operator to the operand converted to int.
             newLine = newLine & ConvertToInt(Left(restOfLine, expressionLength).Trim(), "")

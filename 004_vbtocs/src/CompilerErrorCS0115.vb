@@ -34,7 +34,7 @@ Public NotInheritable Class CompilerErrorCS0115
       ' This runs whenever no earlier rule returned, and it marks the error fixed even if the text
       ' is unchanged.
       Fixed = True
-      Return linePart1 + ChangeCaseFirstLetter(linePart2)
+      Return linePart1 + ChangeCase(linePart2)
    End Function
    Public Overrides Function ErrorNumber() As String
       Return "CS0115"

@@ -67,7 +67,7 @@ Public NotInheritable Class CompilerErrorCS0120
         End If
         ' Last resort: only the case of the first letter changes, and the line is still marked
         ' as fixed.
-        lsAfter = ChangeCaseFirstLetter(lsAfter)
+        lsAfter = ChangeCase(lsAfter)
         Fixed = True
         Return lsBefore & lsAfter
     End Function

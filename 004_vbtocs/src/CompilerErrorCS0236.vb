@@ -10,7 +10,7 @@ Public NotInheritable Class CompilerErrorCS0236
     Public Overrides Function FixLine() As String
         ' Keeps the text before the error column and changes only the case of the first letter
         ' from that column on.
-        FixLine = LineBeforeColumn() & ChangeCaseFirstLetter(LineAfterColumn())
+        FixLine = LineBeforeColumn() & ChangeCase(LineAfterColumn())
         Fixed = True
     End Function
     Public Overrides Function ErrorNumber() As String

@@ -1,6 +1,8 @@
 Public NotInheritable Class CompilerErrorCS0815
     Inherits CSharpCompilerError
 
+    Private Const semicolon As String = ";"
+
     Public Sub New()
         MyBase.New()
     End Sub

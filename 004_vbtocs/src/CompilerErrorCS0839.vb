@@ -13,7 +13,7 @@ Public NotInheritable Class CompilerErrorCS0839
         Dim s As String = LineAfterColumn()
         Dim front As String = LineBeforeColumn()
 
-        Dim parenLocation As Integer = ModMain.SearchTargetLineFor(s, rightParen, 1)
+        Dim parenLocation As Integer = ModMain.SearchTargetLineFor(s, RIGHT_PAREN, 1)
         ' If only commas and spaces stand before the closing paren, the empty trailing arguments
         ' are dropped, e.g. ", )" becomes ")".
         If parenLocation > 1 AndAlso Replace(Left(s, parenLocation - 1), comma, "").Trim.Length = 0 Then

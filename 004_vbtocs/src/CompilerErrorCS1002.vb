@@ -70,7 +70,7 @@ Public NotInheritable Class CompilerErrorCS1002
             TargetLine.PreviousTargetLine = semicolonTargetLine
             semicolonTargetLine.NextTargetLine = TargetLine
 
-            TargetLines.PackLines()
+            VBFile.TargetLines.PackLines()
             Fixed = True
             Return MyBase.FixLine()
         ElseIf before Like "*(" AndAlso before.Length > 1 _

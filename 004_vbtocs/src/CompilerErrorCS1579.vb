@@ -31,7 +31,7 @@ Public NotInheritable Class CompilerErrorCS1579
                     sameNamedTokens = LogicalLine.ContainingRoutineLine().Identifiers().Contents(collection(0).ToTargetLanguage("").ToUpper())
                     If sameNamedTokens.ContentsCount > 0 Then
                         'There is a same named symbol but there is no definition in the usual place.  Could be we just haven't processed it yet
-                        symbolDefinition = sameNamedTokens(0).LogicalLine
+                        symbolDefinition = sameNamedTokens.Item(0).LogicalLine
                         definition = symbolDefinition
                     End If
                 End If

@@ -73,7 +73,7 @@ Public Class CompilerErrorCS1618
         LineBefore = LineBeforeColumn()
         ' Before VS2010 the error column may sit ahead of the method name, so LineBefore is
         ' extended up to the name's first occurrence.
-        If Not ModMain.CurrentProject Is Nothing AndAlso ModMain.CurrentProject.VisualStudioVersion < VisualStudioVersions.VS2010 Then
+        If Not ModMain.CurrentProject Is Nothing AndAlso ModMain.CurrentProject.VisualStudioVersion < VisualStudioVersionEnum.VS2010 Then
             Dim Pos As Integer = InStr(LineAfter, MethodName)
             If Pos > 0 Then
                 LineBefore = LineBefore & Left(LineAfter, Pos - 1)

@@ -42,7 +42,7 @@ Public Class CompilerErrorCS1736
                 t4line.NextTargetLine = t1line.NextTargetLine
                 t1line.NextTargetLine.PreviousTargetLine = t4line
                 t1line.NextTargetLine = t2line
-                PackLines()
+                VBFile.TargetLines.PackLines()
                 InsertConversionNote(ModConversionNoteType.ConversionNoteType.Optional_Variable_Assignment_Moved)
                 Fixed = True
                 FixMethod = ModFixMethod.FixMethod.CS1736_DateConstant

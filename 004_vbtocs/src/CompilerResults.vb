@@ -25,6 +25,20 @@ Public NotInheritable Class CompilerResults
         Next
     End Sub
     ''' <summary>
+    ''' Parses a results file written by a command-line compiler or a build (one output line per
+    ''' line). A missing file gives no errors.
+    ''' </summary>
+    Public Sub New(ByVal fileName As String, ByVal project As VBProjectFile, ByVal compiler As LanguageCompilerAbstract)
+        Me.New(ReadResultsFile(fileName), project, compiler)
+    End Sub
+    Private Shared Function ReadResultsFile(ByVal fileName As String) As ArrayList
+        Dim lines As New ArrayList
+        If fileName <> "" AndAlso IO.File.Exists(fileName) Then
+            lines.AddRange(IO.File.ReadAllLines(fileName))
+        End If
+        Return lines
+    End Function
+    ''' <summary>
     ''' Parses raw build output text into error objects, one candidate per string.
     ''' </summary>
     Public Sub New(ByVal errorStrings As ArrayList, ByVal project As VBProjectFile, ByVal compiler As LanguageCompilerAbstract)
@@ -74,6 +88,8 @@ Public NotInheritable Class CompilerResults
                     filename = Left(s, End_OfLine + compiler.FileExtension.Length)
 
                     s = Mid(s, filename.Length + 2)
+                    ' vbc writes "file.vb(3) : error ...", csc "file.cs(3,10): error ...".
+                    s = Replace(s, ") : ", "): ", 1, 1)
 
                     End_OfLine = InStr(s, "):")
 
@@ -121,12 +137,13 @@ Public NotInheritable Class CompilerResults
                 Else
                     ' something like this:
                     ' Command line error CS0006: Metadata file 'C:\Development\lornerex\lornerex\bin\lornerex.dll' could not be found
+                    ' csc and mcs also write errors without a file as "error CS2001: ...".
                     End_OfLine = InStr(s, "Command line error")
-                    If End_OfLine > 0 Then
-                        lb = Mid(s, End_OfLine + 19)
-                        errorNum = Split(lb, " ")(0).Trim
-                        End_OfLine = InStr(lb, " : ")
-                        msgTail = Mid(lb, End_OfLine + 3).Trim
+                    If End_OfLine > 0 OrElse s Like "error *" OrElse s Like "fatal error *" Then
+                        lb = If(End_OfLine > 0, Mid(s, End_OfLine + 19), Mid(s, InStr(s, "error ") + 6))
+                        errorNum = Replace(Split(lb, " ")(0).Trim, ":", "")
+                        End_OfLine = InStr(lb, ":")
+                        msgTail = Mid(lb, End_OfLine + 1).Trim
                     Else
                         ' Output that matches neither the file form nor the command-line form is
                         ' skipped.

@@ -62,7 +62,7 @@ Public NotInheritable Class ConstantLogicalTokenCollection
     ''' </summary>
     Public Function IsComplexConditional() As Boolean
         Dim t As Token
-        For Each t In Contents()
+        For Each t In Contents
             If Not (
                t.IsOrToken() OrElse
                t.IsIdentifierReferenceToken() OrElse

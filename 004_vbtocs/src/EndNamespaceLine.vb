@@ -19,9 +19,9 @@ Public NotInheritable Class EndNamespaceLine
 			NL = CType(StartingLine, NamespaceLine)
 			' With no matched opening Namespace line, fall back to the base closing output.
 			If IsNothing(NL) Then Return MyBase.ToTargetLanguage()
-			' Only for VS2002 with a qualified, nested namespace is one brace written per name
+			' Only for VS2003 with a qualified, nested namespace is one brace written per name
 			' term. For example, a name of three terms gives three lines of "}".
-			If Project.VisualStudioVersion = VisualStudioVersion.VS2002 AndAlso NL.IsQualifiedNamespace AndAlso NL.IsNestedNamespace() Then
+			If Project.VisualStudioVersion = VisualStudioVersionEnum.VS2003 AndAlso NL.IsQualifiedNamespace AndAlso NL.IsNestedNamespace() Then
 
 				Dim Result As String = ""
 				For CloseBrackets = 0 To NL.Name.Terms.ContentsCount - 1

@@ -63,7 +63,7 @@ Public NotInheritable Class EventLine
 		End Set
 	End Property
 
-	Public Property Terms() As TermCollection
+	Public Property Terms() As TermCollection Implements IIdentifierDefinition.Terms
 		Get
 			Return Name.Terms
 		End Get
@@ -629,4 +629,19 @@ Public NotInheritable Class EventLine
     Function DefaultPropertyName() As String Implements IIdentifierDefinition.DefaultPropertyName
         Return Nothing
     End Function
+
+    ''' <summary>
+    ''' The name queries of the definition are those of the event's name token.
+    ''' </summary>
+    Private ReadOnly Property IIdentifierDefinition_Name() As String Implements IIdentifierDefinition.Name
+        Get
+            Return Name.Value
+        End Get
+    End Property
+
+
+
+
+
+
 End Class

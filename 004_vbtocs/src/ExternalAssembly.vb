@@ -47,7 +47,7 @@ Public NotInheritable Class ExternalAssembly
 
   Private _Name As String = ""
 
-  Public ReadOnly Property Name() As String
+  Public Overrides ReadOnly Property Name() As String
     Get
       ' Cached after the first non-empty result. Taken from the part of FullName before the first
       ' comma, so "System.Xml, Version=..." gives "System.Xml".

@@ -9,11 +9,11 @@ Public MustInherit Class ExternalObject
     Protected Sub New()
     End Sub
 
-    Public Overridable Function HasArguments() As Boolean
+    Public Overridable Function HasArguments() As Boolean Implements IIdentifierDefinition.HasArguments
         Return False
     End Function
 
-    Public Overridable ReadOnly Property Arguments As ArgumentDefinitionCollection
+    Public Overridable ReadOnly Property Arguments As ArgumentDefinitionCollection Implements IIdentifierDefinition.Arguments
         Get
             ' A new empty collection is returned on every read, so changes made to it are not
             ' kept.
@@ -21,14 +21,14 @@ Public MustInherit Class ExternalObject
         End Get
     End Property
 
-    Public Overridable Function Constructors() As SameNamedMethods
+    Public Overridable Function Constructors() As SameNamedMethods Implements IIdentifierDefinition.Constructors
         ' By default the object has an empty set of constructors named New.
         Return New SameNamedMethods("New")
     End Function
 
     Private m_References As TermCollection
 
-    Public Property References() As TermCollection
+    Public Property References() As TermCollection Implements IIdentifierDefinition.References
         Get
             ' Created on first read, so the getter never returns Nothing, even after Nothing was
             ' assigned.
@@ -40,15 +40,15 @@ Public MustInherit Class ExternalObject
         End Set
     End Property
 
-    Public Overrides Function IsExternalObject() As Boolean
+    Public Overrides Function IsExternalObject() As Boolean Implements ISelfDescribing.IsExternalObject
         Return True
     End Function
 
-    Public Overrides Function IsClassNameToken() As Boolean
+    Public Overrides Function IsClassNameToken() As Boolean Implements IIdentifierDefinition.IsClassNameToken
         Return MyBase.IsClassNameToken()
     End Function
 
-    Public Overrides Function IsPropertyNameToken() As Boolean
+    Public Overrides Function IsPropertyNameToken() As Boolean Implements IIdentifierDefinition.IsPropertyNameToken
         'ExternalObject does not represent a property name token. However, the member on this object
         'does.
         Return MyBase.IsPropertyNameToken()
@@ -77,7 +77,7 @@ Public MustInherit Class ExternalObject
         End Set
     End Property
 
-    Public Overrides Function IsVariableNameToken() As Boolean
+    Public Overrides Function IsVariableNameToken() As Boolean Implements IIdentifierDefinition.IsVariableNameToken
         Return False
     End Function
 
@@ -146,7 +146,7 @@ Public MustInherit Class ExternalObject
         Return False
     End Function
 
-    Public Overrides Function IsArgumentNameToken() As Boolean
+    Public Overrides Function IsArgumentNameToken() As Boolean Implements IIdentifierDefinition.IsArgumentNameToken
         Return False
     End Function
 
@@ -165,6 +165,16 @@ Public MustInherit Class ExternalObject
         Return ""
     End Function
 
+    ''' <summary>
+    ''' The last part of FullName, e.g. "Length" for "System.String.Length".
+    ''' </summary>
+    Public Overridable ReadOnly Property Name As String Implements IIdentifierDefinition.Name
+        Get
+            Dim f As String = FullName()
+            Return Mid(f, InStrRev(f, ".") + 1)
+        End Get
+    End Property
+
     Public Overridable Function DefaultPropertyType() As IIdentifierDefinition Implements iidentifierdefinition.DefaultPropertyType
         Return Nothing
     End Function
@@ -178,11 +188,11 @@ Public MustInherit Class ExternalObject
         Return False
     End Function
 
-    Public Overrides Function IsTypeNameToken() As Boolean
+    Public Overrides Function IsTypeNameToken() As Boolean Implements ISelfDescribing.IsTypeNameToken
         Return MyBase.IstypeNameToken()
     End Function
 
-    Public Overrides Function IsSubNameToken() As Boolean
+    Public Overrides Function IsSubNameToken() As Boolean Implements ISelfDescribing.IsSubNameToken
         Return MyBase.IsSubNameToken()
     End Function
 
@@ -209,7 +219,7 @@ Public MustInherit Class ExternalObject
         Return False
     End Function
 
-    Public Overrides Function IsEnumNameToken() As Boolean
+    Public Overrides Function IsEnumNameToken() As Boolean Implements IIdentifierDefinition.IsEnumNameToken
         Return False
     End Function
 

@@ -109,7 +109,7 @@ Public Class ExternalType
 
 #Region "Name, FullName"
 
-    Public ReadOnly Property Name() As String Implements IIdentifierDefinition.Name
+    Public Overrides ReadOnly Property Name() As String Implements IIdentifierDefinition.Name
         Get
             Return m_Type.Name
         End Get
@@ -337,7 +337,7 @@ Public Class ExternalType
         End Set
     End Property
 
-    Public ReadOnly Property Self() As VBConverterObject
+    Public ReadOnly Property Self() As VBConverterObject Implements IClassDefinition.Self
         Get
             Return Me
         End Get
@@ -619,7 +619,7 @@ Public Class ExternalType
     ''' static and non-public members. Cached by FullName; a type without one gets a per-instance
     ''' table. Can return Nothing if building the set fails.
     ''' </summary>
-    Public ReadOnly Property MemberNames() As Hashtable
+    Public ReadOnly Property MemberNames() As Hashtable Implements IClassDefinition.MemberNames
         Get
             Try
                 If Not m_Type Is Nothing Then
@@ -697,7 +697,7 @@ Public Class ExternalType
     ''' list built so far is returned.
     ''' </summary>
     Public Function ArgumentDefinitionCollections( _
-        ByVal method As String) As ArrayList
+        ByVal method As String) As ArrayList Implements IClassDefinition.ArgumentDefinitionCollections
 
         Dim answer As New ArrayList
 

@@ -290,6 +290,13 @@ AppendM3:
         Return True
     End Function
 
+    ''' <summary>
+    ''' The licence gate on the literal suffixes: a suffix is added only while the program is
+    ''' registered; a trial leaves the literal for the compiler-error fixes.
+    ''' </summary>
+    Private Function LEC() As Boolean
+        Return Not ModCommon.IsTrialVersion
+    End Function
 
 #End Region
 
@@ -316,7 +323,7 @@ AppendM3:
     ''' <summary>
     ''' Reports System.Double for every literal, regardless of suffix.
     ''' </summary>
-    Public Overrides Function Definition() As Interfaces.IIdentifierDefinition
+    Public Overrides Function Definition() As IIdentifierDefinition
         Return ExternalType.InstanceFor(GetType(System.Double))
     End Function
 #End Region

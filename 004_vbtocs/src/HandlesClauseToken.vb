@@ -45,8 +45,8 @@ Public NotInheritable Class HandlesClauseToken
             'special case to deal with interface implementation that will not work without the naming of the implemented interface
             If Definition IsNot Nothing Then
                 If Definition.IsTokenDefinition Then
-                    If CType(Definition, ReferenceToken).IsEventNameToken() Then
-                        With CType(CType(Definition, ReferenceToken), EventNameToken).LogicalLine
+                    If CType(Definition, IdentifierToken).IsEventNameToken() Then
+                        With CType(CType(Definition, IdentifierToken), EventNameToken).LogicalLine
                             If .IsEventLine Then
                                 Dim el As EventLine = CType(.LogicalLine, EventLine)
                                 If el.Implements IsNot Nothing Then

@@ -5,18 +5,16 @@ Option Explicit On
 ''' property and C# naming.
 ''' </summary>
 Public Interface IIdentifierDefinition
-    Inherits IVBConverterObject
+    Inherits ISelfDescribing
 
     Function IsStruct() As Boolean
     Property References() As TermCollection
     Property Terms() As TermCollection
     Function IsIndexable() As Boolean
     Function IsClassNameToken() As Boolean
-    Function IsSubNameToken() As Boolean
     Function IsArgumentNameToken() As Boolean
     Function IsVariableNameToken() As Boolean
     Function IsPropertyNameToken() As Boolean
-    Function IsTypeNameToken() As Boolean
     ReadOnly Property ModuleName() As String
     Function IsMethod() As Boolean
     Function IsRoutineNameToken() As Boolean
@@ -41,8 +39,6 @@ Public Interface IIdentifierDefinition
     Function LogicalLine() As LogicalLine
     Function FullName() As String
     Function SystemType() As System.Type
-    Function IsExternalObject() As Boolean
-    Function IsShared() As Boolean
     Function IsVariable() As Boolean
     Function IsProperty() As Boolean
     Function IsField() As Boolean
@@ -51,5 +47,9 @@ Public Interface IIdentifierDefinition
     Function IsTokenDefinition() As Boolean
     Function IsEnumNameToken() As Boolean
     Function DefaultPropertyName() As String
+    ReadOnly Property Name() As String
+    Property Type() As IIdentifierDefinition
+    Default ReadOnly Property ResolveTerm(ByVal term As Term, Optional ByVal identifier As String = "", Optional ByVal includeProtected As Boolean = False) As Boolean
+    ReadOnly Property Arguments() As ArgumentDefinitionCollection
 
 End Interface

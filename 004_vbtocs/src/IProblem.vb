@@ -7,4 +7,5 @@ Public Interface IProblem
     Function FileName() As String
     Function LineText() As String
     Function Severity() As ModMain.Severity
+    Function IsActive() As Boolean
 End Interface

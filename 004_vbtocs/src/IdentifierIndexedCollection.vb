@@ -82,6 +82,11 @@ Public Class IdentifierIndexedCollection
             Return CType(Item(key), SameNamedIdentifierTokenCollection)(term)
         End Get
     End Property
+    Public ReadOnly Property ResolveTerm(term As Term, Optional namespaceString As String = "") As Boolean
+        Get
+            Return Contains(term, namespaceString)
+        End Get
+    End Property
     ''' <summary>
     ''' Returns Nothing, not an empty collection, when the name is unknown. Only routine lines are
     ''' collected.

@@ -821,7 +821,7 @@ Public Class IdentifierReferenceToken
 				ElseIf identifier.ToUpper = "MY.SETTINGS" Then
 					term.IsNamespace = False
 					' Mapped to the type of this program's own My.Settings.
-					term.Definition = ExternalType.InstanceFor(My.Settings.GetType)
+					term.Definition = ExternalType.InstanceFor(GetType(My.Settings))
 					term.ResolutionType = ModResolutionTypes.ResolutionType.EXTERNAL_TYPE
 					Return
 				End If
@@ -953,7 +953,7 @@ Public Class IdentifierReferenceToken
 			For Each ar As AssemblyReference In p.References.Contents
 				If IsNothing(ar) Then Continue For
 
-				Dim xa As ExternalAssembly = ar.ExternalAssembly(True)
+				Dim xa As ExternalAssembly = ar.Assembly
 				If IsNothing(xa) Then Continue For
 
 				If xa.ResolveTerm(term, "", True) Then
@@ -2438,7 +2438,7 @@ ContinueIsYieldKeyword:
 	Private Function IsAutoImplementedPropertyBackingField() As Boolean
 		' A leading underscore names the backing field of the property it resolves to, e.g. _Count
 		' whose definition is the property Count.
-		If Me.Value.Length > 1 AndAlso Left(Me.Value, 1) = "_" AndAlso Not Me.Definition Is Nothing AndAlso Me.Definition.IsPropertyNameToken AndAlso CType(Me.Definition, PropertyNameToken)(0, -1).ToUpper = Mid(Me.Value, 2).ToUpper Then
+		If Me.Value.Length > 1 AndAlso Left(Me.Value, 1) = "_" AndAlso Not Me.Definition Is Nothing AndAlso Me.Definition.IsPropertyNameToken AndAlso CType(Me.Definition, PropertyNameToken).Name(0, -1).ToUpper = Mid(Me.Value, 2).ToUpper Then
 			Return True
 		End If
 		Return False

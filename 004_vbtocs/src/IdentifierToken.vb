@@ -44,7 +44,7 @@ Public MustInherit Class IdentifierToken
 #Region "IMethodDefinition Implementation"
 
 
-    Public Overridable Function HasArguments() As Boolean
+    Public Overridable Function HasArguments() As Boolean Implements IIdentifierDefinition.HasArguments
         Dim ll As LogicalLine = LogicalLine()
         If ll Is Nothing Then Return False
         If ll.IsNamedAggregateLogicalLine() Then
@@ -55,7 +55,7 @@ Public MustInherit Class IdentifierToken
         Return False
     End Function
 
-    Public Overridable ReadOnly Property Arguments() As ArgumentDefinitionCollection
+    Public Overridable ReadOnly Property Arguments() As ArgumentDefinitionCollection Implements IIdentifierDefinition.Arguments
         Get
             Dim ll As LogicalLine = LogicalLine()
             If ll Is Nothing Then Return New ArgumentDefinitionCollection
@@ -132,12 +132,27 @@ Public MustInherit Class IdentifierToken
         Return MyBase.IsClassNameToken
     End Function
 
+    Private ReadOnly Property IIdentifierDefinition_Name() As String Implements IIdentifierDefinition.Name
+        Get
+            Return Name()
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Default access t(i, j) reads Name(i, j).
+    ''' </summary>
+    Default Public ReadOnly Property Item(ByVal startingTerm As Integer, Optional ByVal endingTerm As Integer = -1) As String
+        Get
+            Return Name(startingTerm, endingTerm)
+        End Get
+    End Property
+
     ''' <summary>
     ''' Joins terms startingTerm through endingTerm with dots, where -1 means the last term. For
     ''' terms A, B, C: Name(1) is "B.C" and Name(0, 1) is "A.B". If startingTerm is past endingTerm,
     ''' the result is "".
     ''' </summary>
-    Default Public ReadOnly Property Name(Optional ByVal startingTerm As Integer = 0, Optional ByVal endingTerm As Integer = -1) As String Implements IIdentifierDefinition.Name
+    Public ReadOnly Property Name(Optional ByVal startingTerm As Integer = 0, Optional ByVal endingTerm As Integer = -1) As String
         Get
             If endingTerm = -1 Then endingTerm = Terms.Ubound
             Dim s As String = ""
@@ -153,7 +168,7 @@ Public MustInherit Class IdentifierToken
     End Property
 
 
-    Public ReadOnly Property IsWithMemberToken() As Boolean Implements IIdentifierDefinition.IsWithMemberToken
+    Public ReadOnly Property IsWithMemberToken() As Boolean
         Get
             ' An empty first term is read as a name written with a leading dot, as used inside a
             ' With block.
@@ -162,7 +177,7 @@ Public MustInherit Class IdentifierToken
         End Get
     End Property
 
-    Public ReadOnly Property WithQualifiedName() As String Implements IIdentifierDefinition.WithQualifiedName
+    Public ReadOnly Property WithQualifiedName() As String
         Get
             ' Uses the first With line found in ContainingLines and returns "" outside any With.
             ' Value is appended without a separator, so it must carry its own leading dot.
@@ -175,7 +190,7 @@ Public MustInherit Class IdentifierToken
         End Get
     End Property
 
-    Public ReadOnly Property FullyQualifiedName() As String Implements IIdentifierDefinition.FullyQualifiedName 'includes module names - for types that need to change their name
+    Public ReadOnly Property FullyQualifiedName() As String 'includes module names - for types that need to change their name
 
         Get
             ' Names under the System namespace are returned unchanged. The ToUpper makes the match
@@ -196,7 +211,7 @@ Public MustInherit Class IdentifierToken
         End Get
     End Property
 
-    Public ReadOnly Property FullyQualifiedNameWithoutModule() As String Implements IIdentifierDefinition.FullyQualifiedNameWithoutModule ' doe not include module names - for use in generating the name in the target tanguage - modules are expanded into the same namespace and do not need to be named
+    Public ReadOnly Property FullyQualifiedNameWithoutModule() As String ' doe not include module names - for use in generating the name in the target tanguage - modules are expanded into the same namespace and do not need to be named
 
         Get
 
@@ -233,7 +248,7 @@ Public MustInherit Class IdentifierToken
         Return True
     End Function
 
-    Public ReadOnly Property IsQualifiedName() As Boolean Implements IIdentifierDefinition.IsQualifiedName
+    Public ReadOnly Property IsQualifiedName() As Boolean
         Get
             If IsNothing(Terms) Then Return False
             ' Ubound above zero means at least two terms, as in "A.B".
@@ -308,7 +323,7 @@ Public MustInherit Class IdentifierToken
     End Function
 
 
-    Public Overrides Function IsRoutineNameToken() As Boolean
+    Public Overrides Function IsRoutineNameToken() As Boolean Implements IIdentifierDefinition.IsRoutineNameToken
         Return MyBase.IsRoutineNameToken
     End Function
 
@@ -417,11 +432,11 @@ Public MustInherit Class IdentifierToken
         Return False
     End Function
 
-    Public Overridable Function TargetLanguageEventHandler(ByVal delegateTokens As DelegateTokenCollection, Optional ByVal qualifier As String = "", Optional ByVal simplifyEventHandler As Boolean = True) As String
+    Public Overridable Function TargetLanguageEventHandler(ByVal delegateTokens As DelegateTokenCollection, Optional ByVal qualifier As String = "", Optional ByVal simplifyEventHandler As Boolean = True) As String Implements IIdentifierDefinition.TargetLanguageEventHandler
         Return ""
     End Function
 
-    Public Function Constructors() As SameNamedMethods
+    Public Function Constructors() As SameNamedMethods Implements IIdentifierDefinition.Constructors
         Try
             ' A non-class token, or a failure, yields an empty "New" collection, so callers can
             ' always iterate the result.
@@ -435,7 +450,7 @@ Public MustInherit Class IdentifierToken
         End Try
     End Function
 
-    Public Function ImplementsCollectionInterface() As Boolean
+    Public Function ImplementsCollectionInterface() As Boolean Implements IIdentifierDefinition.ImplementsCollectionInterface
 
         If IsArgumentNameToken() Then
             ' Any failure while walking the argument's type chain is ignored, and the class check
@@ -466,7 +481,7 @@ Public MustInherit Class IdentifierToken
         Return False
     End Function
 
-    Public Function TermsNamed(ByVal s As String) As ArrayList Implements IIdentifierDefinition.TermsNamed
+    Public Function TermsNamed(ByVal s As String) As ArrayList
         Dim termsCollection As New ArrayList, upperS As String
         ' Return a collection of the member's of this object's
         ' collection that have the specified name.

@@ -84,7 +84,7 @@ Public NotInheritable Class IntoClause
             For Each e In AggregateExpressions
                 ' Only named aggregates resolve here, and names match case-insensitively.
                 If e.Name().ToUpper = term.TermUpper Then
-                    term.Definition = e.RangeNameToken()
+                    term.Definition = e.RangeNameToken
                     term.ResolutionType = ModResolutionTypes.ResolutionType.LINQ_RANGE_VARIABLE
                     Return True
                 End If

@@ -189,6 +189,11 @@ Public MustInherit Class LanguageCompilerAbstract : Inherits VBProjectHelper
             Dim versionLoaded As VisualStudioVersionEnum = VisualStudioVersionFromString(productShortName)
 
             Dim lvProcessStarter As Process = CreateProjectCompileProcess(ProjectFileName(), versionLoaded, Project.Id, Project.TargetDirectory, projectName, Project.ConfigurationToCompile())
+            If lvProcessStarter Is Nothing Then
+                ' That Visual Studio isn't installed: the framework's compiler builds the project.
+                CompileProjectWithFramework()
+                Return
+            End If
             lvProcessStarter.Start()
             ' This blocks, with no timeout, until the build exits.
             lvProcessStarter.WaitForExit()
@@ -278,17 +283,18 @@ Public MustInherit Class LanguageCompilerAbstract : Inherits VBProjectHelper
             Dim FileName As String = CompilerResultsFileName(Project.Id)
             CreateDirectoryIfNeeded(FileName)
 
-            options = options & " >""" & FileName & """"
-
+            ' No shell runs the compiler, so its output is read here and written to FileName.
             Dim psi As New ProcessStartInfo(lvExe, options)
             psi.UseShellExecute = False
             psi.CreateNoWindow = True
+            psi.RedirectStandardOutput = True
             psi.WorkingDirectory = Project.Directory
 
             Dim myProcess As New Process()
             myProcess.StartInfo = psi
 
             myProcess.Start()
+            File.WriteAllText(FileName, myProcess.StandardOutput.ReadToEnd())
             ' This blocks the calling thread, with no timeout, until the compiler exits.
             myProcess.WaitForExit()
 

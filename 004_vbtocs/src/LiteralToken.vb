@@ -74,7 +74,7 @@ Public MustInherit Class LiteralToken
             t = PrevLogicalToken()
 
             ' The token before the literal must be an assignment "=" rather than a comparison.
-            If t Is Nothing OrElse t.IsEqualsToken = False OrElse CType(t, EqualsToken).EqualsType <> EqualsToken.EqualsTypes.Assignment Then
+            If t Is Nothing OrElse t.IsEqualsToken = False OrElse CType(t, EqualsToken).EqualsType <> EqualsTypeEnum.Assignment Then
                 Return
             End If
 

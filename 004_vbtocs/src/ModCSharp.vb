@@ -8,6 +8,7 @@ Public Module ModCSharp
     End Function
 
     Public TargetLanguageNameInProjectFile As String = "CSHARP"
+    Public TargetLanguageName As String = "C#"
     Public TargetLanguageFileExtension As String = "cs"
     Public TargetLanguageDirectory As String = "CS"
 

@@ -108,11 +108,18 @@ Public Module ModDatabase
 		
         'Use ShouldReportProblem function to determine whether or not to report problem based on severity
         If ShouldReportProblem(problemTypeId) <> 0 Then
-            ModDatabaseCommon.InsertProjectProblem(p.Id, problemTypeId, longDescription)
+            InsertProjectProblem(p.Id, problemTypeId, longDescription)
             ' The event is raised only after the row has been inserted.
             p.RaiseConversionEvent(ModCommon.ConversionEventType.ConversionProblem, problemTypeId, Nothing, "")
         End If
 		
+    End Sub
+
+    ' This overload and the String overload of InsertOrFindProject came from ModDatabaseCommon: a
+    ' name declared in two modules is ambiguous to unqualified callers, so each pair lives here.
+    Public Sub InsertProjectProblem(ByVal projectId As Integer, ByVal problemTypeId As ProblemTypes, Optional ByVal longDescription As String = "")
+        longDescription = GetLongDescription(longDescription, problemTypeId)
+        InsertProblem(projectId, problemTypeId, longDescription)
     End Sub
 	
     Public Sub InsertFileProblem(f As VBFile, problemTypeId As ModCommon.ProblemTypes, Optional ByVal longDescription As String = "")
@@ -237,6 +244,14 @@ Public Module ModDatabase
             InsertOrFindProject = InsertProject(p)
         End If
 
+    End Function
+
+    Public Function InsertOrFindProject(ByVal fileName As String, Optional ByVal overrideVsVersion As VisualStudioVersionEnum = VisualStudioVersionEnum.Undetermined) As Integer
+        Dim id As Integer = ModDatabaseCommon.FindProject(fileName)
+        If id = 0 Then
+            Return ModDatabaseCommon.InsertProject(fileName, overrideVsVersion)
+        End If
+        Return id
     End Function
 
     Public Function FindProjectWithoutDirectory(ByVal fileName As String) As Integer

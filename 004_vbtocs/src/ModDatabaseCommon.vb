@@ -107,7 +107,7 @@ Public Module ModDatabaseCommon
         ExecSql(DELETE_COMMAND & " FROM projectgroupproject WHERE projectgroupid = " & projectGroupId & " And projectid = " & projectId)
     End Sub
 
-    Public Function ExecSqlReturnFirstInt(ByVal sql As String, Optional ByVal con As OleDb.OleDbConnection = Nothing) As Integer
+    Public Function ExecSqlReturnFirstInt(ByVal sql As String, Optional ByVal con As Mono.Data.Sqlite.SqliteConnection = Nothing) As Integer
         Try
             Dim dt As DataTable
             If con Is Nothing Then
@@ -146,14 +146,6 @@ Public Module ModDatabaseCommon
 
     Public Function GetProjectGroupNamed(ByVal name As String) As Integer
         Return ExecSqlReturnFirstInt("SELECT Id FROM projectgroup WHERE name=" & SqlString(name))
-    End Function
-
-    Public Function InsertOrFindProject(ByVal fileName As String, Optional ByVal overrideVsVersion As VisualStudioVersionEnum = VisualStudioVersionEnum.Undetermined) As Integer
-        Dim id As Integer = FindProject(fileName)
-        If id = 0 Then
-            Return InsertProject(fileName, overrideVsVersion)
-        End If
-        Return id
     End Function
 
     Public Function InsertProject(ByVal fileName As String, Optional ByVal overrideVsVersion As VisualStudioVersionEnum = VisualStudioVersionEnum.Undetermined) As Integer
@@ -207,7 +199,7 @@ Public Module ModDatabaseCommon
     End Function
 
     Public Function InsertProjectGroupProject(ByVal projectGroupName As String, ByVal projectId As Integer) As Integer
-        Return 0
+        Return InsertProjectGroupProject(GetOrInsertProjectGroupNamed(projectGroupName), projectId)
     End Function
 
     Public Function InsertProjectGroupProject(ByVal projectGroupId As Integer, ByVal projectId As Integer) As Integer
@@ -218,11 +210,6 @@ Public Module ModDatabaseCommon
         ' Returns the project id, not an id for the new membership row.
         Return projectId
     End Function
-
-    Public Sub InsertProjectProblem(ByVal projectId As Integer, ByVal problemTypeId As ProblemTypes, Optional ByVal longDescription As String = "")
-        longDescription = GetLongDescription(longDescription, problemTypeId)
-        InsertProblem(projectId, problemTypeId, longDescription)
-    End Sub
 
     Public Function GetLongDescription(ByVal descPassed As String, ByVal problemTypeId As ProblemTypes) As String
         Try

@@ -19,12 +19,7 @@ Module ModFormatCSharpLines
         'for easy formatting later
         SetPrevNext(targetLines)
 
-        'classify all target line objects confirming that
-        'match between starting brace lines ( ( and { ) and
-        'ending brace lines ( ) } )
-        ClassifyTargetLines(targetLines)
-
-        'fprmat target lines
+        'classify (in FormatCSharpLines) and fprmat target lines
         FormatCSharpLines(targetLines)
 
         'piece formatted lines together into one string
@@ -39,6 +34,10 @@ Module ModFormatCSharpLines
 
     Public Sub FormatCSharpLines(ByRef targetLines As ArrayList)
         Try
+            'classify all target line objects confirming that
+            'match between starting brace lines ( ( and { ) and
+            'ending brace lines ( ) } )
+            ClassifyTargetLines(targetLines)
             Dim indents As Integer
             Dim lt As String
             Dim blPrev, blNext As BasicTargetLine

@@ -628,6 +628,16 @@ LoopPoint:
     '''<summary>
     ''' Look to see if strGet is the name of a well-known method of String.
     '''</summary>
+    ''' <summary>
+    ''' Whether System.String has a public instance method or property named memberName (in any
+    ''' case), so a call on a value typed object can be made on it as a string.
+    ''' </summary>
+    Public Function IsStringMethod(ByVal memberName As String) As Boolean
+        If memberName Is Nothing OrElse memberName.Trim = "" Then Return False
+        Return GetType(String).GetMember(memberName.Trim, System.Reflection.MemberTypes.Method Or System.Reflection.MemberTypes.Property,
+            System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.IgnoreCase).Length > 0
+    End Function
+
     Public Function IsWellKnownStringMethod(ByVal methodName As String) As Boolean
         Select Case methodName.ToUpper
             Case "TOUPPER", "TOLOWER", "TRIM", "SUBSTRING", "TOCHARARRAY", "SPLIT"

@@ -306,6 +306,10 @@ Partial Public Module ModMain
     Return matches
   End Function
 
+  Public Function SearchTargetLineFor(line As String, searchString As String) As Integer
+    Return ModCommon.SearchTargetLineFor(line, searchString)
+  End Function
+
   Public Function SearchTargetLineFor(line As String, searchString As String, startingPosition As Integer) As Integer
     ' startingPosition is 1-based. A start beyond the end of the line means no match.
     If startingPosition > line.Length Then Return 0
@@ -511,5 +515,116 @@ Partial Public Module ModMain
       Return s
     End Try
   End Function
+
+  ''' <summary>
+  ''' Swaps the case of the character at 1-based position pos of s, leaving the rest as it is.
+  ''' </summary>
+  Public Function ChangeCaseAt(s As String, pos As Integer) As String
+    If s Is Nothing OrElse pos < 1 OrElse pos > s.Length Then Return s
+    Return Left(s, pos - 1) & ChangeCase(Mid(s, pos))
+  End Function
+
+  ''' <summary>
+  ''' The first dotted part of a name, "System" for "System.Collections.ArrayList.Add". Dots inside
+  ''' generic arguments, brackets or parentheses don't split it.
+  ''' </summary>
+  Public Function FirstTerm(name As String) As String
+    If name Is Nothing Then Return ""
+    Dim depth As Integer = 0
+    For i As Integer = 0 To name.Length - 1
+      Select Case name.Chars(i)
+        Case "("c, "["c, "<"c, "{"c
+          depth += 1
+        Case ")"c, "]"c, ">"c, "}"c
+          depth -= 1
+        Case "."c
+          If depth = 0 Then Return name.Substring(0, i)
+      End Select
+    Next
+    Return name
+  End Function
+
+  ''' <summary>
+  ''' The last dotted part of a name, "Add" for "System.Collections.ArrayList.Add". Dots inside
+  ''' generic arguments, brackets or parentheses don't split it.
+  ''' </summary>
+  Public Function LastTerm(name As String) As String
+    If name Is Nothing Then Return ""
+    Dim depth As Integer = 0
+    Dim lastDot As Integer = -1
+    For i As Integer = 0 To name.Length - 1
+      Select Case name.Chars(i)
+        Case "("c, "["c, "<"c, "{"c
+          depth += 1
+        Case ")"c, "]"c, ">"c, "}"c
+          depth -= 1
+        Case "."c
+          If depth = 0 Then lastDot = i
+      End Select
+    Next
+    Return name.Substring(lastDot + 1)
+  End Function
+
+  ''' <summary>
+  ''' Whether s is a C# identifier or a dotted chain of them (this.x, System.IO.File), each
+  ''' possibly escaped with @.
+  ''' </summary>
+  Public Function IsTargetIdentifier(s As String) As Boolean
+    If s Is Nothing Then Return False
+    Return Regex.IsMatch(s.Trim, "^@?[A-Za-z_][A-Za-z0-9_]*(\.@?[A-Za-z_][A-Za-z0-9_]*)*$")
+  End Function
+
+  ''' <summary>
+  ''' Whether s is a numeric literal without a type suffix: decimal digits with an optional sign,
+  ''' fraction and exponent, or a hexadecimal literal.
+  ''' </summary>
+  Public Function IsNumericLiteral(s As String) As Boolean
+    If s Is Nothing Then Return False
+    Return Regex.IsMatch(s.Trim, "^([-+]?(\d+\.?\d*|\.\d+)([eE][-+]?\d+)?|0[xX][0-9A-Fa-f]+)$")
+  End Function
+
+  ''' <summary>
+  ''' Whether s is an integer literal without a type suffix (decimal with an optional sign, or
+  ''' hexadecimal).
+  ''' </summary>
+  Public Function IsIntegerLiteral(s As String) As Boolean
+    If s Is Nothing Then Return False
+    Return Regex.IsMatch(s.Trim, "^([-+]?\d+|0[xX][0-9A-Fa-f]+)$")
+  End Function
+
+  ''' <summary>
+  ''' C# cast of exp to typeName. exp is put in parentheses unless it is an identifier, a
+  ''' literal or already parenthesized, so the cast applies to all of it.
+  ''' </summary>
+  Public Function CastTo(exp As String, typeName As String) As String
+    Dim e As String = If(exp, "").Trim
+    If IsTargetIdentifier(e) OrElse IsNumericLiteral(e) OrElse IsWhollyParenthesized(e) Then
+      Return "(" & typeName & ")" & e
+    End If
+    Return "(" & typeName & ")(" & e & ")"
+  End Function
+
+  Public Function CastToInt(exp As String) As String
+    Return CastTo(exp, "int")
+  End Function
+
+  Public Function CastToString(exp As String) As String
+    Return CastTo(exp, "string")
+  End Function
+
+  ''' <summary>
+  ''' Whether the opening parenthesis at the start of s closes at its end.
+  ''' </summary>
+  Private Function IsWhollyParenthesized(s As String) As Boolean
+    If s.Length < 2 OrElse s.Chars(0) <> "("c OrElse s.Chars(s.Length - 1) <> ")"c Then Return False
+    Dim depth As Integer = 0
+    For i As Integer = 0 To s.Length - 1
+      If s.Chars(i) = "("c Then depth += 1
+      If s.Chars(i) = ")"c Then depth -= 1
+      If depth = 0 AndAlso i < s.Length - 1 Then Return False
+    Next
+    Return depth = 0
+  End Function
+
 
 End Module

@@ -1,5 +1,6 @@
 Imports System.Text.RegularExpressions
 Imports System.IO
+Imports System.Windows.Forms
 
 Partial Public Module ModMain
 

@@ -272,7 +272,7 @@ Partial Public Module ModMain
     ''' <summary>
     ''' Any exception counts as the directory not existing.
     ''' </summary>
-    Private Function DirectoryExists(ByVal dirName As String) As Boolean
+    Public Function DirectoryExists(ByVal dirName As String) As Boolean
         Try
             If Directory.Exists(dirName) Then
                 Return True

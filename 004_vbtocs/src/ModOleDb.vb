@@ -1,6 +1,6 @@
 #Region "Imports"
 
-Imports System.Data.OleDb
+Imports Mono.Data.Sqlite
 Imports System.Xml
 Imports System.Threading
 Imports System.IO
@@ -9,20 +9,20 @@ Imports Microsoft.Win32
 #End Region
 
 ''' <summary>
-''' Data access for the converter over one shared OleDb connection, Con, to either an Access file or
-''' SQL Server. It holds prepared commands for notes, problems, compiler errors, files and project
-''' stats, and runs ad hoc SQL either on Con or by handing it to another process.
+''' Data access for the converter over one shared SQLite connection, Con, to either the local
+''' database file or the SQL Server stand-in's catalog. It holds prepared commands for notes,
+''' problems, compiler errors, files and project stats, and runs ad hoc SQL either on Con or by
+''' handing it to another process.
 ''' </summary>
 Public Module ModOleDb
 
     Public REMOTE_COMPUTER As String = "192.168.1.146"
 
     ''' <summary>
-    ''' Jet SQL needs the "DELETE *" form. NewOpenConnection switches this to plain "DELETE" when
-    ''' the backend is SQL Server. PrepareStatements concatenates the value into every delete
-    ''' command, so it must hold the right form before those commands are built.
+    ''' SQLite and SQL Server both take plain "DELETE". PrepareStatements concatenates the value into
+    ''' every delete command, so it must hold the right form before those commands are built.
     ''' </summary>
-    Public DELETE_COMMAND As String = "DELETE *"
+    Public DELETE_COMMAND As String = "DELETE"
     Private SQL_CONN_STRING_LOCAL As String = "Provider=SQLOLEDB;Data Source=.;Initial Catalog=vbtocs;Integrated Security=SSPI;Connect Timeout=1000"
     ''' <summary>
     ''' Field initializers run once, in declaration order, so this string captures REMOTE_COMPUTER
@@ -34,13 +34,11 @@ Public Module ModOleDb
     Public BULK_COPY_CONN_STRING_LOCAL As String = "Data Source=.;Initial Catalog=vbtocs;Persist Security Info=True;User ID=sa;Password=<password>"
     Private BULK_COPY_CONN_STRING_REMOTE As String = "Data Source=" & REMOTE_COMPUTER & ";Initial Catalog=vbtocs;Persist Security Info=True;User ID=sa;Password=<password>"
     ''' <summary>
-    ''' Shared connection used by every prepared command and by ExecSql. OleDb allows only one open
-    ''' DataReader per connection, so each reader opened on it must be closed before the next
-    ''' command runs. Otherwise the "already an open DataReader" error handled by the retry loops
-    ''' appears.
+    ''' Shared connection used by every prepared command and by ExecSql. Each reader opened on it
+    ''' must be closed before the next command runs.
     ''' </summary>
-    Public Con As OleDbConnection
-    Private BulkCopyCon As SqlClient.SqlConnection
+    Public Con As SqliteConnection
+    Private BulkCopyCon As SqliteConnection
     Public Const IS_LOGGING As Boolean = False
     Private LogSw As StreamWriter
     ''' <summary>
@@ -79,22 +77,22 @@ Public Module ModOleDb
         End Try
     End Sub
 
-    Private _ExportXmlCon As OleDbConnection
+    Private _ExportXmlCon As SqliteConnection
 
     ''' <summary>
     ''' Separate connection, created on the first call and kept open for the rest of the run. The
     ''' backend and file path are fixed at that first call, so later setting changes don't reach it.
     ''' Unlike NewOpenConnection, it leaves DELETE_COMMAND alone.
     ''' </summary>
-    Public Function ExportXmlConnection() As OleDbConnection
+    Public Function ExportXmlConnection() As SqliteConnection
         If _ExportXmlCon Is Nothing Then
-            _ExportXmlCon = New OleDbConnection
+            _ExportXmlCon = New SqliteConnection
             If ApplicationSettings.IsSqlServer Then
                 _ExportXmlCon.ConnectionString = SqlServerConnectionString()
             Else
                 Dim fileName = DatabaseFileName()
                 CreateDirectoryIfNeeded(fileName)
-                ' On first use, the template database is copied in place of a missing file.
+                ' On first use, a missing database is created from the schema script.
                 If Not System.IO.File.Exists(fileName) Then
                     CreateDatabase(fileName)
                 End If
@@ -108,11 +106,16 @@ Public Module ModOleDb
     ''' Returns a new open connection that the caller owns. For SQL Server it also sets
     ''' DELETE_COMMAND, which PrepareStatements depends on.
     ''' </summary>
-    Public Function NewOpenConnection() As OleDbConnection
-        Dim con As New OleDbConnection
+    Public Function NewOpenConnection() As SqliteConnection
+        Dim con As New SqliteConnection
         If ApplicationSettings.IsSqlServer Then
             con.ConnectionString = SqlServerConnectionString()
             DELETE_COMMAND = "DELETE"
+            ' The stand-in's catalog is made from the same script as the local database.
+            CreateDirectoryIfNeeded(SqlServer.SqlServerStandIn.CatalogFileName(con.ConnectionString))
+            If Not System.IO.File.Exists(SqlServer.SqlServerStandIn.CatalogFileName(con.ConnectionString)) Then
+                CreateDatabase(SqlServer.SqlServerStandIn.CatalogFileName(con.ConnectionString))
+            End If
         Else
             Dim fileName = DatabaseFileName()
             CreateDirectoryIfNeeded(fileName)
@@ -129,37 +132,41 @@ Public Module ModOleDb
     ''' Created and opened on the first call, then reused. The local or remote choice is taken once,
     ''' at that point.
     ''' </summary>
-    Public Function BulkCopyConnection() As SqlClient.SqlConnection
+    Public Function BulkCopyConnection() As SqliteConnection
         If BulkCopyCon Is Nothing Then
-            BulkCopyCon = New SqlClient.SqlConnection(BulkCopyConnectionString)
+            BulkCopyCon = New SqliteConnection(BulkCopyConnectionString)
             BulkCopyCon.Open()
         End If
         Return BulkCopyCon
     End Function
 
     ''' <summary>
-    ''' The Jet 4.0 OLE DB provider is only available to 32-bit processes. The path is wrapped in
-    ''' double quotes so that spaces in it survive.
+    ''' The local database is a SQLite file. The path is wrapped in double quotes so that spaces in
+    ''' it survive.
     ''' </summary>
     Public Function AccessConnectionString() As String
         Return "Data Source=""" &
             DatabaseFileName() &
-            """;Provider=""Microsoft.Jet.OLEDB.4.0"";User ID=Admin"
+            """"
     End Function
 
+    ''' <summary>
+    ''' SQL Server can't be had here: its stand-in maps the server connection string to the SQLite
+    ''' connection string of its catalog file, kept beside the local database.
+    ''' </summary>
     Public Function SqlServerConnectionString() As String
         If ApplicationSettings.IsSqlServerLocal Then
-            Return SQL_CONN_STRING_LOCAL
+            Return SqlServer.SqlServerStandIn.ConnectionString(SQL_CONN_STRING_LOCAL, Path.GetDirectoryName(DatabaseFileName()))
         End If
-        Return SQL_CONN_STRING_REMOTE
+        Return SqlServer.SqlServerStandIn.ConnectionString(SQL_CONN_STRING_REMOTE, Path.GetDirectoryName(DatabaseFileName()))
 
     End Function
 
     Public Function BulkCopyConnectionString() As String
         If ApplicationSettings.IsSqlServerLocal Then
-            Return BULK_COPY_CONN_STRING_LOCAL
+            Return SqlServer.SqlServerStandIn.ConnectionString(BULK_COPY_CONN_STRING_LOCAL, Path.GetDirectoryName(DatabaseFileName()))
         End If
-        Return BULK_COPY_CONN_STRING_REMOTE
+        Return SqlServer.SqlServerStandIn.ConnectionString(BULK_COPY_CONN_STRING_REMOTE, Path.GetDirectoryName(DatabaseFileName()))
     End Function
 
     ''' <summary>
@@ -175,13 +182,18 @@ Public Module ModOleDb
     End Function
 
     ''' <summary>
-    ''' Copies the template database shipped next to the executable. File.Copy does not overwrite.
-    ''' Any failure is only shown in a message box, so the caller carries on and fails later when
-    ''' the connection is opened.
+    ''' Creates the database by running the schema script shipped next to the program (vbtocs.sql:
+    ''' tables, views and lookup rows). Any failure is only shown in a message box, so the caller
+    ''' carries on and fails later when the connection is used.
     ''' </summary>
     Private Sub CreateDatabase(ByVal fileName As String)
         Try
-            System.IO.File.Copy(Application.StartupPath & "\vbtocs2.mdb", fileName)
+            Dim script As String = File.ReadAllText(ApplicationStartupPath() & "vbtocs.sql")
+            Using con As New SqliteConnection("Data Source=""" & fileName & """")
+                con.Open()
+                Dim cmd As New SqliteCommand(script, con)
+                cmd.ExecuteNonQuery()
+            End Using
         Catch ex As Exception
             MsgBox(ex.ToString())
         End Try
@@ -203,39 +215,39 @@ Public Module ModOleDb
         End Try
     End Function
 
-    Private insertNoteCmd, deleteProblemsCmd, updateProjectStatusCmd, updateProjectVisualStudioVersionCmd As OleDbCommand
-    Private deleteNotesCmd, deleteErrorsCmd, deleteVBErrorsCmd As OleDbCommand
-    Private getNbrProblemsCmd, getNbrNotesCmd, getNbrErrorsCmd, getNbrErrorsForFileCmd As OleDbCommand
-    Private getExtensionMethodsCmd As OleDbCommand
-    Private insertProblemCmd, updateProjectConversionCmd, updateProjectTargetNamesCmd As OleDbCommand
-    Private updateProjectVBLinesCmd As OleDbCommand
-    Private updateProjectStatsCmd, updateFileStatsCmd As OleDbCommand
-    Private insertFileProblemCmd, insertLineProblemCmd As OleDbCommand
-    Private getAssemblyIdCmd, insertAssemblyCmd, getIdentityCmd As OleDbCommand
-    Private findFileCmd, insertFileCmd As OleDbCommand
-    Private insertProjectFileCmd, deleteProjectFileCmd As OleDbCommand
-    Private getProjectLinesCmd, getProjectNameVersionCmd, getProjectFullNameVersionCmd As OleDbCommand
-    Private getProjectTargetNamesCmd, getProjectStatusCmd As OleDbCommand
-    Private insertCompilerErrorCmd, insertVBCompilerErrorCmd As OleDbCommand
+    Private insertNoteCmd, deleteProblemsCmd, updateProjectStatusCmd, updateProjectVisualStudioVersionCmd As SqliteCommand
+    Private deleteNotesCmd, deleteErrorsCmd, deleteVBErrorsCmd As SqliteCommand
+    Private getNbrProblemsCmd, getNbrNotesCmd, getNbrErrorsCmd, getNbrErrorsForFileCmd As SqliteCommand
+    Private getExtensionMethodsCmd As SqliteCommand
+    Private insertProblemCmd, updateProjectConversionCmd, updateProjectTargetNamesCmd As SqliteCommand
+    Private updateProjectVBLinesCmd As SqliteCommand
+    Private updateProjectStatsCmd, updateFileStatsCmd As SqliteCommand
+    Private insertFileProblemCmd, insertLineProblemCmd As SqliteCommand
+    Private getAssemblyIdCmd, insertAssemblyCmd, getIdentityCmd As SqliteCommand
+    Private findFileCmd, insertFileCmd As SqliteCommand
+    Private insertProjectFileCmd, deleteProjectFileCmd As SqliteCommand
+    Private getProjectLinesCmd, getProjectNameVersionCmd, getProjectFullNameVersionCmd As SqliteCommand
+    Private getProjectTargetNamesCmd, getProjectStatusCmd As SqliteCommand
+    Private insertCompilerErrorCmd, insertVBCompilerErrorCmd As SqliteCommand
 
     ''' <summary>
-    ''' Builds every prepared command on Con; call it again whenever Con is replaced. OleDb binds
-    ''' "?" placeholders by position only, so the parameter names are just labels and the Add order
+    ''' Builds every prepared command on Con; call it again whenever Con is replaced. SQLite binds
+    ''' "?" placeholders by position, so the parameter names are just labels and the Add order
     ''' must match the placeholder order in the SQL. VarChar parameters carry an explicit size
     ''' because Prepare needs one for variable-length types. Each parameter gets a typed placeholder
     ''' value before Prepare, and callers overwrite all of them before each execute.
     ''' </summary>
     Public Sub PrepareStatements()
-        insertNoteCmd = New OleDbCommand("INSERT INTO ConversionNote (ConversionNoteTypeId, FileId, ProjectId, LineNbr, BeforeLineText, AfterLineText, VbLineNbr, VbLineText) values (?,?,?,?,?,?,?,?)", Con)
+        insertNoteCmd = New SqliteCommand("INSERT INTO ConversionNote (ConversionNoteTypeId, FileId, ProjectId, LineNbr, BeforeLineText, AfterLineText, VbLineNbr, VbLineText) values (?,?,?,?,?,?,?,?)", Con)
         insertNoteCmd.CommandTimeout = COMMAND_TIMEOUT
-        insertNoteCmd.Parameters.Add("ConversionNoteTypeId", OleDbType.Integer)
-        insertNoteCmd.Parameters.Add("FileId", OleDbType.Integer)
-        insertNoteCmd.Parameters.Add("ProjectId", OleDbType.Integer)
-        insertNoteCmd.Parameters.Add("LineNbr", OleDbType.Integer)
-        insertNoteCmd.Parameters.Add("BeforeLineText", OleDbType.VarChar, 65535)
-        insertNoteCmd.Parameters.Add("AfterLineText", OleDbType.VarChar, 65535)
-        insertNoteCmd.Parameters.Add("VBLineNbr", OleDbType.Integer)
-        insertNoteCmd.Parameters.Add("VBLineText", OleDbType.VarChar, 65535)
+        insertNoteCmd.Parameters.Add("ConversionNoteTypeId", DbType.Int32)
+        insertNoteCmd.Parameters.Add("FileId", DbType.Int32)
+        insertNoteCmd.Parameters.Add("ProjectId", DbType.Int32)
+        insertNoteCmd.Parameters.Add("LineNbr", DbType.Int32)
+        insertNoteCmd.Parameters.Add("BeforeLineText", DbType.String, 65535)
+        insertNoteCmd.Parameters.Add("AfterLineText", DbType.String, 65535)
+        insertNoteCmd.Parameters.Add("VBLineNbr", DbType.Int32)
+        insertNoteCmd.Parameters.Add("VBLineText", DbType.String, 65535)
         insertNoteCmd.Parameters(0).Value = 0
         insertNoteCmd.Parameters(1).Value = 0
         insertNoteCmd.Parameters(2).Value = 0
@@ -247,135 +259,135 @@ Public Module ModOleDb
         insertNoteCmd.Prepare()
 
         'Problems, notes, errors
-        deleteProblemsCmd = New OleDbCommand(DELETE_COMMAND & " FROM problem WHERE projectid = ?", Con)
+        deleteProblemsCmd = New SqliteCommand(DELETE_COMMAND & " FROM problem WHERE projectid = ?", Con)
         deleteProblemsCmd.CommandTimeout = COMMAND_TIMEOUT
-        deleteProblemsCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        deleteProblemsCmd.Parameters.Add("ProjectId", DbType.Int32)
         deleteProblemsCmd.Parameters(0).Value = 0
         deleteProblemsCmd.Prepare()
 
-        updateProjectStatusCmd = New OleDbCommand("UPDATE project SET projectstatusid = ? WHERE id = ?", Con)
+        updateProjectStatusCmd = New SqliteCommand("UPDATE project SET projectstatusid = ? WHERE id = ?", Con)
         updateProjectStatusCmd.CommandTimeout = COMMAND_TIMEOUT
-        updateProjectStatusCmd.Parameters.Add("ProjectStatusId", OleDbType.Integer)
-        updateProjectStatusCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        updateProjectStatusCmd.Parameters.Add("ProjectStatusId", DbType.Int32)
+        updateProjectStatusCmd.Parameters.Add("ProjectId", DbType.Int32)
         updateProjectStatusCmd.Parameters(0).Value = 0
         updateProjectStatusCmd.Parameters(1).Value = 0
         updateProjectStatusCmd.Prepare()
 
-        updateProjectVisualStudioVersionCmd = New OleDbCommand("UPDATE project SET VSVersion = ? WHERE id = ?", Con)
+        updateProjectVisualStudioVersionCmd = New SqliteCommand("UPDATE project SET VSVersion = ? WHERE id = ?", Con)
         updateProjectVisualStudioVersionCmd.CommandTimeout = COMMAND_TIMEOUT
-        updateProjectVisualStudioVersionCmd.Parameters.Add("VSVersion", OleDbType.VarChar, 255)
-        updateProjectVisualStudioVersionCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        updateProjectVisualStudioVersionCmd.Parameters.Add("VSVersion", DbType.String, 255)
+        updateProjectVisualStudioVersionCmd.Parameters.Add("ProjectId", DbType.Int32)
         updateProjectVisualStudioVersionCmd.Parameters(0).Value = ""
         updateProjectVisualStudioVersionCmd.Parameters(1).Value = 0
         updateProjectVisualStudioVersionCmd.Prepare()
 
-        deleteNotesCmd = New OleDbCommand(DELETE_COMMAND & " FROM conversionnote WHERE projectid = ?", Con)
+        deleteNotesCmd = New SqliteCommand(DELETE_COMMAND & " FROM conversionnote WHERE projectid = ?", Con)
         deleteNotesCmd.CommandTimeout = COMMAND_TIMEOUT
-        deleteNotesCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        deleteNotesCmd.Parameters.Add("ProjectId", DbType.Int32)
         deleteNotesCmd.Parameters(0).Value = 0
         deleteNotesCmd.Prepare()
 
-        deleteErrorsCmd = New OleDbCommand(DELETE_COMMAND & " FROM compilererror WHERE projectid = ?", Con)
+        deleteErrorsCmd = New SqliteCommand(DELETE_COMMAND & " FROM compilererror WHERE projectid = ?", Con)
         deleteErrorsCmd.CommandTimeout = COMMAND_TIMEOUT
-        deleteErrorsCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        deleteErrorsCmd.Parameters.Add("ProjectId", DbType.Int32)
         deleteErrorsCmd.Parameters(0).Value = 0
         deleteErrorsCmd.Prepare()
 
-        deleteVBErrorsCmd = New OleDbCommand(DELETE_COMMAND & " FROM vbcompilererror WHERE projectid = ?", Con)
+        deleteVBErrorsCmd = New SqliteCommand(DELETE_COMMAND & " FROM vbcompilererror WHERE projectid = ?", Con)
         deleteVBErrorsCmd.CommandTimeout = COMMAND_TIMEOUT
-        deleteVBErrorsCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        deleteVBErrorsCmd.Parameters.Add("ProjectId", DbType.Int32)
         deleteVBErrorsCmd.Parameters(0).Value = 0
         deleteVBErrorsCmd.Prepare()
 
-        getNbrProblemsCmd = New OleDbCommand("SELECT count(*) FROM problem WHERE projectid=?", Con)
+        getNbrProblemsCmd = New SqliteCommand("SELECT count(*) FROM problem WHERE projectid=?", Con)
         getNbrProblemsCmd.CommandTimeout = COMMAND_TIMEOUT
-        getNbrProblemsCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        getNbrProblemsCmd.Parameters.Add("ProjectId", DbType.Int32)
         getNbrProblemsCmd.Parameters(0).Value = 0
         getNbrProblemsCmd.Prepare()
 
-        getNbrNotesCmd = New OleDbCommand("SELECT count(*) FROM conversionnote WHERE projectid=?", Con)
+        getNbrNotesCmd = New SqliteCommand("SELECT count(*) FROM conversionnote WHERE projectid=?", Con)
         getNbrNotesCmd.CommandTimeout = COMMAND_TIMEOUT
-        getNbrNotesCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        getNbrNotesCmd.Parameters.Add("ProjectId", DbType.Int32)
         getNbrNotesCmd.Parameters(0).Value = 0
         getNbrNotesCmd.Prepare()
 
         ' Counts only errors from the project's final pass. Rows from earlier passes are ignored,
         ' and a project whose FinalPassNbr is NULL counts 0.
-        getNbrErrorsCmd = New OleDbCommand("SELECT count(*) FROM compilererror AS c, project AS p WHERE c.projectid=? And c.projectid=p.id And p.finalpassnbr=c.passnbr", Con)
+        getNbrErrorsCmd = New SqliteCommand("SELECT count(*) FROM compilererror AS c, project AS p WHERE c.projectid=? And c.projectid=p.id And p.finalpassnbr=c.passnbr", Con)
         getNbrErrorsCmd.CommandTimeout = COMMAND_TIMEOUT
-        getNbrErrorsCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        getNbrErrorsCmd.Parameters.Add("ProjectId", DbType.Int32)
         getNbrErrorsCmd.Parameters(0).Value = 0
         getNbrErrorsCmd.Prepare()
 
-        getNbrErrorsForFileCmd = New OleDbCommand("SELECT count(*) FROM compilererror AS c, project AS p WHERE c.fileid=? and c.projectid=? And c.projectid=p.id And p.finalpassnbr=c.passnbr", Con)
+        getNbrErrorsForFileCmd = New SqliteCommand("SELECT count(*) FROM compilererror AS c, project AS p WHERE c.fileid=? and c.projectid=? And c.projectid=p.id And p.finalpassnbr=c.passnbr", Con)
         getNbrErrorsForFileCmd.CommandTimeout = COMMAND_TIMEOUT
-        getNbrErrorsForFileCmd.Parameters.Add("FileId", OleDbType.Integer)
-        getNbrErrorsForFileCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        getNbrErrorsForFileCmd.Parameters.Add("FileId", DbType.Int32)
+        getNbrErrorsForFileCmd.Parameters.Add("ProjectId", DbType.Int32)
         getNbrErrorsForFileCmd.Parameters(0).Value = 0
         getNbrErrorsForFileCmd.Parameters(1).Value = 0
         getNbrErrorsForFileCmd.Prepare()
 
-        getExtensionMethodsCmd = New OleDbCommand("select ExtensionMethods from Assembly where AssemblyName=?", Con)
+        getExtensionMethodsCmd = New SqliteCommand("select ExtensionMethods from Assembly where AssemblyName=?", Con)
         getExtensionMethodsCmd.CommandTimeout = COMMAND_TIMEOUT
-        getExtensionMethodsCmd.Parameters.Add("AssemblyName", OleDbType.VarChar, 255)
+        getExtensionMethodsCmd.Parameters.Add("AssemblyName", DbType.String, 255)
         getExtensionMethodsCmd.Parameters(0).Value = ""
         getExtensionMethodsCmd.Prepare()
 
         'Inserts
-        insertProblemCmd = New OleDbCommand("INSERT INTO Problem (ProjectId, ProblemTypeId, LongDescription) values (?,?,?)", Con)
+        insertProblemCmd = New SqliteCommand("INSERT INTO Problem (ProjectId, ProblemTypeId, LongDescription) values (?,?,?)", Con)
         insertProblemCmd.CommandTimeout = COMMAND_TIMEOUT
-        insertProblemCmd.Parameters.Add("ProjectId", OleDbType.Integer)
-        insertProblemCmd.Parameters.Add("ProblemTypeId", OleDbType.Integer)
-        insertProblemCmd.Parameters.Add("LongDescription", OleDbType.VarChar, 65535)
+        insertProblemCmd.Parameters.Add("ProjectId", DbType.Int32)
+        insertProblemCmd.Parameters.Add("ProblemTypeId", DbType.Int32)
+        insertProblemCmd.Parameters.Add("LongDescription", DbType.String, 65535)
         insertProblemCmd.Parameters(0).Value = 0
         insertProblemCmd.Parameters(1).Value = 0
         insertProblemCmd.Parameters(2).Value = ""
         insertProblemCmd.Prepare()
 
         'Update Project
-        updateProjectConversionCmd = New OleDbCommand("UPDATE project SET ElapsedTime = ?,lastconverteddate = ? WHERE id = ?", Con)
+        updateProjectConversionCmd = New SqliteCommand("UPDATE project SET ElapsedTime = ?,lastconverteddate = ? WHERE id = ?", Con)
         updateProjectConversionCmd.CommandTimeout = COMMAND_TIMEOUT
-        updateProjectConversionCmd.Parameters.Add("ElapsedTime", OleDbType.Double)
-        updateProjectConversionCmd.Parameters.Add("LastConvertedDate", OleDbType.Date)
-        updateProjectConversionCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        updateProjectConversionCmd.Parameters.Add("ElapsedTime", DbType.Double)
+        updateProjectConversionCmd.Parameters.Add("LastConvertedDate", DbType.DateTime)
+        updateProjectConversionCmd.Parameters.Add("ProjectId", DbType.Int32)
         updateProjectConversionCmd.Parameters(0).Value = 0
         updateProjectConversionCmd.Parameters(1).Value = Now
         updateProjectConversionCmd.Parameters(2).Value = 0
         updateProjectConversionCmd.Prepare()
 
-        updateProjectTargetNamesCmd = New OleDbCommand("UPDATE project SET TargetProjectName = ?, TargetDirectory = ?, TargetFileName = ? WHERE id = ?", Con)
+        updateProjectTargetNamesCmd = New SqliteCommand("UPDATE project SET TargetProjectName = ?, TargetDirectory = ?, TargetFileName = ? WHERE id = ?", Con)
         updateProjectTargetNamesCmd.CommandTimeout = COMMAND_TIMEOUT
-        updateProjectTargetNamesCmd.Parameters.Add("TargetProjectName", OleDbType.VarChar, 255)
-        updateProjectTargetNamesCmd.Parameters.Add("TargetDirectory", OleDbType.VarChar, 255)
-        updateProjectTargetNamesCmd.Parameters.Add("TargetFileName", OleDbType.VarChar, 255)
-        updateProjectTargetNamesCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        updateProjectTargetNamesCmd.Parameters.Add("TargetProjectName", DbType.String, 255)
+        updateProjectTargetNamesCmd.Parameters.Add("TargetDirectory", DbType.String, 255)
+        updateProjectTargetNamesCmd.Parameters.Add("TargetFileName", DbType.String, 255)
+        updateProjectTargetNamesCmd.Parameters.Add("ProjectId", DbType.Int32)
         updateProjectTargetNamesCmd.Parameters(0).Value = ""
         updateProjectTargetNamesCmd.Parameters(1).Value = ""
         updateProjectTargetNamesCmd.Parameters(2).Value = ""
         updateProjectTargetNamesCmd.Parameters(3).Value = 0
         updateProjectTargetNamesCmd.Prepare()
 
-        updateProjectVBLinesCmd = New OleDbCommand("UPDATE Project SET VBLinesOfCode = ? WHERE Id = ?", Con)
+        updateProjectVBLinesCmd = New SqliteCommand("UPDATE Project SET VBLinesOfCode = ? WHERE Id = ?", Con)
         updateProjectVBLinesCmd.CommandTimeout = COMMAND_TIMEOUT
-        updateProjectVBLinesCmd.Parameters.Add("VBLinesOfCode", OleDbType.Integer)
-        updateProjectVBLinesCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        updateProjectVBLinesCmd.Parameters.Add("VBLinesOfCode", DbType.Int32)
+        updateProjectVBLinesCmd.Parameters.Add("ProjectId", DbType.Int32)
         updateProjectVBLinesCmd.Parameters(0).Value = 0
         updateProjectVBLinesCmd.Parameters(1).Value = 0
         updateProjectVBLinesCmd.Prepare()
 
-        updateProjectStatsCmd = New OleDbCommand("UPDATE Project SET VBLinesOfCode = ?, CSLinesOfCode = ?, CSLinesInError = ?, Notes = ?, Problems = ?, Errors = ?, PctAccurate = ?, FinalPassNbr = ? Where Id = ?", Con)
+        updateProjectStatsCmd = New SqliteCommand("UPDATE Project SET VBLinesOfCode = ?, CSLinesOfCode = ?, CSLinesInError = ?, Notes = ?, Problems = ?, Errors = ?, PctAccurate = ?, FinalPassNbr = ? Where Id = ?", Con)
         updateProjectStatsCmd.CommandTimeout = COMMAND_TIMEOUT
-        updateProjectStatsCmd.Parameters.Add("VBLinesOfCode", OleDbType.Integer)
-        updateProjectStatsCmd.Parameters.Add("CSLinesOfCode", OleDbType.Integer)
-        updateProjectStatsCmd.Parameters.Add("CSLinesInError", OleDbType.Integer)
-        updateProjectStatsCmd.Parameters.Add("Notes", OleDbType.Integer)
-        updateProjectStatsCmd.Parameters.Add("Problems", OleDbType.Integer)
-        updateProjectStatsCmd.Parameters.Add("Errors", OleDbType.Integer)
-        updateProjectStatsCmd.Parameters.Add("PctAccurate", OleDbType.Double)
+        updateProjectStatsCmd.Parameters.Add("VBLinesOfCode", DbType.Int32)
+        updateProjectStatsCmd.Parameters.Add("CSLinesOfCode", DbType.Int32)
+        updateProjectStatsCmd.Parameters.Add("CSLinesInError", DbType.Int32)
+        updateProjectStatsCmd.Parameters.Add("Notes", DbType.Int32)
+        updateProjectStatsCmd.Parameters.Add("Problems", DbType.Int32)
+        updateProjectStatsCmd.Parameters.Add("Errors", DbType.Int32)
+        updateProjectStatsCmd.Parameters.Add("PctAccurate", DbType.Double)
         ' FinalPassNbr comes before ProjectId here, matching the SQL. UpdateProjectStats takes
         ' them in the opposite order and maps them by index.
-        updateProjectStatsCmd.Parameters.Add("FinalPassNbr", OleDbType.Integer)
-        updateProjectStatsCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        updateProjectStatsCmd.Parameters.Add("FinalPassNbr", DbType.Int32)
+        updateProjectStatsCmd.Parameters.Add("ProjectId", DbType.Int32)
         updateProjectStatsCmd.Parameters(0).Value = 0
         updateProjectStatsCmd.Parameters(1).Value = 0
         updateProjectStatsCmd.Parameters(2).Value = 0
@@ -388,16 +400,16 @@ Public Module ModOleDb
         updateProjectStatsCmd.Prepare()
 
         'updateFileStatsCmd
-        updateFileStatsCmd = New OleDbCommand("UPDATE [File] SET VBLinesOfCode = ?, CSLinesOfCode = ?, CSLinesInError = ?, Notes = ?, Problems = ?, Errors = ?, PctAccurate = ? Where Id = ?", Con)
+        updateFileStatsCmd = New SqliteCommand("UPDATE [File] SET VBLinesOfCode = ?, CSLinesOfCode = ?, CSLinesInError = ?, Notes = ?, Problems = ?, Errors = ?, PctAccurate = ? Where Id = ?", Con)
         updateFileStatsCmd.CommandTimeout = COMMAND_TIMEOUT
-        updateFileStatsCmd.Parameters.Add("VBLinesOfCode", OleDbType.Integer)
-        updateFileStatsCmd.Parameters.Add("CSLinesOfCode", OleDbType.Integer)
-        updateFileStatsCmd.Parameters.Add("CSLinesInError", OleDbType.Integer)
-        updateFileStatsCmd.Parameters.Add("Notes", OleDbType.Integer)
-        updateFileStatsCmd.Parameters.Add("Problems", OleDbType.Integer)
-        updateFileStatsCmd.Parameters.Add("Errors", OleDbType.Integer)
-        updateFileStatsCmd.Parameters.Add("PctAccurate", OleDbType.Double)
-        updateFileStatsCmd.Parameters.Add("FileId", OleDbType.Integer)
+        updateFileStatsCmd.Parameters.Add("VBLinesOfCode", DbType.Int32)
+        updateFileStatsCmd.Parameters.Add("CSLinesOfCode", DbType.Int32)
+        updateFileStatsCmd.Parameters.Add("CSLinesInError", DbType.Int32)
+        updateFileStatsCmd.Parameters.Add("Notes", DbType.Int32)
+        updateFileStatsCmd.Parameters.Add("Problems", DbType.Int32)
+        updateFileStatsCmd.Parameters.Add("Errors", DbType.Int32)
+        updateFileStatsCmd.Parameters.Add("PctAccurate", DbType.Double)
+        updateFileStatsCmd.Parameters.Add("FileId", DbType.Int32)
         updateFileStatsCmd.Parameters(0).Value = 0
         updateFileStatsCmd.Parameters(1).Value = 0
         updateFileStatsCmd.Parameters(2).Value = 0
@@ -408,26 +420,26 @@ Public Module ModOleDb
         updateFileStatsCmd.Parameters(7).Value = 0
         updateFileStatsCmd.Prepare()
 
-        insertFileProblemCmd = New OleDbCommand("INSERT INTO Problem (ProjectId, ProblemTypeId, FileId, LongDescription) values (?,?,?,?)", Con)
+        insertFileProblemCmd = New SqliteCommand("INSERT INTO Problem (ProjectId, ProblemTypeId, FileId, LongDescription) values (?,?,?,?)", Con)
         insertFileProblemCmd.CommandTimeout = COMMAND_TIMEOUT
-        insertFileProblemCmd.Parameters.Add("ProjectId", OleDbType.Integer)
-        insertFileProblemCmd.Parameters.Add("ProblemTypeId", OleDbType.Integer)
-        insertFileProblemCmd.Parameters.Add("FileId", OleDbType.Integer)
-        insertFileProblemCmd.Parameters.Add("LongDescription", OleDbType.VarChar, 65535)
+        insertFileProblemCmd.Parameters.Add("ProjectId", DbType.Int32)
+        insertFileProblemCmd.Parameters.Add("ProblemTypeId", DbType.Int32)
+        insertFileProblemCmd.Parameters.Add("FileId", DbType.Int32)
+        insertFileProblemCmd.Parameters.Add("LongDescription", DbType.String, 65535)
         insertFileProblemCmd.Parameters(0).Value = 0
         insertFileProblemCmd.Parameters(1).Value = 0
         insertFileProblemCmd.Parameters(2).Value = 0
         insertFileProblemCmd.Parameters(3).Value = ""
         insertFileProblemCmd.Prepare()
 
-        insertLineProblemCmd = New OleDbCommand("INSERT INTO Problem (ProjectId, ProblemTypeId, FileId, LineNumber, Line, LongDescription)  values (?,?,?,?,?,?)", Con)
+        insertLineProblemCmd = New SqliteCommand("INSERT INTO Problem (ProjectId, ProblemTypeId, FileId, LineNumber, Line, LongDescription)  values (?,?,?,?,?,?)", Con)
         insertLineProblemCmd.CommandTimeout = COMMAND_TIMEOUT
-        insertLineProblemCmd.Parameters.Add("ProjectId", OleDbType.Integer)
-        insertLineProblemCmd.Parameters.Add("ProblemTypeId", OleDbType.Integer)
-        insertLineProblemCmd.Parameters.Add("FileId", OleDbType.Integer)
-        insertLineProblemCmd.Parameters.Add("LineNbr", OleDbType.Integer)
-        insertLineProblemCmd.Parameters.Add("Line", OleDbType.VarChar, 65535)
-        insertLineProblemCmd.Parameters.Add("LongDescription", OleDbType.VarChar, 65535)
+        insertLineProblemCmd.Parameters.Add("ProjectId", DbType.Int32)
+        insertLineProblemCmd.Parameters.Add("ProblemTypeId", DbType.Int32)
+        insertLineProblemCmd.Parameters.Add("FileId", DbType.Int32)
+        insertLineProblemCmd.Parameters.Add("LineNbr", DbType.Int32)
+        insertLineProblemCmd.Parameters.Add("Line", DbType.String, 65535)
+        insertLineProblemCmd.Parameters.Add("LongDescription", DbType.String, 65535)
         insertLineProblemCmd.Parameters(0).Value = 0
         insertLineProblemCmd.Parameters(1).Value = 0
         insertLineProblemCmd.Parameters(2).Value = 0
@@ -437,43 +449,42 @@ Public Module ModOleDb
         insertLineProblemCmd.Prepare()
 
         'GetAssemblyId
-        getAssemblyIdCmd = New OleDbCommand("select Id from Assembly where AssemblyName = ?", Con)
+        getAssemblyIdCmd = New SqliteCommand("select Id from Assembly where AssemblyName = ?", Con)
         getAssemblyIdCmd.CommandTimeout = COMMAND_TIMEOUT
-        getAssemblyIdCmd.Parameters.Add("AssemblyName", OleDbType.VarChar, 255)
+        getAssemblyIdCmd.Parameters.Add("AssemblyName", DbType.String, 255)
         getAssemblyIdCmd.Parameters(0).Value = ""
         getAssemblyIdCmd.Prepare()
         'InsertAssemblyId
-        insertAssemblyCmd = New OleDbCommand("insert into assembly(assemblyname,extensionmethods) values (?,?)", Con)
+        insertAssemblyCmd = New SqliteCommand("insert into assembly(assemblyname,extensionmethods) values (?,?)", Con)
         insertAssemblyCmd.CommandTimeout = COMMAND_TIMEOUT
-        insertAssemblyCmd.Parameters.Add("AssemblyName", OleDbType.VarChar, 255)
-        insertAssemblyCmd.Parameters.Add("ExtensionMethods", OleDbType.Integer)
+        insertAssemblyCmd.Parameters.Add("AssemblyName", DbType.String, 255)
+        insertAssemblyCmd.Parameters.Add("ExtensionMethods", DbType.Int32)
         insertAssemblyCmd.Parameters(0).Value = ""
         insertAssemblyCmd.Parameters(1).Value = 0
         insertAssemblyCmd.Prepare()
         'GetIdentity
-        getIdentityCmd = New OleDbCommand("SELECT @@identity", Con)
+        getIdentityCmd = New SqliteCommand("SELECT last_insert_rowid()", Con)
         getIdentityCmd.CommandTimeout = COMMAND_TIMEOUT
-        ' @@IDENTITY returns the last identity value generated on this connection, so GetIdentity
-        ' must run right after the insert, on the same Con. On SQL Server it also picks up
-        ' identities generated by triggers.
+        ' last_insert_rowid() returns the last row id inserted on this connection, so GetIdentity
+        ' must run right after the insert, on the same Con.
         getIdentityCmd.Prepare()
 
         'FindFile
-        findFileCmd = New OleDbCommand("SELECT Id FROM [File] WHERE Name = ?", Con)
+        findFileCmd = New SqliteCommand("SELECT Id FROM [File] WHERE Name = ?", Con)
         findFileCmd.CommandTimeout = COMMAND_TIMEOUT
         ' The parameter size depends on the backend: 500 for SQL Server, 65535 for Access. IIf
         ' evaluates both branches and returns Object.
-        findFileCmd.Parameters.Add("Name", OleDbType.VarChar, IIf(ApplicationSettings.IsSqlServer, 500, 65535))
+        findFileCmd.Parameters.Add("Name", DbType.String, IIf(ApplicationSettings.IsSqlServer, 500, 65535))
         findFileCmd.Parameters(0).Value = ""
         findFileCmd.Prepare()
 
         'InsertFile
-        insertFileCmd = New OleDbCommand("INSERT INTO [file] (name, namewithoutdirectory, [action], TargetFileName) SELECT ?,?,?,?", Con)
+        insertFileCmd = New SqliteCommand("INSERT INTO [file] (name, namewithoutdirectory, [action], TargetFileName) SELECT ?,?,?,?", Con)
         insertFileCmd.CommandTimeout = COMMAND_TIMEOUT
-        insertFileCmd.Parameters.Add("Name", OleDbType.VarChar, 65535)
-        insertFileCmd.Parameters.Add("NameWithoutDirectory", OleDbType.VarChar, 255)
-        insertFileCmd.Parameters.Add("Action", OleDbType.VarChar, 255)
-        insertFileCmd.Parameters.Add("TargetFileName", OleDbType.VarChar, 255)
+        insertFileCmd.Parameters.Add("Name", DbType.String, 65535)
+        insertFileCmd.Parameters.Add("NameWithoutDirectory", DbType.String, 255)
+        insertFileCmd.Parameters.Add("Action", DbType.String, 255)
+        insertFileCmd.Parameters.Add("TargetFileName", DbType.String, 255)
         insertFileCmd.Parameters(0).Value = ""
         insertFileCmd.Parameters(1).Value = ""
         insertFileCmd.Parameters(2).Value = ""
@@ -481,81 +492,81 @@ Public Module ModOleDb
         insertFileCmd.Prepare()
 
         'InsertProjectFile
-        insertProjectFileCmd = New OleDbCommand("INSERT INTO [projectfile] (projectid, fileid) SELECT ?,?", Con)
+        insertProjectFileCmd = New SqliteCommand("INSERT INTO [projectfile] (projectid, fileid) SELECT ?,?", Con)
         insertProjectFileCmd.CommandTimeout = COMMAND_TIMEOUT
-        insertProjectFileCmd.Parameters.Add("ProjectId", OleDbType.Integer)
-        insertProjectFileCmd.Parameters.Add("FileId", OleDbType.Integer)
+        insertProjectFileCmd.Parameters.Add("ProjectId", DbType.Int32)
+        insertProjectFileCmd.Parameters.Add("FileId", DbType.Int32)
         insertProjectFileCmd.Parameters(0).Value = 0
         insertProjectFileCmd.Parameters(1).Value = 0
         insertProjectFileCmd.Prepare()
 
         'DeleteProjectFile
-        deleteProjectFileCmd = New OleDbCommand(DELETE_COMMAND & " FROM ProjectFile WHERE ProjectId = ? and FileId = ?", Con)
+        deleteProjectFileCmd = New SqliteCommand(DELETE_COMMAND & " FROM ProjectFile WHERE ProjectId = ? and FileId = ?", Con)
         ' Removes only the link between project and file; the File row itself stays.
         deleteProjectFileCmd.CommandTimeout = COMMAND_TIMEOUT
-        deleteProjectFileCmd.Parameters.Add("ProjectId", OleDbType.Integer)
-        deleteProjectFileCmd.Parameters.Add("FileId", OleDbType.Integer)
+        deleteProjectFileCmd.Parameters.Add("ProjectId", DbType.Int32)
+        deleteProjectFileCmd.Parameters.Add("FileId", DbType.Int32)
         deleteProjectFileCmd.Parameters(0).Value = 0
         deleteProjectFileCmd.Parameters(1).Value = 0
         deleteProjectFileCmd.Prepare()
 
         'GetProjectLines
-        getProjectLinesCmd = New OleDbCommand("SELECT VBLinesOfCode, CSLinesOfCode, CSLinesInError FROM Project WHERE Id = ?", Con)
+        getProjectLinesCmd = New SqliteCommand("SELECT VBLinesOfCode, CSLinesOfCode, CSLinesInError FROM Project WHERE Id = ?", Con)
         getProjectLinesCmd.CommandTimeout = COMMAND_TIMEOUT
-        getProjectLinesCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        getProjectLinesCmd.Parameters.Add("ProjectId", DbType.Int32)
         getProjectLinesCmd.Parameters(0).Value = 0
         getProjectLinesCmd.Prepare()
 
         'GetProjectNameVersion
-        getProjectNameVersionCmd = New OleDbCommand("SELECT NameWithoutDirectory, VSVersion FROM Project WHERE Id = ?", Con)
+        getProjectNameVersionCmd = New SqliteCommand("SELECT NameWithoutDirectory, VSVersion FROM Project WHERE Id = ?", Con)
         getProjectNameVersionCmd.CommandTimeout = COMMAND_TIMEOUT
-        getProjectNameVersionCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        getProjectNameVersionCmd.Parameters.Add("ProjectId", DbType.Int32)
         getProjectNameVersionCmd.Parameters(0).Value = 0
         getProjectNameVersionCmd.Prepare()
 
-        getProjectFullNameVersionCmd = New OleDbCommand("SELECT Name, VSVersion FROM Project WHERE Id = ?", Con)
+        getProjectFullNameVersionCmd = New SqliteCommand("SELECT Name, VSVersion FROM Project WHERE Id = ?", Con)
         getProjectFullNameVersionCmd.CommandTimeout = COMMAND_TIMEOUT
-        getProjectFullNameVersionCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        getProjectFullNameVersionCmd.Parameters.Add("ProjectId", DbType.Int32)
         getProjectFullNameVersionCmd.Parameters(0).Value = 0
         getProjectFullNameVersionCmd.Prepare()
 
         'GetProjectTargetNames
-        getProjectTargetNamesCmd = New OleDbCommand("SELECT TargetProjectName, TargetDirectory, TargetFileName, OverrideTargetFolder FROM Project WHERE Id = ?", Con)
+        getProjectTargetNamesCmd = New SqliteCommand("SELECT TargetProjectName, TargetDirectory, TargetFileName, OverrideTargetFolder FROM Project WHERE Id = ?", Con)
         getProjectTargetNamesCmd.CommandTimeout = COMMAND_TIMEOUT
-        getProjectTargetNamesCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        getProjectTargetNamesCmd.Parameters.Add("ProjectId", DbType.Int32)
         getProjectTargetNamesCmd.Parameters(0).Value = 0
         getProjectTargetNamesCmd.Prepare()
 
         'GetProjectStatusId
-        getProjectStatusCmd = New OleDbCommand("SELECT ProjectStatusId FROM Project WHERE Id = ?", Con)
+        getProjectStatusCmd = New SqliteCommand("SELECT ProjectStatusId FROM Project WHERE Id = ?", Con)
         getProjectStatusCmd.CommandTimeout = COMMAND_TIMEOUT
-        getProjectStatusCmd.Parameters.Add("ProjectId", OleDbType.Integer)
+        getProjectStatusCmd.Parameters.Add("ProjectId", DbType.Int32)
         getProjectStatusCmd.Parameters(0).Value = 0
         getProjectStatusCmd.Prepare()
 
         'InsertCompilerError
-        insertCompilerErrorCmd = New OleDbCommand("INSERT INTO CompilerError (ProjectId, FileId, CompilerErrorTypeId, PassNbr, [Column], ErrorNumber, ErrorText, FileName, IsWarning, LineNbr, VBLineNbr, VBLineText, BeforeLineText, AfterLineText, NbrUsedLines, NbrAvailableLines, FixMethod) SELECT ?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?", Con)
+        insertCompilerErrorCmd = New SqliteCommand("INSERT INTO CompilerError (ProjectId, FileId, CompilerErrorTypeId, PassNbr, [Column], ErrorNumber, ErrorText, FileName, IsWarning, LineNbr, VBLineNbr, VBLineText, BeforeLineText, AfterLineText, NbrUsedLines, NbrAvailableLines, FixMethod) SELECT ?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?", Con)
         insertCompilerErrorCmd.CommandTimeout = COMMAND_TIMEOUT
         ' Seventeen positional parameters, in the column order of the INSERT. Adding a column
         ' means adding its placeholder, its parameter, its default and its assignment in
         ' InsertCompilerError, all at the same index.
-        insertCompilerErrorCmd.Parameters.Add("ProjectId", OleDbType.Integer)
-        insertCompilerErrorCmd.Parameters.Add("FileId", OleDbType.Integer)
-        insertCompilerErrorCmd.Parameters.Add("CompilerErrorTypeId", OleDbType.Integer)
-        insertCompilerErrorCmd.Parameters.Add("PassNbr", OleDbType.Integer)
-        insertCompilerErrorCmd.Parameters.Add("Column", OleDbType.Integer)
-        insertCompilerErrorCmd.Parameters.Add("ErrorNumber", OleDbType.VarChar, 50)
-        insertCompilerErrorCmd.Parameters.Add("ErrorText", OleDbType.VarChar, 65535)
-        insertCompilerErrorCmd.Parameters.Add("FileName", OleDbType.VarChar, 65535)
-        insertCompilerErrorCmd.Parameters.Add("IsWarning", OleDbType.Integer)
-        insertCompilerErrorCmd.Parameters.Add("LineNbr", OleDbType.Integer)
-        insertCompilerErrorCmd.Parameters.Add("VBLineNbr", OleDbType.Integer)
-        insertCompilerErrorCmd.Parameters.Add("VBLineText", OleDbType.VarChar, 65535)
-        insertCompilerErrorCmd.Parameters.Add("BeforeLineText", OleDbType.VarChar, 65535)
-        insertCompilerErrorCmd.Parameters.Add("AfterLineText", OleDbType.VarChar, 65535)
-        insertCompilerErrorCmd.Parameters.Add("NbrUsedLines", OleDbType.Integer)
-        insertCompilerErrorCmd.Parameters.Add("NbrAvailableLines", OleDbType.Integer)
-        insertCompilerErrorCmd.Parameters.Add("FixMethod", OleDbType.Integer)
+        insertCompilerErrorCmd.Parameters.Add("ProjectId", DbType.Int32)
+        insertCompilerErrorCmd.Parameters.Add("FileId", DbType.Int32)
+        insertCompilerErrorCmd.Parameters.Add("CompilerErrorTypeId", DbType.Int32)
+        insertCompilerErrorCmd.Parameters.Add("PassNbr", DbType.Int32)
+        insertCompilerErrorCmd.Parameters.Add("Column", DbType.Int32)
+        insertCompilerErrorCmd.Parameters.Add("ErrorNumber", DbType.String, 50)
+        insertCompilerErrorCmd.Parameters.Add("ErrorText", DbType.String, 65535)
+        insertCompilerErrorCmd.Parameters.Add("FileName", DbType.String, 65535)
+        insertCompilerErrorCmd.Parameters.Add("IsWarning", DbType.Int32)
+        insertCompilerErrorCmd.Parameters.Add("LineNbr", DbType.Int32)
+        insertCompilerErrorCmd.Parameters.Add("VBLineNbr", DbType.Int32)
+        insertCompilerErrorCmd.Parameters.Add("VBLineText", DbType.String, 65535)
+        insertCompilerErrorCmd.Parameters.Add("BeforeLineText", DbType.String, 65535)
+        insertCompilerErrorCmd.Parameters.Add("AfterLineText", DbType.String, 65535)
+        insertCompilerErrorCmd.Parameters.Add("NbrUsedLines", DbType.Int32)
+        insertCompilerErrorCmd.Parameters.Add("NbrAvailableLines", DbType.Int32)
+        insertCompilerErrorCmd.Parameters.Add("FixMethod", DbType.Int32)
         insertCompilerErrorCmd.Parameters(0).Value = 0
         insertCompilerErrorCmd.Parameters(1).Value = 0
         insertCompilerErrorCmd.Parameters(2).Value = 0
@@ -576,17 +587,17 @@ Public Module ModOleDb
         insertCompilerErrorCmd.Prepare()
 
         'InsertVBCompilerError
-        insertVBCompilerErrorCmd = New OleDbCommand("INSERT INTO VBCompilerError (ProjectId, FileId, [Column], ErrorNumber, ErrorText, FileName, IsWarning, LineNbr, LineText) SELECT ?,?,?,?,?,?,?,?,?", Con)
+        insertVBCompilerErrorCmd = New SqliteCommand("INSERT INTO VBCompilerError (ProjectId, FileId, [Column], ErrorNumber, ErrorText, FileName, IsWarning, LineNbr, LineText) SELECT ?,?,?,?,?,?,?,?,?", Con)
         insertVBCompilerErrorCmd.CommandTimeout = COMMAND_TIMEOUT
-        insertVBCompilerErrorCmd.Parameters.Add("ProjectId", OleDbType.Integer)
-        insertVBCompilerErrorCmd.Parameters.Add("FileId", OleDbType.Integer)
-        insertVBCompilerErrorCmd.Parameters.Add("Column", OleDbType.Integer)
-        insertVBCompilerErrorCmd.Parameters.Add("ErrorNumber", OleDbType.VarChar, 50)
-        insertVBCompilerErrorCmd.Parameters.Add("ErrorText", OleDbType.VarChar, 65535)
-        insertVBCompilerErrorCmd.Parameters.Add("FileName", OleDbType.VarChar, 65535)
-        insertVBCompilerErrorCmd.Parameters.Add("IsWarning", OleDbType.Integer)
-        insertVBCompilerErrorCmd.Parameters.Add("LineNbr", OleDbType.Integer)
-        insertVBCompilerErrorCmd.Parameters.Add("LineText", OleDbType.VarChar, 65535)
+        insertVBCompilerErrorCmd.Parameters.Add("ProjectId", DbType.Int32)
+        insertVBCompilerErrorCmd.Parameters.Add("FileId", DbType.Int32)
+        insertVBCompilerErrorCmd.Parameters.Add("Column", DbType.Int32)
+        insertVBCompilerErrorCmd.Parameters.Add("ErrorNumber", DbType.String, 50)
+        insertVBCompilerErrorCmd.Parameters.Add("ErrorText", DbType.String, 65535)
+        insertVBCompilerErrorCmd.Parameters.Add("FileName", DbType.String, 65535)
+        insertVBCompilerErrorCmd.Parameters.Add("IsWarning", DbType.Int32)
+        insertVBCompilerErrorCmd.Parameters.Add("LineNbr", DbType.Int32)
+        insertVBCompilerErrorCmd.Parameters.Add("LineText", DbType.String, 65535)
         insertVBCompilerErrorCmd.Parameters(0).Value = 0
         insertVBCompilerErrorCmd.Parameters(1).Value = 0
         insertVBCompilerErrorCmd.Parameters(2).Value = 0
@@ -629,7 +640,7 @@ Public Module ModOleDb
     ''' about half a second of sleeping. The two counters are separate. Any other error, or one past
     ''' its limit, goes to HandleException once and the loop ends.
     ''' </summary>
-    Public Sub ExecuteCommand(cmd As OleDbCommand)
+    Public Sub ExecuteCommand(cmd As SqliteCommand)
         Dim cnt As Integer
         Dim cntOpenDataReader As Integer
         Do
@@ -703,7 +714,7 @@ Public Module ModOleDb
     ''' same as an empty project.
     ''' </summary>
     Public Function GetNbrProblems(ByVal ProjectId As Integer) As Integer
-        Dim reader As OleDbDataReader
+        Dim reader As SqliteDataReader
         Try
             getNbrProblemsCmd.Parameters(0).Value = ProjectId
             reader = getNbrProblemsCmd.ExecuteReader
@@ -718,7 +729,7 @@ Public Module ModOleDb
     End Function
 
     Public Function GetNbrNotes(ByVal ProjectId As Integer) As Integer
-        Dim reader As OleDbDataReader
+        Dim reader As SqliteDataReader
         Try
             getNbrNotesCmd.Parameters(0).Value = ProjectId
             reader = getNbrNotesCmd.ExecuteReader
@@ -733,7 +744,7 @@ Public Module ModOleDb
     End Function
 
     Public Function GetNbrCompilerErrors(ByVal ProjectId As Integer) As Integer
-        Dim reader As OleDbDataReader
+        Dim reader As SqliteDataReader
         Try
             getNbrErrorsCmd.Parameters(0).Value = ProjectId
             reader = getNbrErrorsCmd.ExecuteReader
@@ -748,7 +759,7 @@ Public Module ModOleDb
     End Function
 
     Public Function GetNbrCompilerErrorsForFile(ByVal FileId As Integer, ByVal ProjectId As Integer) As Integer
-        Dim reader As OleDbDataReader
+        Dim reader As SqliteDataReader
         Try
             getNbrErrorsForFileCmd.Parameters(0).Value = FileId
             getNbrErrorsForFileCmd.Parameters(1).Value = ProjectId
@@ -775,7 +786,7 @@ Public Module ModOleDb
     ''' assemblies with ExtensionMethods set to -1.
     ''' </summary>
     Public Function GetNbrExtensionMethodsForAssembly(assemblyName As String) As Integer
-        Dim reader As OleDbDataReader
+        Dim reader As SqliteDataReader
         Try
             If Not SharedNbrExtensionMethods.ContainsKey(assemblyName) Then
                 getExtensionMethodsCmd.Parameters(0).Value = assemblyName
@@ -804,7 +815,7 @@ Public Module ModOleDb
     ''' incoming values.
     ''' </summary>
     Public Sub GetProjectTargetNames(projectId As Integer, ByRef targetProjectName As String, ByRef targetDirectory As String, ByRef targetFileName As String, ByRef overrideTargetFolder As Boolean)
-        Dim reader As OleDbDataReader
+        Dim reader As SqliteDataReader
         Try
             getProjectTargetNamesCmd.Parameters(0).Value = projectId
             reader = getProjectTargetNamesCmd.ExecuteReader
@@ -996,7 +1007,7 @@ Public Module ModOleDb
     ''' or on any error.
     ''' </summary>
     Public Function GetAssemblyId(ByVal assemblyName As String) As Integer
-        Dim reader As OleDbDataReader
+        Dim reader As SqliteDataReader
         Dim retv As Integer
         Try
             If _assemblyIds.Contains(assemblyName) Then
@@ -1037,7 +1048,7 @@ Public Module ModOleDb
     End Function
 
     Public Function GetIdentity() As Integer
-        Dim reader As OleDbDataReader
+        Dim reader As SqliteDataReader
         reader = getIdentityCmd.ExecuteReader()
         reader.Read()
         Dim retv As Integer = reader.GetValue(0)
@@ -1051,7 +1062,7 @@ Public Module ModOleDb
     ''' up to 50 reopens; lock errors are not.
     ''' </summary>
     Public Function GetFileId(ByVal fullName As String) As Integer
-        Dim reader As OleDbDataReader
+        Dim reader As SqliteDataReader
         Dim cnt As Integer
         Do
             Try
@@ -1103,7 +1114,7 @@ Public Module ModOleDb
             ByRef vbLinesOfCode As Integer,
             ByRef csLinesOfCode As Integer,
             ByRef csLinesInError As Integer)
-        Dim reader As OleDbDataReader
+        Dim reader As SqliteDataReader
         Try
             getProjectLinesCmd.Parameters(0).Value = projectId
             reader = getProjectLinesCmd.ExecuteReader
@@ -1118,7 +1129,7 @@ Public Module ModOleDb
     End Sub
 
     Public Sub GetProjectNameVersion(projectId As Integer, ByRef nameWithoutDirectory As String, ByRef vsVersion As String)
-        Dim reader As OleDbDataReader
+        Dim reader As SqliteDataReader
         Try
             getProjectNameVersionCmd.Parameters(0).Value = projectId
             reader = getProjectNameVersionCmd.ExecuteReader
@@ -1132,7 +1143,7 @@ Public Module ModOleDb
     End Sub
 
     Public Sub GetProjectFullNameVersion(projectId As Integer, ByRef name As String, ByRef vsVersion As String)
-        Dim reader As OleDbDataReader
+        Dim reader As SqliteDataReader
         Try
             getProjectFullNameVersionCmd.Parameters(0).Value = projectId
             reader = getProjectFullNameVersionCmd.ExecuteReader
@@ -1149,7 +1160,7 @@ Public Module ModOleDb
     ''' NULL becomes 0. Unlike GetString and GetBoolean, it does not check HasRows, so it relies on
     ''' Read having positioned on a row.
     ''' </summary>
-    Private Function GetInt32(ByVal reader As OleDbDataReader, ByVal ordinal As Integer) As Integer
+    Private Function GetInt32(ByVal reader As SqliteDataReader, ByVal ordinal As Integer) As Integer
         If reader.IsDBNull(ordinal) Then
             Return 0
         End If
@@ -1160,7 +1171,7 @@ Public Module ModOleDb
     ''' Returns 0 both for a missing project and on error.
     ''' </summary>
     Public Function GetProjectStatusId(ByVal projectId As Integer) As Integer
-        Dim reader As OleDbDataReader
+        Dim reader As SqliteDataReader
         Try
             getProjectStatusCmd.Parameters(0).Value = projectId
             reader = getProjectStatusCmd.ExecuteReader
@@ -1183,11 +1194,11 @@ Public Module ModOleDb
     ''' the SQL text as given. Returns Nothing when no row matches, or on error.
     ''' </summary>
     Public Function GetRow(ByVal tableName As String, ByVal id As Integer) As Hashtable
-        Dim reader As OleDbDataReader
+        Dim reader As SqliteDataReader
         Try
             Dim sql As String
             sql = "select * from " & tableName & " where id=" & id
-            Dim cmd As OleDbCommand = New OleDbCommand(sql, Con)
+            Dim cmd As SqliteCommand = New SqliteCommand(sql, Con)
             cmd.CommandTimeout = COMMAND_TIMEOUT
             ' Waits one second, once, if Con is busy; it does not loop on the state.
             If Con.State = ConnectionState.Executing Then
@@ -1228,31 +1239,31 @@ Public Module ModOleDb
                     ' booleans and 0.0 for doubles. A NULL date has no default: GetDateTime
                     ' throws, and the Catch below stores the DBNull value from GetValue.
                     Select Case reader.GetDataTypeName(i).ToUpper
-                        Case "DBTYPE_I4"
+                        Case "DBTYPE_I4", "INT", "INTEGER"
                             If reader.IsDBNull(i) Then
                                 value = 0
                             Else
                                 value = reader.GetInt32(i)
                             End If
-                        Case "DBTYPE_WVARCHAR", "DBTYPE_WLONGVARCHAR", "DBTYPE_VARCHAR"
+                        Case "DBTYPE_WVARCHAR", "DBTYPE_WLONGVARCHAR", "DBTYPE_VARCHAR", "TEXT"
                             If reader.IsDBNull(i) Then
                                 value = ""
                             Else
                                 value = reader.GetString(i)
                             End If
-                        Case "DBTYPE_BOOL"
+                        Case "DBTYPE_BOOL", "BIT"
                             If reader.IsDBNull(i) Then
                                 value = False
                             Else
                                 value = reader.GetBoolean(i)
                             End If
-                        Case "DBTYPE_R8"
+                        Case "DBTYPE_R8", "DOUBLE"
                             If reader.IsDBNull(i) Then
                                 value = 0.0
                             Else
                                 value = reader.GetDouble(i)
                             End If
-                        Case "DBTYPE_DATE"
+                        Case "DBTYPE_DATE", "DATETIME"
                             value = reader.GetDateTime(i)
                         Case Else
                             value = reader.GetValue(i)
@@ -1334,7 +1345,7 @@ Public Module ModOleDb
     ''' rather than COMMAND_TIMEOUT.
     ''' </summary>
     Public Sub BasicExecuteSql(sql As String)
-        Dim cmd As OleDbCommand = New OleDbCommand(sql, ModOleDb.Con)
+        Dim cmd As SqliteCommand = New SqliteCommand(SqlServer.SqlServerStandIn.Sql(ModOleDb.Con, sql), ModOleDb.Con)
         cmd.ExecuteNonQuery()
     End Sub
 
@@ -1344,7 +1355,7 @@ Public Module ModOleDb
     ''' failing SQL is also shown in a message box before HandleException; the try count in its
     ''' title is the lock-retry count.
     ''' </summary>
-    Public Sub ExecSql(ByVal sql As String, ByVal con As OleDbConnection)
+    Public Sub ExecSql(ByVal sql As String, ByVal con As SqliteConnection)
         Dim cnt As Integer
         Dim connCnt As Integer
         Do
@@ -1396,7 +1407,7 @@ Public Module ModOleDb
     ''' "table1". XmlToDataRows reads the file back with the same dataset name. Nothing is written
     ''' when the query fails.
     ''' </summary>
-    Public Sub ExecSqltoXml(ByVal sql As String, ByVal fileName As String, ByVal con As OleDbConnection)
+    Public Sub ExecSqltoXml(ByVal sql As String, ByVal fileName As String, ByVal con As SqliteConnection)
         Try
             Dim dt As DataTable = ExecSqlReturnDataTable(sql, con)
             If dt Is Nothing Then Exit Sub
@@ -1451,12 +1462,12 @@ Public Module ModOleDb
     ''' Fills a fresh DataTable from the SQL on the given connection. On error it returns Nothing,
     ''' after showing the SQL in a message box when the backend is SQL Server.
     ''' </summary>
-    Public Function ExecSqlReturnDataTable(ByVal sql As String, ByVal con As OleDbConnection) As DataTable
+    Public Function ExecSqlReturnDataTable(ByVal sql As String, ByVal con As SqliteConnection) As DataTable
         Try
-            Dim cmd As OleDbCommand = New OleDbCommand(sql, con)
+            Dim cmd As SqliteCommand = New SqliteCommand(SqlServer.SqlServerStandIn.Sql(con, sql), con)
             cmd.CommandTimeout = COMMAND_TIMEOUT
             cmd.CommandType = CommandType.Text
-            Dim da As OleDbDataAdapter = New OleDbDataAdapter(cmd)
+            Dim da As SqliteDataAdapter = New SqliteDataAdapter(cmd)
             Dim dt As DataTable = New DataTable
             da.Fill(dt)
             Return dt
@@ -1485,13 +1496,13 @@ Public Module ModOleDb
     ''' <summary>
     ''' Returns "" when the result has no rows or the value is NULL.
     ''' </summary>
-    Public Function GetString(ByVal reader As OleDbDataReader, ByVal ordinal As Integer) As String
+    Public Function GetString(ByVal reader As SqliteDataReader, ByVal ordinal As Integer) As String
         If Not reader.HasRows Then Return ""
         If reader.IsDBNull(ordinal) Then Return ""
         Return reader.GetString(ordinal)
     End Function
 
-    Public Function GetBoolean(ByVal reader As OleDbDataReader, ByVal ordinal As Integer) As Boolean
+    Public Function GetBoolean(ByVal reader As SqliteDataReader, ByVal ordinal As Integer) As Boolean
         If Not reader.HasRows Then Return False
         If reader.IsDBNull(ordinal) Then Return False
         Return reader.GetBoolean(ordinal)

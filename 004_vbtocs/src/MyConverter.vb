@@ -61,7 +61,7 @@ Public Class MyConverter
                                 Return "global::" & s
                             End If
                         End If
-                        Dim proj As Project = tc.FirstTerm().Token.Project()
+                        Dim proj As VBProjectFile = tc.FirstTerm().Token.Project()
                         ' The resource class name follows the designer file found in the project.
                         ' Without one, plain My.Resources is used.
                         If Not proj Is Nothing AndAlso proj.ContainsFileNameLike("*MYRESOURCES.DESIGNER.VB") Then

@@ -25,7 +25,7 @@ Public NotInheritable Class NotToken
 	Public Overrides Function IsBitwiseOperator() As Boolean
 		Try
 
-			Dim ll As LogicalLineAbstract = LogicalLine()
+			Dim ll As LogicalLine = LogicalLine()
 			Dim endOfExpression As Integer = ll.Tokens.EndOfRightExpression(LogicalLineIndex)
 			' If no operand expression is found after Not, the logical form is used.
 			If endOfExpression = 0 Then Return False
@@ -43,7 +43,7 @@ Public NotInheritable Class NotToken
 			If t1 Is Nothing Then Return False
 			If t1.IsHexToken Then Return True
 			If t1.IsIdentifierReferenceToken Then
-				Dim t2 As IIdentifierReferenceToken = t1
+				Dim t2 As IdentifierReferenceToken = t1
 				Dim t3 As IIdentifierDefinition = t2.Definition
 				If Not t3 Is Nothing Then
 					If t3.IsTokenDefinition AndAlso DirectCast(t3, Token).IsEnumMemberNameToken Then Return True

@@ -1,4 +1,4 @@
-Imports MC = vbtocs.ModCommon
+Imports MC = ModCommon
 
 ''' <summary>
 ''' "On Error GoTo label" line. It becomes try/catch, a handler variable assignment, or a commented

@@ -9,4 +9,8 @@ Public Enum OnErrorGotoZeroConversionStateEnum
     Complex = 1
     NoEffect = 2
     TerminateOnErrorGotoLabel = 3
+    ''' <summary>
+    ''' Another name the routine code uses for Undetermined.
+    ''' </summary>
+    Unknown = Undetermined
 End Enum

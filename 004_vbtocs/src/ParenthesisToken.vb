@@ -14,7 +14,7 @@ Public MustInherit Class ParenthesisToken
     Public ForArray As Boolean = False
 
     ' True if this is a Tuple ParenthesisToken
-    Public IsTuple As Boolean = False
+    Public Property IsTuple As Boolean = False
 
 
     Protected Sub New()

@@ -944,12 +944,12 @@ Public NotInheritable Class PhysicalLine
     End Sub
 
     ''' <summary>
-    ''' This converts the UndefinedLine through its default member and points the token collection
+    ''' This classifies the UndefinedLine (ClassifyLine) and points the token collection
     ''' at the result. The result is appended to its parent's LogicalLines, or to the file's when
     ''' there is no parent.
     ''' </summary>
     Private Function FinishLogicalLine(ByVal l As LogicalLine, Optional ByVal raiseErrorEvents As Boolean = True) As LogicalLine
-        FinishLogicalLine = CType(l, UndefinedLine)(raiseErrorEvents)
+        FinishLogicalLine = CType(l, UndefinedLine).ClassifyLine(raiseErrorEvents)
         l.Tokens.Line = FinishLogicalLine
         If Not FinishLogicalLine Is Nothing Then
             If FinishLogicalLine.Parent Is Nothing Then

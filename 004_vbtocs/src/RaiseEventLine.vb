@@ -96,7 +96,7 @@ Public NotInheritable Class RaiseEventLine
                 Dim t As Token = CType(EventName.Definition, Token)
                 If t.IsCustomEventNameToken Then
                     ' calling an event handler
-                    eventStr = CType(t, CustomEventNameToken)(0, -1) & "_RaiseEvent"
+                    eventStr = CType(t, CustomEventNameToken).Name(0, -1) & "_RaiseEvent"
                     Return eventStr & "(" & s & ");"
                 End If
             End If

@@ -1,3 +1,5 @@
+Imports Microsoft.VisualBasic.CompilerServices
+
 ''' <summary>
 ''' Return line. It also handles returning multi-line lambdas and iterators.
 ''' </summary>

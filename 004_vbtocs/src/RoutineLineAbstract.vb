@@ -3,7 +3,7 @@ Public MustInherit Class RoutineLineAbstract
 
     Private m_MethodOverrides As LogicalLineCollection
     Public SynclockCount As Integer = 0
-    Public IsExternalRoutine As Boolean
+    Public Property IsExternalRoutine As Boolean
     Public HasStaticVariables As Boolean
     Public WithCount As Integer = 0
     Private _TempVarNames As Hashtable
@@ -1110,10 +1110,10 @@ NextGL:
             Dim clauses As ImplementsClauses = [Implements]
             If clauses Is Nothing Then Return ""
             If clauses.ContentsCount = 0 Then Return ""
-            Dim cs As ImplementsClause = CType(clauses.Item(0), ImplementsClause)
+            Dim cs As ImplementsClause = CType(clauses(0), ImplementsClause)
             If cs Is Nothing Then Return ""
             If cs.ContentsCount = 0 Then Return ""
-            Dim itoken As Token = CType(cs.Item(0), Token)
+            Dim itoken As Token = CType(cs(0), Token)
             If itoken.IsInterfaceReferenceToken Then
                 Dim bits() As String = Split(CType(itoken, InterfaceReferenceToken)(0), ".")
                 Return bits(UBound(bits))

@@ -6,7 +6,7 @@ Public NotInheritable Class SelectLine
     Inherits AggregateLogicalLine
 
     Public Expression As SelectTokenCollection
-    Public ChangeToIfStatements As Boolean
+    Public Property ChangeToIfStatements As Boolean
 
     Public Sub New()
     End Sub

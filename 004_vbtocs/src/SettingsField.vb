@@ -317,4 +317,9 @@ Public Enum SettingsField
 
     UseLogicalLineCache = 118
 
+    ''' <summary>
+    ''' Registration of an earlier installation (release 3.10), read by the registration form.
+    ''' </summary>
+    Registered_310 = 119
+
 End Enum

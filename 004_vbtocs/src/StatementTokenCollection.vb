@@ -51,7 +51,7 @@ Public Class StatementTokenCollection
 		' Integer-typed conditions are converted to bool, since C# will not accept an int as a
 		' condition.
 		If IsBooleanType(collectionType) = False AndAlso IsIntegerType(collectionType) Then
-			returnString = ConvertToType(returnString, "bool", collectionType)
+			returnString = ModMain.ConvertToType(returnString, "bool", collectionType)
 		End If
 		Return returnString
 	End Function
@@ -79,6 +79,20 @@ Public Class StatementTokenCollection
 	''' Returns a C# type name, using "object" for empty or unresolved expressions. If an exception
 	''' is caught, the partial result is returned, which may be "".
 	''' </summary>
+	''' <summary>
+	''' The expression in C#, converted from its own type to the given type: a type name, or a
+	''' definition (variable, property, ...) whose declared type is used.
+	''' </summary>
+	Public Function ConvertToType(ByVal toType As IIdentifierDefinition) As String
+		Dim s As String = MyClass.ToTargetLanguage()
+		If toType IsNot Nothing AndAlso Not toType.IsTypeNameToken Then toType = toType.Type
+		If toType Is Nothing Then Return s
+		' Every value converts to object by itself (an unresolved target is typed object, too).
+		Dim target As String = CType(toType, IVBConverterObject).ToTargetLanguage()
+		If IsObjectType(target) Then Return s
+		Return ModMain.ConvertToType(s, target, TypeToTargetType())
+	End Function
+
 	Public Overridable Function TypeToTargetType(Optional ByRef isGuess As Boolean = False) As String
 
 		Dim returnValue = ""

@@ -99,7 +99,8 @@ Public NotInheritable Class TargetLanguageCompiler
         Dim provider As CodeDomProvider
 
         If CurrentProject IsNot Nothing AndAlso CurrentProject.IsVS2015OrGreater() Then
-            If ApplicationSettings.UseRoslyn Then
+            ' The Roslyn provider calls into kernel32, so under Mono the framework provider (mcs) is used.
+            If ApplicationSettings.UseRoslyn AndAlso Type.GetType("Mono.Runtime") Is Nothing Then
                 If CurrentProject IsNot Nothing AndAlso CurrentProject.IsVS2015OrGreater() Then
                     provider = New Microsoft.CodeDom.Providers.DotNetCompilerPlatform.CSharpCodeProvider()
                 Else

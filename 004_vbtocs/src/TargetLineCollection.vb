@@ -17,7 +17,7 @@ Public NotInheritable Class TargetLineCollection
     ''' <summary>
     ''' Untyped access; callers cast to the line type they expect.
     ''' </summary>
-    Default Public ReadOnly Property Index(i As Integer) As Object
+    Default Public ReadOnly Property Item(i As Integer) As Object
         Get
             Return Contents(i)
         End Get

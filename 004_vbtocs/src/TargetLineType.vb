@@ -114,4 +114,9 @@ Public Enum TargetLineType
 
     [END_MULTI_LINE_LAMBDA]
 
+    ''' <summary>
+    ''' Another name the formatting code uses for CASE; it adds no value of its own.
+    ''' </summary>
+    CASE_LINE = [CASE]
+
 End Enum

@@ -33,6 +33,59 @@ Public NotInheritable Class Term
 		End Set
 	End Property
 
+	''' <summary>
+	''' The term text; au and Name are other names for Term.
+	''' </summary>
+	Public Property au() As String
+		Get
+			Return Term
+		End Get
+		Set(ByVal value As String)
+			Term = value
+		End Set
+	End Property
+
+	Public Property Name() As String
+		Get
+			Return Term
+		End Get
+		Set(ByVal value As String)
+			Term = value
+		End Set
+	End Property
+
+	''' <summary>
+	''' The C# text of the term. Setting it renames the term in the output (TermRenamed).
+	''' </summary>
+	Public Property Value(Optional ByVal isFirstTerm As Boolean = False) As String
+		Get
+			Return ToTargetLanguage(isFirstTerm)
+		End Get
+		Set(ByVal value As String)
+			TermRenamed = value
+		End Set
+	End Property
+
+	''' <summary>
+	''' The C# text of the term at its place in the name; setting it renames the term in the output.
+	''' </summary>
+	Public Property TargetToken() As String
+		Get
+			Return ToTargetLanguage(IsFirstTerm())
+		End Get
+		Set(ByVal value As String)
+			TermRenamed = value
+		End Set
+	End Property
+
+	''' <summary>
+	''' The terms before this one, joined with dots ("" for the first term).
+	''' </summary>
+	Public Function Qualifier() As String
+		If Token Is Nothing OrElse Index <= 0 Then Return ""
+		Return Token.Name(0, Index - 1)
+	End Function
+
 	Private m_Definition As IIdentifierDefinition
     Public ResolutionType As ModResolutionTypes.ResolutionType = ModResolutionTypes.ResolutionType.UNRESOLVED
     Public Token As IdentifierToken
@@ -352,7 +405,7 @@ Public NotInheritable Class Term
         ' The result is built from Term, not s, so a rename is dropped here.
         If IsSecondTerm Then
             ' See if we need to add a ".0" to a number (this next section handles it such that 2.ToString() => 2.0.ToString())
-            If IntegerMatch(Term) Then
+            If ModCDll.IntegerMatch(Term) Then
                 s = IntegerToCSharp(Term)
                 Return True
             End If

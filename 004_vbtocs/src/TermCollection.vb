@@ -177,7 +177,7 @@ Public NotInheritable Class TermCollection
         Contents(Contents.Length - 1) = item
     End Sub
 
-    Default Public ReadOnly Property Index(ByVal i As Integer) As Term
+    Default Public ReadOnly Property Item(ByVal i As Integer) As Term
         Get
             ' An out-of-range index is passed to HandleException and yields Nothing instead of
             ' throwing. Term(i) does throw.

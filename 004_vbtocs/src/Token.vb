@@ -9,7 +9,7 @@ Public MustInherit Class Token
     Public FirstTokenAfterLineContinuation As Boolean
     Public TargetLinePos As Integer
     Public FirstTokenAfterImplicitLineContinuation As Boolean
-    Public IsNullable As Boolean
+    Public Property IsNullable As Boolean
 
     Protected Sub New()
     End Sub

@@ -74,7 +74,7 @@ Public NotInheritable Class TokenClassifier
             addHandlerToken.PopulateFrom(undefinedToken)
             Return addHandlerToken
 
-          Case ADDITION
+          Case TokenTypes.ADDITION
             Dim additionToken As New AdditionToken
             additionToken.PopulateFrom(undefinedToken)
             Return additionToken
@@ -276,12 +276,12 @@ Public NotInheritable Class TokenClassifier
             colonEqualsToken.PopulateFrom(undefinedToken)
             Return colonEqualsToken
 
-          Case COMMA
+          Case TokenTypes.COMMA
             Dim commaToken As New CommaToken
             commaToken.PopulateFrom(undefinedToken)
             Return commaToken
 
-          Case CONCATENATION
+          Case TokenTypes.CONCATENATION
             Dim concatenationToken As New ConcatenationToken
             concatenationToken.PopulateFrom(undefinedToken)
             Return concatenationToken
@@ -398,7 +398,7 @@ Public NotInheritable Class TokenClassifier
               Return distinctToken
             End If
 
-          Case DIVISION
+          Case TokenTypes.DIVISION
             Dim divisionToken As New DivisionToken
             divisionToken.PopulateFrom(undefinedToken)
             Return divisionToken
@@ -438,7 +438,7 @@ Public NotInheritable Class TokenClassifier
             enumToken.PopulateFrom(undefinedToken)
             Return enumToken
 
-          Case [EQUALS]
+          Case TokenTypes.[EQUALS]
             Dim equalsToken As New EqualsToken
             equalsToken.PopulateFrom(undefinedToken)
             Return equalsToken
@@ -564,7 +564,7 @@ Public NotInheritable Class TokenClassifier
             getToken.PopulateFrom(undefinedToken)
             Return getToken
 
-          Case [GETTYPE]
+          Case TokenTypes.[GETTYPE]
             Dim getTypeToken As New GetTypeToken
             getTypeToken.PopulateFrom(undefinedToken)
             Return getTypeToken
@@ -579,7 +579,7 @@ Public NotInheritable Class TokenClassifier
             gotoToken.PopulateFrom(undefinedToken)
             Return gotoToken
 
-          Case GREATER_THAN
+          Case TokenTypes.GREATER_THAN
             Dim greaterThanToken As New GreaterThanToken
             greaterThanToken.PopulateFrom(undefinedToken)
             Return greaterThanToken
@@ -679,12 +679,12 @@ Public NotInheritable Class TokenClassifier
               Return joinToken
             End If
 
-          Case LEFT_PAREN
+          Case TokenTypes.LEFT_PAREN
             Dim leftParenToken As New LeftParenToken
             leftParenToken.PopulateFrom(undefinedToken)
             Return leftParenToken
 
-          Case LEFT_SHIFT
+          Case TokenTypes.LEFT_SHIFT
             Dim leftShiftToken As New LeftShiftToken
             leftShiftToken.PopulateFrom(undefinedToken)
             Return leftShiftToken
@@ -699,7 +699,7 @@ Public NotInheritable Class TokenClassifier
             rightShiftEqualsToken.PopulateFrom(undefinedToken)
             Return rightShiftEqualsToken
 
-          Case LESS_THAN
+          Case TokenTypes.LESS_THAN
             Dim lessThanToken As New LessThanToken
             lessThanToken.PopulateFrom(undefinedToken)
             Return lessThanToken
@@ -726,7 +726,7 @@ Public NotInheritable Class TokenClassifier
             likeToken.PopulateFrom(undefinedToken)
             Return likeToken
 
-          Case LINE_CONTINUATION
+          Case TokenTypes.LINE_CONTINUATION
             Dim lineContinuationToken As New LineContinuationToken
             lineContinuationToken.PopulateFrom(undefinedToken)
             Return lineContinuationToken
@@ -758,7 +758,7 @@ Public NotInheritable Class TokenClassifier
             moduleToken.PopulateFrom(undefinedToken)
             Return moduleToken
 
-          Case MULTIPLICATION
+          Case TokenTypes.MULTIPLICATION
             Dim multiplicationToken As New MultiplicationToken
             multiplicationToken.PopulateFrom(undefinedToken)
             Return multiplicationToken
@@ -1045,12 +1045,12 @@ Public NotInheritable Class TokenClassifier
             returnToken.PopulateFrom(undefinedToken)
             Return returnToken
 
-          Case RIGHT_PAREN
+          Case TokenTypes.RIGHT_PAREN
             Dim rightParenToken As New RightParenToken
             rightParenToken.PopulateFrom(undefinedToken)
             Return rightParenToken
 
-          Case RIGHT_SHIFT
+          Case TokenTypes.RIGHT_SHIFT
             Dim rightShiftToken As New RightShiftToken
             rightShiftToken.PopulateFrom(undefinedToken)
             Return rightShiftToken
@@ -1222,12 +1222,12 @@ Public NotInheritable Class TokenClassifier
             variantToken.PopulateFrom(undefinedToken)
             Return variantToken
 
-          Case VBCRLF
+          Case TokenTypes.VBCRLF
             Dim vbCrLfToken As New VbCrLfToken
             vbCrLfToken.PopulateFrom(undefinedToken)
             Return vbCrLfToken
 
-          Case VBTAB
+          Case TokenTypes.VBTAB
             Dim vbTabToken As New VbTabToken
             vbTabToken.PopulateFrom(undefinedToken)
             Return vbTabToken

@@ -47,7 +47,7 @@ Public Class TokenCollection
     ''' <summary>
     ''' Unlike Token, an index out of range throws.
     ''' </summary>
-    Public Default ReadOnly Property Index(ByVal i As Integer) As Token
+    Public Default ReadOnly Property Item(ByVal i As Integer) As Token
         Get
             Return Contents(i)
         End Get
@@ -1379,10 +1379,10 @@ Public Class TokenCollection
     ''' "long". Any other case gives "int".
     ''' </summary>
     Private Function GetBitwiseEnumCastType(ByVal i As Integer) As String
-        While i >= 0 AndAlso Index(i).IsKeywordToken AndAlso (CType(Index(i), KeywordToken)).IsBitwiseOperator()
+        While i >= 0 AndAlso Item(i).IsKeywordToken AndAlso (CType(Item(i), KeywordToken)).IsBitwiseOperator()
             i -= 1
         End While
-        Dim Name As Token = Index(i)
+        Dim Name As Token = Item(i)
         If Name.IsIdentifierReferenceToken() Then
             Dim t As IIdentifierDefinition = CType(Name, IdentifierReferenceToken).Definition
             If t IsNot Nothing AndAlso t.Type IsNot Nothing Then

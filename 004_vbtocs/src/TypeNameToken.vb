@@ -12,7 +12,7 @@ Public Class TypeNameToken
   End Sub
   Public Sub New(ByVal t As Token)
     MyBase.New(t)
-    Project.TypeNameTokens.Add(Me)
+    If Project IsNot Nothing Then Project.TypeNameTokens.Add(Me)
   End Sub
 
   Public Sub New(ByVal logicalLineTokenCollection As LogicalLineTokenCollection, ByVal logicalLineIndex As Integer, _
@@ -112,6 +112,15 @@ Public Class TypeNameToken
 
     End Select
 
+    Return s
+  End Function
+
+  ''' <summary>
+  ''' The C# type as written in a cast: the converted type without a nullable mark.
+  ''' </summary>
+  Public Function To_CS_ForCastType() As String
+    Dim s As String = ToTargetLanguage()
+    If s.EndsWith("?") Then s = Left(s, s.Length - 1)
     Return s
   End Function
 

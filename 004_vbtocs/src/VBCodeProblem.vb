@@ -13,7 +13,7 @@ Public MustInherit Class VBCodeProblem
     Public Overridable Function FileName() As String Implements IProblem.FileName
         Return ""
     End Function
-    Public Overridable Function LineText() As String
+    Public Overridable Function LineText() As String Implements IProblem.LineText
         Return ""
     End Function
     Public Overridable Function IsActive() As Boolean Implements IProblem.IsActive

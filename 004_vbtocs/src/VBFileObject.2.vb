@@ -240,6 +240,10 @@ Public NotInheritable Class VBScriptProject
 
   Public Sub New(ByVal script As String())
     Me.New()
+    ' The script file reads the version through CurrentProject while it is built; the form sets
+    ' the version it shows (by default the highest installed) after this.
+    CurrentProject = Me
+    VisualStudioVersion = ModCommon.HighestVSVersionInstalled()
 
     RootNamespace = ""
     StartupObject = ""

@@ -49,6 +49,10 @@ Public MustInherit Class VBFileObject
         End Set
     End Property
 
+    Public Function Item(ByVal i As Integer) As String
+        Return Lines(i)
+    End Function
+
     Public Function LinesCount() As Integer
         Return Me.m_Lines.Count
     End Function

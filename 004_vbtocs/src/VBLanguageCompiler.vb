@@ -31,9 +31,21 @@ Public Class VBLanguageCompiler
         Return Project.FileName
     End Function
 
+    ''' <summary>
+    ''' Mono's VB code provider runs vbnc, which Mono no longer ships; there the project's
+    ''' command-line vbc compiles it.
+    ''' </summary>
+    Private Sub Compile()
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Project.CommandLineCompilerPath <> "" Then
+            CompileProjectWithCommandLineCompiler()
+        Else
+            CompileProjectWithFramework()
+        End If
+    End Sub
+
     Public Overrides Sub CompileProject()
         Try
-            CompileProjectWithFramework()
+            Compile()
             Dim recompile = False
 
             If CompilerResults IsNot Nothing AndAlso CompilerResults.CompilerErrors IsNot Nothing Then
@@ -48,7 +60,7 @@ Public Class VBLanguageCompiler
             If recompile Then
                 ' Reset before compiling again over the fixed sources.
                 CompilerParameters = Nothing
-                CompileProjectWithFramework()
+                Compile()
             End If
 
             ' The table is emptied first so only errors from the last compile are stored, then
@@ -109,8 +121,9 @@ Public Class VBLanguageCompiler
                 End If
                 options += d & ","
             Next
+            ' Drops the comma after the last import.
+            options = Left(options, options.Length - 1)
         End If
-        options = Left(options, options.Length - 1)
         If Project.RootNamespace <> "" Then
             options += " /rootnamespace:" & Project.RootNamespace
         End If

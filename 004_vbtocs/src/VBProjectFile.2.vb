@@ -308,6 +308,77 @@ Partial Public Class VBProjectFile
         ProjectConfigs = ReadProjectConfigsFromSettings(settings)
     End Sub
 
+    ''' <summary>
+    ''' One ProjectConfig per PropertyGroup whose Condition names a configuration, e.g.
+    ''' " '$(Configuration)|$(Platform)' == 'Debug|AnyCPU' " gives "Debug".
+    ''' </summary>
+    Private Function ReadProjectConfigs(doc As Xml.XmlNode) As ArrayList
+        Dim configs As New ArrayList
+        For Each group As Xml.XmlNode In XmlNodesNamed(doc, "PropertyGroup")
+            Dim m As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(XmlNodeAttributeValue(group, "Condition"), "==\s*'([^'|]+)")
+            If Not m.Success Then Continue For
+            Dim pc As New ProjectConfig
+            pc.Name = m.Groups(1).Value.Trim
+            pc.OutputPath = XmlNodeInnerText(group, "OutputPath")
+            pc.DefineConstants = ReadDefineConstants(XmlNodeInnerText(group, "DefineConstants"), XmlNodeInnerText(group, "DefineDebug"), XmlNodeInnerText(group, "DefineTrace"))
+            configs.Add(pc)
+        Next
+        Return configs
+    End Function
+
+    ''' <summary>
+    ''' VS2003 form: one Config element per configuration under Settings.
+    ''' </summary>
+    Private Function ReadProjectConfigsFromSettings(settings As Xml.XmlNode) As ArrayList
+        Dim configs As New ArrayList
+        For Each config As Xml.XmlNode In XmlNodesNamed(settings, "Config")
+            Dim pc As New ProjectConfig
+            pc.Name = XmlNodeAttributeValue(config, "Name")
+            pc.OutputPath = XmlNodeAttributeValue(config, "OutputPath")
+            pc.DefineConstants = ReadDefineConstants(XmlNodeAttributeValue(config, "DefineConstants"), XmlNodeAttributeValue(config, "DefineDebug"), XmlNodeAttributeValue(config, "DefineTrace"))
+            configs.Add(pc)
+        Next
+        Return configs
+    End Function
+
+    ''' <summary>
+    ''' "A=1,B=""x"",C" gives A -> 1, B -> x, C -> ""; DefineDebug/DefineTrace "true" add DEBUG and
+    ''' TRACE.
+    ''' </summary>
+    Private Function ReadDefineConstants(constants As String, defineDebug As String, defineTrace As String) As Hashtable
+        Dim ht As New Hashtable
+        For Each part As String In Split(constants, ",")
+            If part.Trim = "" Then Continue For
+            Dim eq As Integer = InStr(part, "=")
+            Dim name As String = If(eq > 0, Left(part, eq - 1), part).Trim
+            Dim value As String = If(eq > 0, Mid(part, eq + 1).Trim.Trim(""""c), "")
+            If name <> "" Then ht(name) = value
+        Next
+        If defineDebug.ToUpper = "TRUE" Then ht("DEBUG") = "True"
+        If defineTrace.ToUpper = "TRUE" Then ht("TRACE") = "True"
+        Return ht
+    End Function
+
+    ''' <summary>
+    ''' The first .sln in the project folder, or in a folder above it, that names this project's
+    ''' file; "" when there is none.
+    ''' </summary>
+    Private Function FindSolutionFileName(projectDirectory As String) As String
+        Try
+            Dim projectName As String = FileNameWithoutDirectory.ToUpper
+            Dim dir As IO.DirectoryInfo = New IO.DirectoryInfo(projectDirectory)
+            While dir IsNot Nothing AndAlso dir.Exists
+                For Each sln As IO.FileInfo In dir.GetFiles("*.sln")
+                    If IO.File.ReadAllText(sln.FullName).ToUpper.Contains(projectName) Then Return sln.FullName
+                Next
+                dir = dir.Parent
+            End While
+        Catch ex As Exception
+            HandleException(ex)
+        End Try
+        Return ""
+    End Function
+
     Private Sub SyncDatabase()
         Try
             ' Id must be set before SyncFiles, because every file link is keyed by the project id.

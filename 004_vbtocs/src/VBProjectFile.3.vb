@@ -431,7 +431,7 @@ Partial Public Class VBProjectFile
                         ' DetermineWhichSelectsConvertToIf sets ChangeToIfStatements. A Case
                         ' already terminated is skipped, so repeated visits add nothing.
                         If selectStatement Is Nothing OrElse caseStatement.HasValidTermination OrElse _
-                                selectStatement.ChangeToIfStatements() Then
+                                selectStatement.ChangeToIfStatements Then
                             Continue For
                         End If
                         If Not currentLine.IsValidCaseBlockTerminationLine() Then
@@ -448,7 +448,7 @@ Partial Public Class VBProjectFile
                         Dim endSelectStatement As EndSelectLine = DirectCast(nextLine, EndSelectLine)
                         Dim selectStatement As SelectLine = endSelectStatement.StartingLine
                         If endSelectStatement.HasValidTermination OrElse selectStatement Is Nothing OrElse _
-                                selectStatement.ChangeToIfStatements() Then
+                                selectStatement.ChangeToIfStatements Then
                             Continue For
                         End If
                         ' A line without a parent or grandparent is skipped rather than
@@ -538,7 +538,7 @@ Partial Public Class VBProjectFile
     ''' A new collection is built on each access, holding each file's tokens in VbFiles order.
     ''' Adding to it does not change the files.
     ''' </summary>
-    Default Public Shadows ReadOnly Property AllLogicalTokensOfType(ByVal type As System.Type) As TokenCollection
+    Public Shadows ReadOnly Property AllLogicalTokensOfType(ByVal type As System.Type) As TokenCollection
         Get
             Dim tc As New TokenCollection
             For Each sourceFile As VBFile In VbFiles.Values

@@ -391,15 +391,15 @@ Public Class VariableDefinition
                     If CurrentProject IsNot Nothing AndAlso CurrentProject.IsVS2005OrGreater AndAlso Line IsNot Nothing _
                             AndAlso initial = "null" AndAlso Not Type Is Nothing AndAlso Type.IsTypeNameToken Then
 
-                        Dim tname As String = CType(Type, TypeNameToken)(0, -1).ToUpper
+                        Dim tname As String = CType(Type, TypeNameToken).Name(0, -1).ToUpper
 
                         Dim cline As ClassLine = Line.ContainingClassLine()
                         If Not cline Is Nothing AndAlso Not cline.GenericTypeDefinitions Is Nothing Then
                             Dim gtd As GenericTypeDefinition
                             For Each gtd In cline.GenericTypeDefinitions.Contents
 
-                                If gtd.GenericTypeName(0, -1).ToUpper = tname Then
-                                    initial = "default(" & gtd.GenericTypeName(0, -1) & ")"
+                                If gtd.GenericTypeName.Name(0, -1).ToUpper = tname Then
+                                    initial = "default(" & gtd.GenericTypeName.Name(0, -1) & ")"
                                     Exit For
                                 End If
                             Next

@@ -44,6 +44,21 @@ Partial Public NotInheritable Class WithLine
         Return True
     End Function
 
+    ''' <summary>
+    ''' A With on a plain name (one identifier) is written by prefixing its members with that name;
+    ''' any other expression (a call, New, an indexed or qualified expression) is evaluated once into
+    ''' the with_n variable. Decided on first use.
+    ''' </summary>
+    Public Function ShouldCreateTemporaryVariable() As Boolean
+        If Not ShouldCreateTemporaryVariableSet Then
+            _ShouldCreateTemporaryVariable = Expression Is Nothing OrElse Expression.ContentsCount <> 1 OrElse
+                Not Expression.FirstLogicalToken.IsIdentifierReferenceToken OrElse
+                Expression.FirstLogicalToken.Value.Contains(".")
+            ShouldCreateTemporaryVariableSet = True
+        End If
+        Return _ShouldCreateTemporaryVariable
+    End Function
+
     Public Function WithVariableName() As String
         Return "with_" & WithNbr.ToString
     End Function

@@ -95,6 +95,75 @@ Partial Public Module ModMain
                 Return 4
         End Select
     End Function
+    ''' <summary>
+    ''' Scores how well definition d takes the calling arguments a; the best-scoring overload is
+    ''' chosen. 0 means it can't take them: a routine whose parameter count doesn't fit, or an
+    ''' argument of a type that fits its parameter in no way. Otherwise 1 for the count, plus for
+    ''' each argument 10 for the same type, the ScoreNumericConversion score between numeric
+    ''' types, 2 for another compatible type, and 1 when the argument's type is unknown or the
+    ''' parameter is object. For an extension method the first parameter is the instance, so the
+    ''' arguments start at the second. Scoring stops with 0 once even 10 for every remaining
+    ''' argument could not reach bestScore. term, the reference being resolved, is not needed to
+    ''' score.
+    ''' </summary>
+    Public Function ScoreDefinition(ByVal d As IIdentifierDefinition, ByVal a As ArgumentCollection, ByVal bestScore As Integer, ByVal isExtensionMethod As Boolean, ByVal term As Term) As Integer
+        If d Is Nothing Then Return 0
+        Dim argCount As Integer = 0
+        If a IsNot Nothing Then argCount = a.ContentsCount
+        Dim first As Integer = If(isExtensionMethod, 1, 0)
+        Dim defs As ArgumentDefinitionCollection = Nothing
+        If d.HasArguments() Then defs = d.Arguments
+        If defs Is Nothing OrElse defs.ContentsCount <= first Then
+            Return If(argCount = 0, 1, 0)
+        End If
+        If Not defs.CompatibleWithCount(argCount + first) Then Return 0
+
+        Dim score As Integer = 1
+        For i As Integer = 0 To argCount - 1
+            Dim def As ArgumentDefinition = CType(defs(Math.Min(i + first, defs.ContentsCount - 1)), ArgumentDefinition)
+            Dim defType As String = def.TypeToTargetLanguage()
+            Dim isGuess As Boolean = False
+            Dim argType As String = CType(a(i), CallingArgumentTokenCollection).TypeToTargetType(isGuess)
+            ' A ParamArray parameter takes single elements unless one array is passed for it.
+            If def.IsParamArray AndAlso defType IsNot Nothing AndAlso defType.EndsWith("[]") AndAlso
+                    Not (argType IsNot Nothing AndAlso argType.EndsWith("[]")) Then
+                defType = defType.Substring(0, defType.Length - 2).Trim
+            End If
+
+            Dim argScore As Integer
+            If argType Is Nothing OrElse argType = "" OrElse isGuess OrElse IsObjectType(defType) Then
+                argScore = If(argType = defType, 10, 1)
+            ElseIf argType = defType Then
+                argScore = 10
+            ElseIf IsNumericType(argType) AndAlso IsNumericType(defType) AndAlso ScoredNumericTypes.Contains(NumericTypeKey(argType)) Then
+                argScore = ScoreNumericConversion(NumericTypeKey(argType), NumericTypeKey(defType))
+            ElseIf def.CompatibleWithArgType(argType) Then
+                argScore = 2
+            Else
+                Return 0
+            End If
+            score += argScore
+            If score + (argCount - 1 - i) * 10 < bestScore Then Return 0
+        Next
+        Return score
+    End Function
+
+    ''' <summary>
+    ''' The argument types ScoreNumericConversion knows.
+    ''' </summary>
+    Private ReadOnly ScoredNumericTypes As New List(Of String) From {
+        "INT", "INT32", "INTEGER", "INT16", "SHORT", "UINT16", "USHORT", "DOUBLE", "FLOAT",
+        "SINGLE", "LONG", "INT64", "DECIMAL", "UINT", "UINT32", "UINT64", "ULONG"}
+
+    ''' <summary>
+    ''' A type name as ScoreNumericConversion compares it: upper case, without "SYSTEM.".
+    ''' </summary>
+    Private Function NumericTypeKey(ByVal typeStr As String) As String
+        Dim s As String = typeStr.Trim.ToUpper
+        If s.StartsWith("SYSTEM.") Then s = s.Substring(7)
+        Return s
+    End Function
+
     Public Function IsStringType(ByVal typeStr As String) As Boolean
 
         ' Matching is exact and case-sensitive, with no prefix stripping, so "String" or "STRING"

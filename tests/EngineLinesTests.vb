@@ -1,0 +1,94 @@
+Imports vbtocs
+
+''' <summary>
+''' LogicalLine and the line and token classes: what the classifiers build from a VB line, the
+''' links between lines, implicit continuation and the C# of the line kinds.
+''' </summary>
+Public Class EngineLinesTests
+
+    Private Shared Function ParsedFile(ParamArray lines As String()) As VBFile
+        Dim p As New VBScriptProject()
+        p.VisualStudioVersion = VisualStudioVersionEnum.VS2019
+        ModMain.CurrentProject = p
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "EngineLinesTests_" & Guid.NewGuid.ToString("N") & ".vb")
+        IO.File.WriteAllLines(path, lines)
+        Try
+            Dim f As New VBFile(path, p)
+            f.Parse()
+            Return f
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Function
+
+    Private Shared Function Line(f As VBFile, text As String) As LogicalLine
+        Return f.AllLogicalLines.Contents.Cast(Of LogicalLine).First(Function(l) l.Text.Trim = text)
+    End Function
+
+    <Fact>
+    Public Sub LinesKnowTheirContainersAndNeighbours()
+        Dim f = ParsedFile("Namespace N",
+                           "    Public Class C",
+                           "        Public Sub M()",
+                           "            Select Case x",
+                           "                Case 1",
+                           "                    With y",
+                           "                        .Z = 1",
+                           "                    End With",
+                           "            End Select",
+                           "        End Sub",
+                           "    End Class",
+                           "End Namespace")
+        Dim inner = Line(f, ".Z = 1")
+        Assert.IsType(Of AssignmentLine)(inner)
+        Assert.IsType(Of WithLine)(inner.Parent)
+        Assert.Same(Line(f, "Select Case x"), inner.ContainingSelectLine)
+        Assert.Same(Line(f, "Public Sub M()"), inner.ContainingRoutineLine)
+        Assert.Same(Line(f, "Public Class C"), inner.ContainingClassLine(Nothing))
+        Assert.Null(inner.ContainingClassLine(Line(f, "Public Sub M()")))
+        Assert.Equal("N", inner.CurrentNamespace)
+        Assert.Equal("N.C", Line(f, "Public Class C").FullyQualifiedName)
+        Assert.Same(inner, Line(f, "With y").NextLogicalLine)
+        Assert.Same(Line(f, "Case 1"), inner.Parent.PreviousSigificantLine)
+    End Sub
+
+    <Fact>
+    Public Sub QueryWordsContinueALineOnlyInsideAQuery()
+        Dim f = ParsedFile("Public Sub M()",
+                           "    Dim q = From a In b",
+                           "            Where a > 1",
+                           "            Select a",
+                           "    If q Is Nothing Then",
+                           "    End If",
+                           "    Select Case 1",
+                           "    End Select",
+                           "End Sub")
+        Dim kinds = f.AllLogicalLines.Contents.Select(Function(l) l.GetType.Name).ToArray
+        Assert.Equal({"SubLine", "VariableDeclarationLine", "IfThenLine", "EndIfLine", "SelectLine", "EndSelectLine", "EndSubLine"}, kinds)
+    End Sub
+
+    <Fact>
+    Public Sub SnippetLinesConvertToCSharp()
+        Dim prj As New VBScriptProject({"Public Class C",
+                                        "    Public Sub M(n As Integer)",
+                                        "        Select Case n",
+                                        "            Case 1",
+                                        "                n = 2",
+                                        "            Case Else",
+                                        "                n = 3",
+                                        "        End Select",
+                                        "        AddHandler Me.Disposed, AddressOf M2",
+                                        "        Dim b = &B101",
+                                        "    End Sub",
+                                        "End Class"})
+        prj.VisualStudioVersion = VisualStudioVersionEnum.VS2019
+        ModMain.CurrentProject = prj
+        prj.DoConversion()
+        Dim cs = prj.ConvertedText.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(s) s.Trim).ToArray
+        Dim i = Array.IndexOf(cs, "switch (n)")
+        Assert.Equal({"{", "case 1:", "n = 2;", "break;", "default:", "n = 3;", "break;", "}"}, cs.Skip(i + 1).Take(8).ToArray)
+        Assert.Contains("this.Disposed += M2;", cs)
+        Assert.Contains(cs, Function(s) s.EndsWith(" b = 0b101;"))
+    End Sub
+
+End Class
