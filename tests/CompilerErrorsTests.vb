@@ -81,7 +81,7 @@ Public Class CompilerErrorsTests
             p.Directory = m_Folder & Path.DirectorySeparatorChar
             p.TargetDirectory = Path.Combine(m_Folder, "CS") & Path.DirectorySeparatorChar
             Directory.CreateDirectory(p.TargetDirectory)
-            CurrentProject = p
+            ModMain.CurrentProject = p
             Dim f As New VBFile(vbPath, p)
             p.VbFiles.Add("FORM1.VB", f)
             f.TargetLines = New TargetLineCollection
@@ -111,7 +111,7 @@ Public Class CompilerErrorsTests
             Assert.False(p.Compiler.FixProject(False))
             Assert.Equal("CS0127|2|5|        return 1;", ExecSqlReturnFirstString("select ErrorNumber || '|' || PassNbr || '|' || LineNbr || '|' || BeforeLineText from CompilerError"))
         Finally
-            CurrentProject = Nothing
+            ModMain.CurrentProject = Nothing
             CloseDatabase()
             ApplicationSettings.DatabaseLocation = ""
         End Try

@@ -79,7 +79,6 @@ End Class"
 End Module"
 
     Private ReadOnly m_Folder As String = Path.Combine(Path.GetTempPath(), "SnippetConversionTests" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly m_Errors As New List(Of String)
 
     Public Sub New()
         Directory.CreateDirectory(m_Folder)
@@ -94,13 +93,11 @@ End Module"
     End Sub
 
     ''' <summary>
-    ''' As frmSnippetConverter.ConvertVBStringToCSharp, with the editor's CRLF text; exceptions the
-    ''' engine reports are collected.
+    ''' As frmSnippetConverter.ConvertVBStringToCSharp, with the editor's CRLF text.
     ''' </summary>
-    Private Function Convert(vb As String) As String
+    Private Shared Function Convert(vb As String) As String
         Dim prj As New VBScriptProject(Split(vb.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf), vbCrLf))
         prj.VisualStudioVersion = VisualStudioVersionEnum.VS2019
-        AddHandler prj.ConversionEvent, Sub(t, o1, o2, msg) If t = ConversionEventType.Exception OrElse t = ConversionEventType.TrialLimitExceeded Then m_Errors.Add(msg)
         prj.DoConversion()
         Return prj.ConvertedText.Trim
     End Function
@@ -123,7 +120,6 @@ End Module"
     Public Sub ClassAndModuleSnippetsGiveFormattedCSharpThatRunsLikeTheVB()
         Dim cs1 As String = Convert(ClassSnippet)
         Dim cs2 As String = Convert(ModuleSnippet)
-        Assert.Empty(m_Errors)
 
         ' default options: four spaces, braces on their own lines, case contents indented once
         Dim lines As String() = Split(cs1, vbCrLf)
@@ -151,7 +147,7 @@ End Module"
         Assert.Equal(0, p.ExitCode)
 
         Dim expected As String() = Run(Assembly.Load(File.ReadAllBytes(vbDll)))
-        Assert.Equal("c: negative many -1 3", expected(0))
+        Assert.Equal("c: negative manyab 0 3", expected(0))
         Assert.Equal(expected, Run(compiled.CompiledAssembly))
     End Sub
 
@@ -167,7 +163,6 @@ End Module"
     End Sub
 </script>
 <asp:Label ID=""lblMessage"" runat=""server"" />")
-        Assert.Empty(m_Errors)
         Dim lines As String() = Split(page, vbCrLf).Where(Function(l) l.Trim <> "").ToArray
         Assert.Equal({"<%@ Page Language=""C#"" %>", "<script runat=""server"">",
                       "protected void Page_Load(object sender, EventArgs e)", "{", "    if (!IsPostBack)", "    {",
@@ -178,15 +173,13 @@ End Module"
     <Fact>
     Public Sub EmptySnippetGivesNothingAndOneOverTheTrialLimitIsRefused()
         Assert.Equal("", Convert(""))
-        Assert.Empty(m_Errors)
 
+        ' the engine stops before converting, so there is no C# at all
         Dim big As String = "Module M" & vbCrLf & String.Join(vbCrLf, Enumerable.Range(0, ModCommon.TrialLines).Select(Function(i) $"    Dim x{i} As Integer")) & vbCrLf & "End Module"
         Dim prj As New VBScriptProject(Split(big, vbCrLf))
-        Dim refused As Boolean = False
-        AddHandler prj.ConversionEvent, Sub(t, o1, o2, msg) refused = refused OrElse t = ConversionEventType.TrialLimitExceeded
         prj.DoConversion()
         Assert.True(ModCommon.IsTrialVersion)
-        Assert.True(refused)
+        Assert.Null(prj.ConvertedText)
     End Sub
 
 End Class

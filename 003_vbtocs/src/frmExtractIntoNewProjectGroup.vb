@@ -70,7 +70,7 @@ Public Class frmExtractIntoNewProjectGroup
                     ' Like must match the whole file text, so criteria need surrounding * to find
                     ' text anywhere; both sides are uppercased, so case is ignored.
                     If ReadFileToString(projectName).ToUpper Like extractCriteria Then
-                        InsertProjectGroupProject(targetProjectGroupName, FindProject(projectName))
+                        InsertProjectGroupProject(targetProjectGroupName, ModDatabaseCommon.FindProject(projectName))
                         lblNbrTargetProjects.Text = CInt(lblNbrTargetProjects.Text) + 1
                     End If
                 Else
@@ -85,7 +85,7 @@ Public Class frmExtractIntoNewProjectGroup
                         Dim vbLines() As String = ReadFileToString(projectDirectory & vbFileName).Split(vbCr)
                         For Each line As String In vbLines
                             If VBLineMatch(line, extractCriteria) Then
-                                InsertProjectGroupProject(targetProjectGroupName, FindProject(projectName))
+                                InsertProjectGroupProject(targetProjectGroupName, ModDatabaseCommon.FindProject(projectName))
                                 lblNbrTargetProjects.Text = CInt(lblNbrTargetProjects.Text) + 1
                                 lblNbrSourceVbLines.Text = CInt(lblNbrSourceVbLines.Text) + vbLines.Length
                                 ' Leaves the remaining files of this project unread, so a project

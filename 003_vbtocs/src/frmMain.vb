@@ -10,6 +10,7 @@ Public Class frmMain
             SetLanguageName(chCsLines)
             SetLanguageName(chErrors)
             ShowLicenceState()
+            LoadRecentProjects()
         Catch ex As Exception
             HandleException(ex)
         End Try
@@ -21,7 +22,7 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Reloaded on each activation, so conversions made in other windows show on return.
+    ''' Reloaded on each return to the window, so conversions made in other windows show.
     ''' </summary>
     Private Sub frmMain_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         LoadRecentProjects()

@@ -120,9 +120,9 @@ Public Class CallingArgumentTokenCollection
                 End If
 
                 ' A ParamArray takes each argument as one element, so the element type is matched,
-                ' e.g. "System.Object[]" becomes "System.Object". A string passed to a Char array
-                ' ParamArray keeps the array type.
-                If argDef.IsParamArray AndAlso argType Like "*[]" Then
+                ' e.g. "System.Object[]" becomes "System.Object", unless one array is passed for
+                ' it. A string passed to a Char array ParamArray keeps the array type.
+                If argDef.IsParamArray AndAlso argType Like "*[]" AndAlso Not calType Like "*[]" Then
                     If Not (calType = "string" AndAlso argType = "System.Char[]") Then
                         argType = Left(argType, argType.Length - 2)
                     End If

@@ -38,7 +38,7 @@ Public Class EndUsingLine
             Return "}"
         End If
         For Each d As UsingDefinition In lout.Definitions.Contents
-            sb.AppendLine("}")
+            sb.Append("}").Append(vbCrLf)
         Next
         Return sb.ToString
     End Function

@@ -353,7 +353,7 @@ Public NotInheritable Class ExternalAssembly
           Dim FileName As String = ModFileName()
 
           If File.Exists(FileName) Then
-            Dim names() As String = Split(ReadFileToString(FileName), vbCrLf)
+            Dim names() As String = Split(ReadFileToString(FileName).Replace(vbCrLf, vbLf), vbLf)
             For Each name As String In names
               If name.Length > 0 Then
                 Dim t As Type = Assembly.GetType(name)
@@ -501,7 +501,7 @@ FINISH_NAMESPACE_MATCHING:
 
           Try
             If File.Exists(FileName) Then
-              Dim names() As String = Split(ReadFileToString(FileName), vbCrLf)
+              Dim names() As String = Split(ReadFileToString(FileName).Replace(vbCrLf, vbLf), vbLf)
               For Each name As String In names
                 If name.Length > 0 Then
                   Dim nameU As String = name.ToUpper

@@ -2644,6 +2644,10 @@ ContinueIsYieldKeyword:
 								If Not forArray AndAlso Not def.IsRoutineNameToken AndAlso (Me.PrevLogicalToken Is Nothing OrElse Not Me.PrevLogicalToken.IsNewToken) AndAlso (def.Type Is Nothing OrElse Not def.Type.IsTypeNameToken OrElse CType(def.Type, TypeNameToken).Value.ToUpper <> "FUNC") Then
 									forArray = True
 								End If
+								' so are inferred lambda variables, which are given a delegate type
+								If forArray AndAlso def.IsVariableNameToken AndAlso CType(def, VariableNameToken).Definition IsNot Nothing AndAlso CType(def, VariableNameToken).Definition.DelegateType <> "" Then
+									forArray = False
+								End If
 							End If
 						End If
 						If Not forArray Then

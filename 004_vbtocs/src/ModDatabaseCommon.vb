@@ -150,8 +150,8 @@ Public Module ModDatabaseCommon
 
     Public Function InsertProject(ByVal fileName As String, Optional ByVal overrideVsVersion As VisualStudioVersionEnum = VisualStudioVersionEnum.Undetermined) As Integer
         Try
-            ' With no backslash, the whole string is taken as the file name.
-            Dim vals() As String = Split(fileName, "\")
+            ' With no backslash or slash, the whole string is taken as the file name.
+            Dim vals() As String = fileName.Split("\"c, "/"c)
             Dim onlyFileName As String = vals(UBound(vals))
             Dim vsVersion As VisualStudioVersionEnum
             ' An explicit version wins. Otherwise the version is read from the project file

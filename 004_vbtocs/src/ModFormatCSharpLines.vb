@@ -1,4 +1,4 @@
-Module ModFormatCSharpLines
+Public Module ModFormatCSharpLines
     Private IndentStrings As New Hashtable
 
     ''' <summary>

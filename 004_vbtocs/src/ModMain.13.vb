@@ -127,8 +127,9 @@ Partial Public Module ModMain
                 Select Case cch
 
                     Case "$"c
-                        ' Process "$" if outside of a string
-                        If nextCh <> """"c OrElse inString Then Continue For
+                        ' Process "$" if outside of a string; any other "$" (as in the $_MLL0_
+                        ' lambda markers) is kept
+                        If nextCh <> """"c OrElse inString Then s = s & cch : Continue For
 
                         '  We've encountered $"...
                         ' Expand it.

@@ -86,11 +86,9 @@ Public Class StatementTokenCollection
 	Public Function ConvertToType(ByVal toType As IIdentifierDefinition) As String
 		Dim s As String = MyClass.ToTargetLanguage()
 		If toType IsNot Nothing AndAlso Not toType.IsTypeNameToken Then toType = toType.Type
-		If toType Is Nothing Then Return s
-		' Every value converts to object by itself (an unresolved target is typed object, too).
-		Dim target As String = CType(toType, IVBConverterObject).ToTargetLanguage()
-		If IsObjectType(target) Then Return s
-		Return ModMain.ConvertToType(s, target, TypeToTargetType())
+		' Unless ConvertTypesDuringConversion is set, the callers convert the text themselves.
+		If toType Is Nothing OrElse Not ConvertTypesDuringConversion Then Return s
+		Return ModMain.ConvertToType(s, CType(toType, IVBConverterObject).ToTargetLanguage(), TypeToTargetType())
 	End Function
 
 	Public Overridable Function TypeToTargetType(Optional ByRef isGuess As Boolean = False) As String

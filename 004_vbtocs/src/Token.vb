@@ -79,6 +79,8 @@ Public MustInherit Class Token
     End Sub
     Public Sub RemoveFromIdentifierReferenceTokens()
         Try
+            ' a line parsed from a string on its own (no project) registered nothing
+            If Me.LogicalLine.Project Is Nothing Then Exit Sub
             Dim ht As Hashtable = Me.LogicalLine.Project.IdentifierReferenceTokens.Contents
             If ht.Contains(Me) Then
                 ht.Remove(Me)

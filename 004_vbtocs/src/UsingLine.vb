@@ -35,11 +35,11 @@ Public Class UsingLine
         ' Each definition gets its own nested using header and brace, e.g. two definitions give
         ' "using (a)", "{", "using (b)", "{". Only the last brace has no newline after it.
         For Each usingDef As UsingDefinition In Definitions.Contents
-            builder.AppendLine("using (" + usingDef.ToTargetLanguage() + ")")
+            builder.Append("using (" + usingDef.ToTargetLanguage() + ")").Append(vbCrLf)
             If i = Definitions.ContentsCount - 1 Then
                 builder.Append("{")
             Else
-                builder.AppendLine("{")
+                builder.Append("{").Append(vbCrLf)
             End If
             i += 1
         Next

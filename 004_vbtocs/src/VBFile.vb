@@ -325,8 +325,9 @@ Public Class VBFile
             Dim lambdaText As String = String.Join(vbCrLf, body)
             Dim n As Integer = MultiLineLambdaTokens.Count
             MultiLineLambdaTokens.Add(New MultiLineLambdaToken(New MllVbFile(lambdaText, Me), lambdaText))
-            ' the statement goes on after "End Function" on the line where the lambda started
-            lines(endLine) = lines(i).Substring(0, startCol) & "$_MLL" & n & "_" & lines(endLine).Substring(endCol)
+            ' the statement goes on after "End Function" on the line where the lambda started;
+            ' PhysicalLine reads the marker with one character (here a space) after it
+            lines(endLine) = lines(i).Substring(0, startCol) & "$_MLL" & n & "_ " & lines(endLine).Substring(endCol)
             i = endLine
         End While
         text = String.Join(vbCrLf, result)

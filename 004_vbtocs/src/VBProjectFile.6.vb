@@ -392,7 +392,7 @@ Partial Public Class VBProjectFile
                     projectFileName &= "csproj"
                 End If
                 ' Only the file name is returned, without its folder.
-                Dim parts As String() = Split(projectFileName, "\")
+                Dim parts As String() = projectFileName.Split("\"c, "/"c)
                 Return parts(UBound(parts))
             End If
         End Get

@@ -361,7 +361,7 @@ Partial Public Class VBProjectFile
         End If
 
         ' A trailing backslash is needed because TargetFileName is appended directly.
-        If Right(Me.TargetDirectory, 1) <> "\" Then
+        If Right(Me.TargetDirectory, 1) <> "\" AndAlso Right(Me.TargetDirectory, 1) <> "/" Then
             Me.TargetDirectory &= "\"
         End If
 

@@ -69,7 +69,7 @@ Partial Public Class VBProjectFile
     Private ToolsVersion As String 'c14.12
     Public TargetDirectory As String 'c14.14
     Public OverrideTargetFolder As Boolean 'c14.14
-    Private FileContents As String
+    Private FileContents As String = ""
     Public CrossReferenceFileThread As System.Threading.Thread
     Public MyType As String
     Public TargetFrameworkVersion As String

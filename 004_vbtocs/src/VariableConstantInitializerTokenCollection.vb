@@ -31,6 +31,14 @@ Public Class VariableConstantInitializerTokenCollection
     End Function
 
     ''' <summary>
+    ''' A made-up default value (LiteralValue) is already of the definition's type.
+    ''' </summary>
+    Public Overrides Function TypeToTargetType(Optional ByRef isGuess As Boolean = False) As String
+        If LiteralValue IsNot Nothing AndAlso Definition IsNot Nothing Then Return Definition.TypeToTargetLanguage()
+        Return MyBase.TypeToTargetType(isGuess)
+    End Function
+
+    ''' <summary>
     ''' The VB element type of an array literal such as "{1, 2, 3}" (Integer): the type all top-level
     ''' elements share, or Object when they differ or none can be told.
     ''' </summary>

@@ -232,6 +232,10 @@ Namespace ActiproSoftware.SyntaxEditor
         ''' <summary>Kept as set: the editor always scrolls itself with its own scroll bars.</summary>
         Public Property AutoScroll As Boolean
 
+        ''' <summary>Spaces are painted as middle dots and tabs with an arrow while these are set.</summary>
+        Public Property WhitespaceSpacesVisible As Boolean
+        Public Property WhitespaceTabsVisible As Boolean
+
         Public Property WordWrap As WordWrapType
             Get
                 Return m_WordWrap
@@ -516,6 +520,8 @@ Namespace ActiproSoftware.SyntaxEditor
                         Dim x2 = left + TextWidth(g, format, text.Substring(0, upTo)) + If(selEnd > r.StartOffset + r.Length, SpaceWidth(), 0)
                         g.FillRectangle(SystemBrushes.Highlight, x1, y, x2 - x1, lh)
                     End If
+                    If WhitespaceSpacesVisible Then text = text.Replace(" ", ChrW(&HB7))
+                    If WhitespaceTabsVisible Then text = text.Replace(vbTab, ChrW(&H2192) & vbTab)
                     g.DrawString(text, Font, textBrush, left, y, format)
                     If r.FirstOfLine AndAlso Not line.BorderTopColor.IsEmpty Then
                         Using p As New Pen(line.BorderTopColor)
