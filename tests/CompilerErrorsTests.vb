@@ -15,6 +15,7 @@ Public Class CompilerErrorsTests
 
     Public Sub New()
         Directory.CreateDirectory(m_Folder)
+        ApplicationSettings.SettingsFileName = Path.Combine(m_Folder, "Settings.xml")
         m_Project.TargetDirectory = m_Folder & Path.DirectorySeparatorChar
         m_Project.VbFiles.Add("FORM1.VB", m_File)
     End Sub

@@ -12,6 +12,7 @@ Public Class DatabaseTests
 
     Public Sub New()
         Directory.CreateDirectory(m_Folder)
+        ApplicationSettings.SettingsFileName = Path.Combine(m_Folder, "Settings.xml")
         ApplicationSettings.DatabaseLocation = m_Folder & Path.DirectorySeparatorChar
         ApplicationSettings.IsSqlServer = False
         WithinAMinute(Sub() Assert.True(OpenDatabase()))

@@ -12,6 +12,7 @@ Public Class ProjectConversionTests
 
     Public Sub New()
         Directory.CreateDirectory(m_Folder)
+        ApplicationSettings.SettingsFileName = Path.Combine(m_Folder, "Settings.xml")
         ApplicationSettings.DatabaseLocation = m_Folder & Path.DirectorySeparatorChar
         ApplicationSettings.IsSqlServer = False
         Assert.True(OpenDatabase())

@@ -14,7 +14,7 @@ Public Class SharedLayerTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        ApplicationSettings.SettingsFileName = ""
+        ApplicationSettings.SettingsFileName = Path.Combine(Path.GetTempPath(), "vbtocs-tests-Settings.xml")
         Directory.Delete(m_Folder, True)
     End Sub
 

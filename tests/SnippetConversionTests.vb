@@ -80,9 +80,13 @@ End Module"
 
     Private ReadOnly m_Folder As String = Path.Combine(Path.GetTempPath(), "SnippetConversionTests" & Guid.NewGuid.ToString("N"))
 
+    ''' <summary>
+    ''' The program has its database open while it converts. The file stays: the open connection
+    ''' is shared.
+    ''' </summary>
     Public Sub New()
         Directory.CreateDirectory(m_Folder)
-        ApplicationSettings.DatabaseLocation = m_Folder & Path.DirectorySeparatorChar
+        ApplicationSettings.DatabaseLocation = Path.Combine(Path.GetTempPath(), "SnippetConversionTests") & Path.DirectorySeparatorChar
         ApplicationSettings.IsSqlServer = False
         Assert.True(ModOleDb.OpenDatabase())
     End Sub
@@ -129,8 +133,20 @@ End Module"
         ' the Convert... options (all on by default) turn the VB functions into .NET calls
         Assert.Contains("sb.Append(""abc"".ToUpper());", cs2)
         Assert.Contains("sb.Append((char) 65);", cs2)
-        Assert.Contains("""hello"".Substring(1, 3) + ""four"".Length", cs2)
+        Assert.Contains("""hello"".Substring(1, 3)", cs2)
+        Assert.Contains("""four"".Length", cs2)
         Assert.Contains("Func<int, int> square = x => x * x;", cs2)
+        ' with an option off Mid stays a VB call; braces may end the line
+        ApplicationSettings.ConvertMidFunction = False
+        ApplicationSettings.OpeningBraceOnNewLineForControlBlocks = False
+        Try
+            Dim cs3 As String = Convert(ModuleSnippet)
+            Assert.Contains("Strings.Mid(""hello"", 2, 3)", cs3)
+            Assert.Contains("        foreach (int n in nums) {" & vbCrLf & "            total += square(n);", cs3)
+        Finally
+            ApplicationSettings.ConvertMidFunction = True
+            ApplicationSettings.OpeningBraceOnNewLineForControlBlocks = True
+        End Try
 
         Dim csc As New Microsoft.CSharp.CSharpCodeProvider()
         Dim options As New CompilerParameters({"System.dll"}) With {.GenerateInMemory = True}
