@@ -44,7 +44,7 @@ Public Class SnippetConversionTests
             Case Else
                 result = result & "" many""
         End Select
-        Dim total As Integer = 0
+        Dim total As Integer = 0 ' sum
         For i As Integer = 1 To n
             total = total + i
         Next
@@ -70,22 +70,27 @@ End Class"
         End With
         Dim nums() As Integer = {3, 1, 2}
         Dim square As Func(Of Integer, Integer) = Function(x) x * x
+        Dim twice As Func(Of Integer, Integer) = Function(x)
+                                                     Return x * 2
+                                                 End Function
         Dim total As Integer = 0
         For Each n As Integer In nums
             total += square(n)
         Next
         result = sb.ToString() & Mid(""hello"", 2, 3) & Len(""four"") & nums(2) & total
+        result = $""{result} {twice(total)}""
     End Sub
 End Module"
 
     Private ReadOnly m_Folder As String = Path.Combine(Path.GetTempPath(), "SnippetConversionTests" & Guid.NewGuid.ToString("N"))
 
     ''' <summary>
-    ''' The program has its database open while it converts. The file stays: the open connection
-    ''' is shared.
+    ''' The program has its database open while it converts, and knows the frameworks installed
+    ''' (InitializeDllData). The file stays: the open connection is shared.
     ''' </summary>
     Public Sub New()
         Directory.CreateDirectory(m_Folder)
+        ModCommon.DetectDotNetFrameworkVersionsInstalled()
         ApplicationSettings.DatabaseLocation = Path.Combine(Path.GetTempPath(), "SnippetConversionTests") & Path.DirectorySeparatorChar
         ApplicationSettings.IsSqlServer = False
         Assert.True(ModOleDb.OpenDatabase())
@@ -125,11 +130,12 @@ End Module"
         Dim cs1 As String = Convert(ClassSnippet)
         Dim cs2 As String = Convert(ModuleSnippet)
 
-        ' default options: four spaces, braces on their own lines, case contents indented once
+        ' default options: four spaces, braces on their own lines, case contents indented once;
+        ' a comment stays at the end of its line
         Dim lines As String() = Split(cs1, vbCrLf)
         Dim sw As Integer = Array.IndexOf(lines, "        switch (n)")
         Assert.Equal({"        {", "            case 1:", "                result = result + "" one"";", "                break;"}, lines.Skip(sw + 1).Take(4).ToArray)
-        Assert.Equal({"        }", "        int total = 0;"}, lines.Skip(Array.IndexOf(lines, "            default:") + 3).Take(2).ToArray)
+        Assert.Equal({"        }", "        int total = 0; // sum"}, lines.Skip(Array.IndexOf(lines, "            default:") + 3).Take(2).ToArray)
         ' the Convert... options (all on by default) turn the VB functions into .NET calls
         Assert.Contains("sb.Append(""abc"".ToUpper());", cs2)
         Assert.Contains("sb.Append((char) 65);", cs2)
@@ -195,7 +201,7 @@ End Module"
         Dim prj As New VBScriptProject(Split(big, vbCrLf))
         prj.DoConversion()
         Assert.True(ModCommon.IsTrialVersion)
-        Assert.Null(prj.ConvertedText)
+        Assert.True(String.IsNullOrEmpty(prj.ConvertedText))
     End Sub
 
 End Class

@@ -64,18 +64,17 @@ Public Class frmCompactDatabase
 			End If
 			
 			Status("Closing Database")
-			' Closed first so the external compact step can open the file.
+			' Closed first so the compact step has the file to itself.
 			CloseDatabase()
 
             Status("Compacting Database")
-            Dim compact As New System.Diagnostics.Process()
-            compact.StartInfo.FileName = "c:\program files (x86)\microsoft Office\Office14\MSACCESS.EXE"
-            compact.StartInfo.WorkingDirectory = "c:\program files (x86)\microsoft Office\Office14\"
-            ' Quoted so a path with spaces stays one argument.
-            compact.StartInfo.Arguments = Chr(34) & DatabaseFileName() & Chr(34) & " /compact"
-            compact.Start()
-            ' Waits so the size is read only after compacting ends.
-            compact.WaitForExit()
+            ' The database is SQLite: VACUUM rewrites the file in place, on a connection of its own.
+            Using compact As New Mono.Data.Sqlite.SqliteConnection(AccessConnectionString())
+                compact.Open()
+                Using cmd As New Mono.Data.Sqlite.SqliteCommand("VACUUM", compact)
+                    cmd.ExecuteNonQuery()
+                End Using
+            End Using
 
             lblSizeAfterCompression.Text = DatabaseFileSizeAsString()
 

@@ -1,8 +1,8 @@
-Imports System.Data.OleDb
+Imports Mono.Data.Sqlite
 
 Public Class frmCopyAccessToSqlServer
-    Dim accessCon As New OleDbConnection(AccessConnectionString())
-    Dim sqlCon As New OleDbConnection(SqlServerConnectionString())
+    Dim accessCon As New SqliteConnection(AccessConnectionString())
+    Dim sqlCon As New SqliteConnection(SqlServerConnectionString())
     Dim connectionsOpen As Boolean = False
 
     Private Sub frmCopyAccessToSqlServer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -39,13 +39,13 @@ Public Class frmCopyAccessToSqlServer
         Dim schema As DataTable
         Dim ignoreTables As String = ""
 
-        schema = accessCon.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
+        schema = accessCon.GetSchema("Tables")
         lvTables.Items.Clear()
 
         Dim sql As String
         sql = "select table_name from information_schema.tables where TABLE_TYPE = 'BASE TABLE' order by table_name"
-        Dim cmd As New OleDbCommand(sql, sqlCon)
-        Dim rdr As OleDbDataReader = cmd.ExecuteReader
+        Dim cmd As New SqliteCommand(SqlServer.SqlServerStandIn.Sql(sqlCon, sql), sqlCon)
+        Dim rdr As SqliteDataReader = cmd.ExecuteReader
         Do While rdr.Read
             Dim item As New ListViewItem(rdr.GetString(0))
 
@@ -57,7 +57,7 @@ Public Class frmCopyAccessToSqlServer
             ' Brackets let table names with spaces or reserved words through; NOLOCK counts
             ' without waiting on other sessions' locks.
             sql = "select count(*) from [" & item.Text & "] with (nolock)"
-            Dim cmd2 As New OleDbCommand(sql, sqlCon)
+            Dim cmd2 As New SqliteCommand(SqlServer.SqlServerStandIn.Sql(sqlCon, sql), sqlCon)
             rdr = cmd2.ExecuteReader
             rdr.Read()
             Dim rows As Integer = rdr.GetInt32(0)
@@ -73,7 +73,7 @@ Public Class frmCopyAccessToSqlServer
         Dim schema As DataTable
         Dim ignoreTables As String = ""
 
-        schema = accessCon.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
+        schema = accessCon.GetSchema("Tables")
         lvTables.Items.Clear()
         For Each row As DataRow In schema.Rows
             Dim tableName As String = CStr(row(2))
@@ -92,8 +92,8 @@ Public Class frmCopyAccessToSqlServer
 
         For Each item As ListViewItem In lvTables.Items
             Dim sql As String = "select count(*) from " & item.Text
-            Dim cmd As New OleDbCommand(sql, accessCon)
-            Dim rdr As OleDbDataReader = cmd.ExecuteReader
+            Dim cmd As New SqliteCommand(SqlServer.SqlServerStandIn.Sql(accessCon, sql), accessCon)
+            Dim rdr As SqliteDataReader = cmd.ExecuteReader
             rdr.Read()
             Dim rows As Integer = rdr.GetInt32(0)
             rdr.Close()
@@ -122,12 +122,12 @@ Public Class frmCopyAccessToSqlServer
     Private Function TargetTableExists(ByVal tableName As String) As Boolean
         If CopyToSqlServer() Then
             Dim sql As String
-            ' OLE DB parameters are positional on "?", so the name given to AddWithValue is not
+            ' Parameters are positional on "?", so the name given to AddWithValue is not
             ' used in matching.
             sql = "select count(*) from information_schema.tables where table_name=?"
-            Dim cmd2 As New OleDbCommand(sql, sqlCon)
+            Dim cmd2 As New SqliteCommand(SqlServer.SqlServerStandIn.Sql(sqlCon, sql), sqlCon)
             cmd2.Parameters.AddWithValue("table_name", tableName)
-            Dim rdr As OleDbDataReader = cmd2.ExecuteReader
+            Dim rdr As SqliteDataReader = cmd2.ExecuteReader
             rdr.Read()
             Dim rows As Integer = rdr.GetInt32(0)
             rdr.Close()
@@ -155,9 +155,9 @@ Public Class frmCopyAccessToSqlServer
             ' the copy goes on over the remaining rows.
             sql = "truncate table [" & tableName & "]"
         Else
-            sql = "delete * from [" & tableName & "]"
+            sql = DELETE_COMMAND & " from [" & tableName & "]"
         End If
-        Dim cmd As New OleDbCommand(sql, TargetConnection())
+        Dim cmd As New SqliteCommand(SqlServer.SqlServerStandIn.Sql(TargetConnection(), sql), TargetConnection())
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
@@ -165,12 +165,12 @@ Public Class frmCopyAccessToSqlServer
         End Try
     End Sub
 
-    Private Function TargetConnection() As OleDbConnection
+    Private Function TargetConnection() As SqliteConnection
         If CopyToSqlServer() Then Return sqlCon
         Return accessCon
     End Function
 
-    Private Function SourceConnection() As OleDbConnection
+    Private Function SourceConnection() As SqliteConnection
         If CopyToSqlServer() Then Return accessCon
         Return sqlCon
     End Function
@@ -206,19 +206,19 @@ Public Class frmCopyAccessToSqlServer
             If CopyToSqlServer() Then
                 item.SubItems(2).Text = "Turn on IDENTITY_INSERT"
                 Dim sql As String = "SET IDENTITY_INSERT [" & tableName & "] ON"
-                Dim cmd1 As New OleDbCommand(sql, sqlCon)
+                Dim cmd1 As New SqliteCommand(SqlServer.SqlServerStandIn.Sql(sqlCon, sql), sqlCon)
                 cmd1.ExecuteNonQuery()
             End If
 
             item.SubItems(2).Text = "Copying rows"
             Dim selectSql As String = "select * from [" & tableName & "]"
-            Dim selectCmd As New OleDbCommand(selectSql, SourceConnection())
-            Dim rdr As OleDbDataReader = selectCmd.ExecuteReader
+            Dim selectCmd As New SqliteCommand(SqlServer.SqlServerStandIn.Sql(SourceConnection(), selectSql), SourceConnection())
+            Dim rdr As SqliteDataReader = selectCmd.ExecuteReader
             Dim rowCount As Integer = 0
             Do While rdr.Read
                 Dim sql As String = BuildSqlInsertStatement(item.Text, rdr)
 
-                Dim cmd As New OleDbCommand(sql, TargetConnection())
+                Dim cmd As New SqliteCommand(SqlServer.SqlServerStandIn.Sql(TargetConnection(), sql), TargetConnection())
                 Try
                     cmd.ExecuteNonQuery()
                 Catch ex As Exception
@@ -238,7 +238,7 @@ Public Class frmCopyAccessToSqlServer
             If CopyToSqlServer() Then
                 item.SubItems(2).Text = "Turn off IDENTITY_INSERT"
                 Dim sql As String = "SET IDENTITY_INSERT [" & item.Text & "] OFF"
-                Dim cmd2 As New OleDbCommand(sql, sqlCon)
+                Dim cmd2 As New SqliteCommand(SqlServer.SqlServerStandIn.Sql(sqlCon, sql), sqlCon)
                 cmd2.ExecuteNonQuery()
             End If
 
@@ -264,7 +264,7 @@ Public Class frmCopyAccessToSqlServer
     ''' the target's default applies. Example to SQL Server: Id=5, Name=O'Brien, Note=NULL gives
     ''' INSERT INTO [T] ([Id],[Name]) SELECT '5','O''Brien'.
     ''' </summary>
-    Private Function BuildSqlInsertStatement(ByVal tableName As String, ByVal reader As System.Data.OleDb.OleDbDataReader) As String
+    Private Function BuildSqlInsertStatement(ByVal tableName As String, ByVal reader As SqliteDataReader) As String
         Dim s As String = "INSERT INTO [" & tableName & "] ("
         Dim columnList As String = ""
 

@@ -1,6 +1,6 @@
 Public Class frmCreateVbtocsClean
-    Const VBTOCS_CLEAN_FILENAME As String = "c:\v\vbtocs\bin\vbtocs_clean.mdb"
-    Const OFFICE_PATH As String = "c:\program files (x86)\microsoft Office\Office14\"
+    ' Where the clean database is made: the program's folder unless the setting names another file.
+    Private ReadOnly VBTOCS_CLEAN_FILENAME As String = GetSetting(AppName, "Settings", "VbtocsCleanFileName", ApplicationStartupPath() & "vbtocs_clean.mdb")
 
     Private Sub frmCreateVbtocsClean_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
@@ -27,9 +27,7 @@ Public Class frmCreateVbtocsClean
             Status("Copying Database")
             ' Passing True replaces any earlier clean file.
             System.IO.File.Copy(Me.lblSourceDatabase.Text, Me.lblTargetDatabase.Text, True)
-            ' This path repeats VBTOCS_CLEAN_FILENAME and the compact arguments; all three must
-            ' change together.
-            Con = New Mono.Data.Sqlite.SqliteConnection("Data Source=""c:\v\vbtocs\bin\vbtocs_clean.mdb""")
+            Con = New Mono.Data.Sqlite.SqliteConnection("Data Source=""" & VBTOCS_CLEAN_FILENAME & """")
             Con.Open()
 
             Status("Deleting SideBySideCode rows")
@@ -66,20 +64,10 @@ Public Class frmCreateVbtocsClean
             Status("Deleting ProjectGroupWeb rows")
             ExecSql("delete from ProjectGroupWeb")
 
-            ' The connection is closed first because Access needs the file to itself to compact
-            ' it.
-            Con.Close()
-
             Status("Compacting Database")
-            Dim msaccess As New Process
-            With msaccess.StartInfo
-                .FileName = OFFICE_PATH & "MSACCESS.EXE"
-                .WorkingDirectory = OFFICE_PATH
-                .Arguments = "c:\v\vbtocs\bin\vbtocs_clean.mdb /compact"
-            End With
-            msaccess.Start()
-            ' Waiting here makes the size below reflect the compacted file.
-            msaccess.WaitForExit()
+            ' SQLite compacts the file in place; the connection is closed after it.
+            ExecSql("VACUUM")
+            Con.Close()
 
             Dim sz As New System.IO.FileInfo(VBTOCS_CLEAN_FILENAME)
             ' The size is shown with digit grouping and no decimals, e.g. 1234567 becomes

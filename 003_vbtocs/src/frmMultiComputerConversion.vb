@@ -371,6 +371,11 @@ for ($i = 1; $i -le $nbrProcesses; $i++) {
     Private Sub StartMccRun()
 
         ExecSql("EXEC dbo.StartMccRun " & m_ProjectGroupId)
+        ' The workers are handed the run just started, not the one started when the form opened.
+        For Each dr As DataRow In ModDatabaseCommon.ExecSqlReturnDataRows("select top 1 MccRunId, NbrProjects from dbo.mccrun order by starttime desc")
+            RunId = CInt(dr(0))
+            TotalProjects = CInt(dr(1))
+        Next
 
     End Sub
 
@@ -451,7 +456,7 @@ for ($i = 1; $i -le $nbrProcesses; $i++) {
                     Dim pInfo As New ProcessStartInfo
                     pInfo.CreateNoWindow = True
                     pInfo.UseShellExecute = False
-                    pInfo.FileName = Application.StartupPath & "\vbtocsexe.exe"
+                    pInfo.FileName = ConverterFileName()
                     ' The same arguments the remote script passes: M, 0, the coordinating
                     ' machine's name and the run id.
                     pInfo.Arguments = "M 0 " & My.Computer.Name & " " & RunId

@@ -325,7 +325,7 @@ Partial Public Class frmMultipleProjects
 			If fileNames.Length = 0 Then Return 0
 			numAdded = 0
 			For Each sFileName As String In fileNames
-				AddProjectToDatabase(sFileName.Trim)
+				If AddProjectToDatabase(sFileName.Trim) <> 0 Then numAdded += 1
 				UpdateStatus("Adding " & sFileName)
 			Next
 			LoadProjectGroup(ProjectGroupId)

@@ -79,11 +79,10 @@ Partial Public Class frmMultipleProjects
             If OpenFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             Dim i As IO.StreamReader
             i = New StreamReader(OpenFileDialog1.FileName)
-            ' The file is split on carriage returns only, so with the CrLf endings that
-            ' ExportProjectList writes, every entry after the first keeps a leading line feed. For
-            ' example "a.vbproj" CrLf "b.vbproj" CrLf gives three entries: "a.vbproj", LF +
-            ' "b.vbproj" and a lone LF. AddProjects must cope with these entries.
-            Dim Lines = i.ReadToEnd.Split(ControlChars.Cr)
+            ' The file is split on carriage returns and line feeds, so CrLf endings (Windows) and
+            ' Lf endings (what ExportProjectList writes elsewhere) both work; the empty entries
+            ' between Cr and Lf are skipped by AddProjects.
+            Dim Lines = i.ReadToEnd.Split(ControlChars.Cr, ControlChars.Lf)
             ' The reader is closed before AddProjects runs, so the file is not held open while
             ' projects are added.
             i.Close()

@@ -53,8 +53,8 @@ Public Class IdentifierIndexedCollection
                     If key.Length > 1 AndAlso Left(key, 1) = "_" Then
                         If Contains(Mid(key, 2)) Then
                             Dim name As String = Mid(key, 2)
-                            If Item(name)(0).IsPropertyNameToken Then
-                                Dim p As PropertyNameToken = CType(Item(name)(0), PropertyNameToken)
+                            If CType(Item(name), SameNamedIdentifierTokenCollection).Token(0).IsPropertyNameToken Then
+                                Dim p As PropertyNameToken = CType(CType(Item(name), SameNamedIdentifierTokenCollection).Token(0), PropertyNameToken)
                                 If CType(p.LogicalLine, PropertyLine).IsAutoImplementedProperty Then
                                     term.ResolutionType = ResolutionType.CONTAINING_IDENTIFIER
                                     term.Definition = p

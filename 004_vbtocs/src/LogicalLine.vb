@@ -902,6 +902,9 @@ Public MustInherit Class LogicalLine
         TempVariableLines.Clear()
         PostTempVariableLines.Clear()
         Dim s As String = ToTargetLanguage("")
+        ' a comment at the end of the VB line stays at the end of its (first) C# line
+        Dim firstLineEnd As Integer = If(s.Contains(vbCrLf), s.IndexOf(vbCrLf), s.Length)
+        If Not IsCommentLine() AndAlso s <> "" AndAlso Comment() <> "" Then s = s.Insert(firstLineEnd, " //" & Comment())
         Dim parts As New List(Of String)
         If ShouldHaveBraceBeforeLine Then parts.Add("}")
         If TempVariableLines.Count > 0 AndAlso s.StartsWith("else ") Then

@@ -11,7 +11,7 @@ Public Module ModFormatCSharpLines
         'convert all of the raw basic code lines received into
         'objects of type BasicTargetLine
         For Each l As String In lines
-            Dim bl As New BasicTargetLine(l)
+            Dim bl As New TargetLine With {.Text = l}
             targetLines.Add(bl)
         Next
 

@@ -962,7 +962,7 @@ Public NotInheritable Class PhysicalLine
 
     ''' <summary>
     ''' This decides whether "REM" at index i starts a remark; s is the line from i onward. It
-    ''' returns False when i &gt; 0 and the line does not begin with whitespace.
+    ''' returns False when i &gt; 0 and the character before REM is not whitespace.
     ''' </summary>
     Private Function IsRemark(ByVal s As String, ByVal chars() As Char, ByVal i As Integer) As Boolean
 
@@ -971,7 +971,7 @@ Public NotInheritable Class PhysicalLine
         '   must be at least 4 characters ("REM" + character after it (whitespace or end of line) 
         '   must be followed by whitespace (if more than just "REM")
 
-        If i > 0 AndAlso chars(0) <> " "c AndAlso chars(0) <> vbTab Then
+        If i > 0 AndAlso chars(i - 1) <> " "c AndAlso chars(i - 1) <> vbTab Then
             Return False
         End If
 

@@ -901,9 +901,9 @@ NextGL:
         ' Hashtable gives no ordering, so delegates are not written in the order they were made.
         For Each item As String In DelegateTypes.Values
             item &= " // LorneRex Note: Generated to prevent error when assigning lambda expression to implicitly typed local variable."
-            sb.AppendLine(item)
+            sb.Append(item).Append(vbCrLf)
         Next
-        sb.AppendLine()
+        sb.Append(vbCrLf)
     End Sub
 
     ''' <summary>

@@ -133,7 +133,7 @@ Partial Public Module ModMain
             Dim argScore As Integer
             If argType Is Nothing OrElse argType = "" OrElse isGuess OrElse IsObjectType(defType) Then
                 argScore = If(argType = defType, 10, 1)
-            ElseIf argType = defType Then
+            ElseIf EqualTypes(argType, defType) Then
                 argScore = 10
             ElseIf IsNumericType(argType) AndAlso IsNumericType(defType) AndAlso ScoredNumericTypes.Contains(NumericTypeKey(argType)) Then
                 argScore = ScoreNumericConversion(NumericTypeKey(argType), NumericTypeKey(defType))

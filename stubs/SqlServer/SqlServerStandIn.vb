@@ -53,11 +53,13 @@ Namespace SqlServer
         ' The stored procedures, by name: SQLite statements with {0}, {1}... for the EXEC arguments.
         ' Project status ids are those of ModCommon.ProjectStatus (3 converted successfully, 4 with
         ' errors). MccProject.Status goes 'not started' -> 'converting' -> 'done' or 'exception'.
+        ' One run at a time: StartMccRun ends a run still running and replaces its projects.
         Private ReadOnly Procedures As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
             {"DeleteProblemsNotesErrors",
                 "DELETE FROM Problem WHERE ProjectId = {0}; DELETE FROM ConversionNote WHERE ProjectId = {0}; " &
                 "DELETE FROM CompilerError WHERE ProjectId = {0};"},
             {"StartMccRun",
+                "UPDATE MccRun SET Status = 'Cancelled' WHERE Status = 'Running'; " &
                 "INSERT INTO MccRun (NbrProjects, Status, StartTime) SELECT count(*), 'Running', strftime('%Y-%m-%d %H:%M:%f', 'now', 'localtime') " &
                 "FROM ProjectGroupProject g INNER JOIN Project p ON p.Id = g.ProjectId WHERE g.ProjectGroupId = {0}; " &
                 "DELETE FROM MccProject; " &
