@@ -14,6 +14,8 @@ Public Class SharedLayerTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' The options changed here stay in the module: the other tests convert with the defaults.
+        ApplicationSettings.RestoreDefaults()
         ApplicationSettings.SettingsFileName = Path.Combine(Path.GetTempPath(), "vbtocs-tests-Settings.xml")
         Directory.Delete(m_Folder, True)
     End Sub

@@ -639,9 +639,9 @@ Public Module ModPrintReports
     Private Sub FixProjectErrorsDataTable(ByVal dt As DataTable)
         If dt IsNot Nothing Then
             For Each dr As DataRow In dt.Rows
-                ' File must not be DBNull, because CStr throws on it. Every table passed here also
-                ' needs the columns "C# Line Text" and VBLineText.
-                Dim fileNameUp = CStr(dr("File")).ToUpper()
+                ' A project-level problem has no File. Every table passed here also needs the
+                ' columns "C# Line Text" and VBLineText.
+                Dim fileNameUp = dr("File").ToString().ToUpper()
                 ' A backslash is a literal character in Like patterns, so this matches paths that
                 ' begin with the CS folder itself.
                 If fileNameUp Like "CS\*" Then
@@ -859,7 +859,7 @@ Public Module ModPrintReports
             htParms.Add("fileName", vbFileName)
 
             MouseNormal()
-            PrintReport("rptSideBySide", htParms, dtTable)
+            PrintReport("rptSideBySide.frx", htParms, dtTable)
 
         Catch ex As Exception
             HandleException(ex)

@@ -34,10 +34,11 @@ Public Class frmCompilerErrorsForType
         ' only. With no rows they keep their designer text.
         If firstTime Then
           firstTime = False
-          lblWarningLevel.Text = dr(3)
-          llUrl.Text = dr(6)
+          ' Types the converter added have no warning level, URL or message.
+          lblWarningLevel.Text = dr(3).ToString()
+          llUrl.Text = dr(6).ToString()
           lblCSharpErrorCode.Text = dr(4)
-          lblCSharpErrorMsg.Text = dr(5)
+          lblCSharpErrorMsg.Text = dr(5).ToString()
           lblSeverity.Text = dr(16)
         End If
         ' Subitems must follow the column order Project, Fix Method, Pass Nbr, VB Line, C# Before,

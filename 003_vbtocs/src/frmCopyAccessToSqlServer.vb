@@ -12,6 +12,13 @@ Public Class frmCopyAccessToSqlServer
             Status("Opening Access database")
             accessCon.Open()
             Status("Opening SQL Server database")
+            ' The stand-in server's catalog is made, with the tables, on its first connection.
+            If Not IO.File.Exists(SqlServer.SqlServerStandIn.CatalogFileName(sqlCon.ConnectionString)) Then
+                Dim wasSqlServer As Boolean = ApplicationSettings.IsSqlServer
+                ApplicationSettings.IsSqlServer = True
+                NewOpenConnection().Close()
+                ApplicationSettings.IsSqlServer = wasSqlServer
+            End If
             sqlCon.Open()
             ' Set only after both connections open; the CheckedChanged handlers check it so they
             ' don't query before the form has loaded.

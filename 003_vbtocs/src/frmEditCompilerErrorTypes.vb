@@ -19,7 +19,7 @@ Public Class frmEditCompilerErrorTypes
 
         For Each row As DataRow In ExecSqlReturnDataTable(strSQL).Rows
             Dim li As New ListViewItem(row(1).ToString())
-            li.SubItems.Add(row(2))
+            li.SubItems.Add(row(2).ToString())
             li.SubItems.Add(row(3))
             ' Null messages and URLs are turned into empty strings before they are added as
             ' subitems.

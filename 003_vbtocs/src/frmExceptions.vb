@@ -42,9 +42,8 @@ Public Class frmExceptions
             srProject = New StreamReader(fileName)
             ' The raw text is kept so Save writes the log exactly as read, not the grouped view.
             fileContents = srProject.ReadToEnd
-            ' Splitting on CR alone leaves any LF that followed it at the start of the next line.
-            ' The Trim below only tests for blank lines and does not change the line.
-            Dim aryLines() As String = fileContents.Split(vbCr)
+            ' Lines end in CR LF or, where the log was written under Mono, in LF alone.
+            Dim aryLines() As String = fileContents.Replace(vbCrLf, vbLf).Split(vbLf)
             srProject.Close()
 
             projectName = "" 'Current project

@@ -16,7 +16,7 @@ Public Class frmLocks
 
     Private Sub PopulateLockList()
         Dim logFile As New System.IO.StreamReader(LOCK_LOG)
-        Dim lines() As String = logFile.ReadToEnd.Split(CChar(vbCr))
+        Dim lines() As String = logFile.ReadToEnd.Replace(vbCrLf, vbLf).Split(CChar(vbLf))
         logFile.Close()
         Dim dict As New Dictionary(Of String, Integer)
         Dim total As Integer = 0

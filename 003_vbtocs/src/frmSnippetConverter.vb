@@ -224,6 +224,9 @@ Public Class frmSnippetConverter
 
     Private Sub cboScriptType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboScriptType.SelectedIndexChanged
         Try
+            ' The designer's default text selects "VB.Net" before Load has read the saved choice;
+            ' that selection must not overwrite it.
+            If Not Me.IsHandleCreated Then Exit Sub
             ' Any text other than "VB.Net" counts as ASP.Net. The choice is saved at once.
             If Me.cboScriptType.Text = "VB.Net" Then
                 ApplicationSettings.ScriptIsAspNet = False

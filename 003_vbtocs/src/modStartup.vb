@@ -10,6 +10,8 @@ Public Module modStartup
     ''' </summary>
     Public Sub StartProgram(ByVal commandLineArgs As IEnumerable(Of String))
         InitializeDllData()
+        ' The converter processes send their messages to the forms through this listener.
+        WindowMessages.StartMessageListener()
 
         ModCommon.IsTrialVersion = Not ApplicationSettings.Registered OrElse ApplicationSettings.IsExpiredSubscription
 

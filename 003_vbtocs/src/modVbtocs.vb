@@ -313,6 +313,12 @@ Public Module modVbtocs
         Dim codeDir As String = GetCodeRootDirectory()
         Dim exeProjectFileName As String = codeDir & "\vbtocsexe\vbtocsexe.vbproj"
         SaveSetting(AppName, "Settings", "LastProjectId", CStr(projectId))
+        If VS2019Path = "" Then
+            ' No Visual Studio here: the same notice as opening a project without it.
+            Dim frm As New frmVisualStudioNotFound With {.Version = VisualStudioVersionEnum.VS2019, .ProjectFileName = exeProjectFileName}
+            frm.ShowDialog()
+            Exit Sub
+        End If
         System.Diagnostics.Process.Start(VS2019Path, """" & exeProjectFileName & """ /Command Debug.StepInto")
     End Sub
 
@@ -415,7 +421,7 @@ Public Module modVbtocs
             dt.TableName = "dt"
             File.Delete(sqlFileName)
             sqlFileName = CacheFileName(processId, "dt")
-            dt.WriteXml(sqlFileName)
+            dt.WriteXml(sqlFileName, XmlWriteMode.WriteSchema)
         Catch ex As Exception
             HandleException(ex)
         End Try
@@ -588,7 +594,7 @@ Public Module modVbtocs
         End Try
     End Sub
     Public Function IsValidPath(ByVal pathString As String) As Boolean
-        If Right(pathString, 1) = "\" Then pathString = Left(pathString, pathString.Length - 1)
+        If Right(pathString, 1) = "\" OrElse Right(pathString, 1) = Path.DirectorySeparatorChar Then pathString = Left(pathString, pathString.Length - 1)
         Try
             If System.Text.RegularExpressions.Regex.IsMatch(pathString, "^(([a-zA-Z]:|\\)\\)?(((\.)|(\.\.)|([^\\/:\*\?""\|<>\. ](([^\\/:\*\?""\|<>\. ])|([^\\/:\*\?""\|<>]*[^\\/:\*\?""\|<>\. ]))?))\\)*[^\\/:\*\?""\|<>\. ](([^\\/:\*\?""\|<>\. ])|([^\\/:\*\?""\|<>]*[^\\/:\*\?""\|<>\. ]))?$") Then
                 If Path.GetPathRoot(pathString).Length >= 248 Then
@@ -650,7 +656,9 @@ Public Module modVbtocs
     Public Function ValidateKey(key As String, ByRef style As String, ByRef type As String, ByRef dt As DateTime) As Boolean
         'check with server first
         Dim result As Boolean = False
-        Dim serverResult As String = DownloadString("http://www.product-site.example/CheckKey.aspx?code=" & key)
+        ' The key server is a setting, by default this machine; where none answers, the key is
+        ' checked here.
+        Dim serverResult As String = DownloadString(GetSetting(AppName, "Settings", "KeyServerUrl", "http://localhost/CheckKey.aspx") & "?code=" & key)
         If serverResult = "" Then
             'can't reach server
             Dim code As String = ""

@@ -166,7 +166,7 @@ Public NotInheritable Class ExternalAssembly
         If CacheExternalAssemblyRejects AndAlso
             Not hasCallingArguments AndAlso
             Not includeProtected AndAlso
-            Not Rejects.ContainsKey(FullName() + "," + sIdentifier) Then Rejects.Add(FullName() + "." + sIdentifier, Nothing)
+            Not Rejects.ContainsKey(FullName() + "." + sIdentifier) Then Rejects.Add(FullName() + "." + sIdentifier, Nothing)
 
         Return False
 

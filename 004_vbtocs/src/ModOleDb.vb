@@ -51,7 +51,7 @@ Public Module ModOleDb
     ''' of running it on Con.
     ''' </summary>
     Public ExecuteSqlRemotely As Boolean = False
-    Public LOCK_LOG As String = "c:\v\vbtocs\bin\lock.txt"
+    Public LOCK_LOG As String = ApplicationStartupPath() & "lock.txt"
     ''' <summary>
     ''' Counts the lock retries made by ExecuteCommand across the whole run. Lock retries in ExecSql
     ''' are not counted here.
@@ -1509,6 +1509,8 @@ Public Module ModOleDb
     End Function
 
     Public Sub LogLock(sql As String)
+        ' One line per lock retry, read by the program's lock statistics (frmLocks).
+        File.AppendAllText(LOCK_LOG, sql & vbCrLf)
     End Sub
 
     ''' <summary>
