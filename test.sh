@@ -6,7 +6,7 @@ dotnet build vbtocs.slnx -nologo -v q -clp:ErrorsOnly
 export MONO_IOMAP=all
 runner="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 set +e
-xvfb-run -a mono "$runner" tests/bin/Debug/net48/vbtocs.Tests.dll -parallel none -noshadow | tee /tmp/vbtocs-test-output.txt
+timeout 1800 xvfb-run -a mono "$runner" tests/bin/Debug/net48/vbtocs.Tests.dll -parallel none -noshadow | tee /tmp/vbtocs-test-output.txt
 rc=${PIPESTATUS[0]}
 set -e
 # the closing line in the plain form: N passed, N failed, N skipped
