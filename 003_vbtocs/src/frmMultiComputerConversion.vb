@@ -376,6 +376,9 @@ for ($i = 1; $i -le $nbrProcesses; $i++) {
             RunId = CInt(dr(0))
             TotalProjects = CInt(dr(1))
         Next
+        For Each comp As ComputerStruct In Computers.Values
+            comp.RunId = RunId
+        Next
 
     End Sub
 
