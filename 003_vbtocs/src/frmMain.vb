@@ -129,6 +129,8 @@ Public Class frmMain
 
     Private Sub mnuConvertWithMultipleComputers_Click(sender As Object, e As EventArgs) Handles mnuConvertWithMultipleComputers.Click
         Try
+            ' The run is kept in the SQL Server database the computers share (as the conversion client).
+            If Not ApplicationSettings.IsSqlServer AndAlso Not SwitchToSqlServer() Then Exit Sub
             Dim projectGroupId As Integer = PickProjectGroup()
             If projectGroupId = 0 Then Exit Sub
             Dim frm As New frmConvertWithMultipleComputers(projectGroupId, GetProjectGroupName(projectGroupId))

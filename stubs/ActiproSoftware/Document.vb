@@ -252,10 +252,20 @@ Namespace ActiproSoftware.SyntaxEditor
             Return New Position(i)
         End Function
 
+        ''' <summary>Where the last undo or redo changed the text; -1 after any other change.</summary>
+        Friend UndoOffset As Integer = -1
+
         ''' <summary>Sets the text; an undoable change is recorded unless it comes from undo/redo.</summary>
         Friend Sub ReplaceText(value As String, undoable As Boolean)
             If value = m_Text Then Exit Sub
             If undoable Then UndoRedo.Record(m_Text)
+            UndoOffset = -1
+            If Not undoable Then
+                UndoOffset = 0
+                Do While UndoOffset < Math.Min(value.Length, m_Text.Length) AndAlso value(UndoOffset) = m_Text(UndoOffset)
+                    UndoOffset += 1
+                Loop
+            End If
             m_Text = value
             ' New lines start without colours, like freshly typed text.
             m_Lines = New DocumentLineCollection(Me, m_Text)

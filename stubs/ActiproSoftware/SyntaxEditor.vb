@@ -263,7 +263,12 @@ Namespace ActiproSoftware.SyntaxEditor
         ' ---- document events ----
 
         Private Sub m_Document_TextReplaced(sender As Object, e As EventArgs) Handles m_Document.TextReplaced
-            If Not m_Editing Then
+            If m_Editing Then
+            ElseIf m_Document.UndoOffset >= 0 Then
+                ' Undo and redo keep the view and put the caret where the text changed.
+                m_Caret = m_Document.UndoOffset
+                m_Anchor = m_Caret
+            Else
                 ' A text set from outside starts at its top.
                 m_Caret = 0
                 m_Anchor = 0
@@ -273,6 +278,7 @@ Namespace ActiproSoftware.SyntaxEditor
             m_Caret = Math.Min(m_Caret, m_Document.Text.Length)
             m_Anchor = Math.Min(m_Anchor, m_Document.Text.Length)
             Relayout()
+            If Not m_Editing AndAlso m_Document.UndoOffset >= 0 Then ScrollCaretIntoView()
             OnTextChanged(EventArgs.Empty)
         End Sub
 

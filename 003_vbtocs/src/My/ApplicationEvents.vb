@@ -8,6 +8,9 @@ Namespace My
     Partial Friend Class MyApplication
 
         Private Sub MyApplication_Startup(sender As Object, e As StartupEventArgs) Handles Me.Startup
+            ' An error a window leaves unhandled is reported and the program goes on, as Windows
+            ' Forms does by default; Mono would end the program instead.
+            AddHandler System.Windows.Forms.Application.ThreadException, Sub(s, a) HandleException(a.Exception)
             StartProgram(e.CommandLine)
             If ApplicationSettings.IsExpiredSubscription Then
                 Dim frm As New frmExpiredSubscription
