@@ -21,6 +21,8 @@ Public Class CompilerErrorsTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' The conversion makes the project folder the current directory.
+        Environment.CurrentDirectory = Path.GetTempPath()
         Directory.Delete(m_Folder, True)
     End Sub
 

@@ -8,7 +8,7 @@ CREATE TABLE ProblemType (Id INTEGER PRIMARY KEY AUTOINCREMENT, ShortDescription
 CREATE TABLE ConversionNoteSeverity (Id INTEGER PRIMARY KEY, Description TEXT);
 CREATE TABLE ConversionNoteType (Id INTEGER PRIMARY KEY AUTOINCREMENT, ShortDescription TEXT, LongDescription TEXT, ConversionNoteSeverityId INT, CompilerErrorTypeId INT);
 CREATE TABLE CompilerErrorSeverity (Id INTEGER PRIMARY KEY, Description TEXT);
-CREATE TABLE CompilerErrorType (Id INTEGER PRIMARY KEY AUTOINCREMENT, ErrorCode TEXT, IsWarning BIT DEFAULT 0, ErrorMessage TEXT, URL TEXT, WarningLevel INT, CompilerErrorSeverityId INT DEFAULT 2);
+CREATE TABLE CompilerErrorType (Id INTEGER PRIMARY KEY AUTOINCREMENT, ErrorCode TEXT, IsWarning BIT DEFAULT 0, ErrorMessage TEXT, URL TEXT, WarningLevel INT DEFAULT 0, CompilerErrorSeverityId INT DEFAULT 2);
 
 CREATE TABLE Project (Id INTEGER PRIMARY KEY AUTOINCREMENT, Name TEXT, NameWithoutDirectory TEXT, VSVersion TEXT,
     ProjectStatusId INT DEFAULT 1, TargetFileName TEXT, TargetDirectory TEXT, TargetProjectName TEXT, OverrideTargetFolder BIT DEFAULT 0,
