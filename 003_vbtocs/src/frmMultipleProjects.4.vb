@@ -467,7 +467,7 @@ Partial Public Class frmMultipleProjects
 		Try
 			MouseBusy()
 			lvProjects.BeginUpdate()
-			For Each l As ListViewItem In lvProjects.SelectedItems
+			For Each l As ListViewItem In New ArrayList(lvProjects.SelectedItems)
 				sbpPathName.Text = "Removing Project " & l.SubItems(1).Text
 				' The database row is deleted first, then the dictionary entry and the list item.
 				DeleteProjectGroupProject(ProjectGroupId, l.Tag)
@@ -498,7 +498,7 @@ Partial Public Class frmMultipleProjects
 				Exit Sub
 			End If
 			MouseBusy()
-			For Each l As ListViewItem In lvProjects.Items
+			For Each l As ListViewItem In New ArrayList(lvProjects.Items)
 				sbpPathName.Text = "Removing Project " & l.SubItems(1).Text
 				DeleteProjectGroupProject(ProjectGroupId, l.Tag)
 				l.Remove()

@@ -234,6 +234,10 @@ Partial Public Class frmMultipleProjects
     Private Function VersionsMissingDotNetFramework(projects As Dictionary(Of Int32, VisualStudioVersionEnum)) _
             As List(Of VisualStudioVersionEnum)
         Dim list As New List(Of VisualStudioVersionEnum)
+        For Each version As VisualStudioVersionEnum In projects.Values
+            If version <> VisualStudioVersionEnum.Undetermined AndAlso Not list.Contains(version) AndAlso
+                Not IsDotNetFrameworkInstalledForVersion(version) Then list.Add(version)
+        Next
         Return list
     End Function
 

@@ -314,6 +314,8 @@ Partial Public Class frmProjectConversionResults
         MouseBusy()
         Loading = True
         tcBottom.TabPages.Remove(tpVbFiles)
+        ' Under Mono the page that moves into the removed page's place is selected but stays hidden.
+        tcBottom.SelectedTab.Show()
 
         ' Each editor gets its own empty highlight list before files and problems are loaded.
         HighlightedLines.Add(seVb, New List(Of ActiproSoftware.SyntaxEditor.DocumentLine))

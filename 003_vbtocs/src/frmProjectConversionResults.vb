@@ -75,9 +75,9 @@ Partial Public Class frmProjectConversionResults
     Public frmMultipleProjects As frmMultipleProjects
     Public InitView As InitialView
     ''' <summary>
-    ''' CodeFileLoaded starts as Nothing and FileIdLoaded starts as 0 until they are set.
+    ''' CodeFileLoaded starts as "" and FileIdLoaded starts as 0 until they are set.
     ''' </summary>
-    Dim CodeFileLoaded As String
+    Dim CodeFileLoaded As String = ""
     Dim FileIdLoaded As Integer
 
     Dim InDisplayCode As Boolean

@@ -19,7 +19,7 @@ Public NotInheritable Class ProjectDefinition
                 filename = "c:\inetpub\wwwroot\" & Mid(filename, 18)
                 filename = Replace(filename, "/", "\")
             Else
-                filename = Me.SolutionFile.Directory & "\" & filename
+                filename = IO.Path.Combine(Me.SolutionFile.Directory, filename.Replace("\"c, IO.Path.DirectorySeparatorChar))
             End If
             ProjectFileName = filename
         End If

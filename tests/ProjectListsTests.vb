@@ -1,0 +1,201 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports vbtocs
+
+''' <summary>
+''' Project lists (frmMultipleProjects) and converting many projects (frmConvertingMultipleProjects),
+''' driven through the forms' own methods; their dialogs are answered as a user would.
+''' </summary>
+Public Class ProjectListsTests
+
+    ''' <summary>
+    ''' The program's error boxes (HandleException) shown during a test: each is recorded and closed,
+    ''' so that a fault fails the test instead of leaving it waiting.
+    ''' </summary>
+    Private Shared ErrorBoxes As Timer
+    Private ReadOnly Errors As New List(Of String)
+
+    Public Sub New()
+        If ErrorBoxes IsNot Nothing Then ErrorBoxes.Dispose()
+        ErrorBoxes = New Timer With {.Interval = 100}
+        AddHandler ErrorBoxes.Tick,
+            Sub()
+                Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Text = "LorneRex Error")
+                If box Is Nothing Then Return
+                Errors.Add(String.Join(" ", AllControls(box).Select(Function(c) c.Text)))
+                box.Close()
+            End Sub
+        ErrorBoxes.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Three VB projects in subfolders of a folder, and in it a solution holding A and B.
+    ''' </summary>
+    Private Shared Function MakeProjects(ByVal dir As String) As String
+        Dim root As String = Path.Combine(dir, "lists")
+        For Each name As String In {"A", "B", "C"}
+            Directory.CreateDirectory(Path.Combine(root, name))
+            File.WriteAllText(Path.Combine(root, name, name & ".vbproj"), "<Project ToolsVersion=""4.0"" xmlns=""http://schemas.microsoft.com/developer/msbuild/2003""><PropertyGroup><OutputType>Library</OutputType><RootNamespace>" & name & "</RootNamespace><AssemblyName>" & name & "</AssemblyName><TargetFrameworkVersion>v4.0</TargetFrameworkVersion></PropertyGroup><ItemGroup><Reference Include=""System"" /></ItemGroup><ItemGroup><Compile Include=""" & name & ".vb"" /></ItemGroup></Project>")
+            File.WriteAllText(Path.Combine(root, name, name & ".vb"), "Public Class " & name & vbCrLf & "    Public Function Twice(ByVal x As Integer) As Integer" & vbCrLf & "        Return x * 2" & vbCrLf & "    End Function" & vbCrLf & "End Class" & vbCrLf)
+        Next
+        File.WriteAllText(Path.Combine(root, "AB.sln"), "Microsoft Visual Studio Solution File, Format Version 11.00" & vbCrLf &
+            "Project(""{F184B08F-C81C-45F6-A57F-5ABD9991F28F}"") = ""A"", ""A\A.vbproj"", ""{11111111-1111-1111-1111-111111111111}""" & vbCrLf & "EndProject" & vbCrLf &
+            "Project(""{F184B08F-C81C-45F6-A57F-5ABD9991F28F}"") = ""B"", ""B\B.vbproj"", ""{22222222-2222-2222-2222-222222222222}""" & vbCrLf & "EndProject" & vbCrLf)
+        Return root
+    End Function
+
+    Private Shared Function NewList(ByVal name As String) As frmMultipleProjects
+        Dim list As New frmMultipleProjects(GetOrInsertProjectGroupNamed(name))
+        list.Show()
+        Return list
+    End Function
+
+    Private Shared Function Member(ByVal o As Object, ByVal name As String) As Object
+        Return o.GetType.GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o)
+    End Function
+
+    Private Shared Function Run(ByVal o As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Dim m As MethodInfo = o.GetType.GetMethods(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).First(Function(x) x.Name = name AndAlso x.GetParameters.Length = args.Length)
+        Return m.Invoke(o, args)
+    End Function
+
+    Private Shared Function Paths(ByVal list As frmMultipleProjects) As List(Of String)
+        Return CType(Member(list, "lvProjects"), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(9).Text).OrderBy(Function(s) s).ToList
+    End Function
+
+    ''' <summary>
+    ''' When the next modal dialog shows: runs shown on it, waits until ready says so (three
+    ''' minutes at most) and clicks its button with that text.
+    ''' </summary>
+    Private Shared Sub AnswerNextDialog(ByVal buttonText As String, Optional ByVal shown As Action(Of Form) = Nothing, Optional ByVal ready As Func(Of Form, Boolean) = Nothing)
+        Dim t As New Timer With {.Interval = 100}
+        Dim dialog As Form = Nothing
+        Dim deadline As Date
+        AddHandler t.Tick,
+            Sub()
+                If dialog Is Nothing Then
+                    dialog = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Text <> "LorneRex Error")
+                    If dialog Is Nothing Then Return
+                    deadline = Now.AddMinutes(3)
+                    If shown IsNot Nothing Then shown(dialog)
+                End If
+                If ready IsNot Nothing AndAlso Not ready(dialog) AndAlso Now < deadline Then Return
+                t.Stop()
+                CType(AllControls(dialog).First(Function(c) TypeOf c Is Button AndAlso c.Text = buttonText), Button).PerformClick()
+            End Sub
+        t.Start()
+    End Sub
+
+    Private Shared Function AllControls(ByVal parent As Control) As List(Of Control)
+        Dim list As New List(Of Control)
+        For Each c As Control In parent.Controls
+            list.Add(c)
+            list.AddRange(AllControls(c))
+        Next
+        Return list
+    End Function
+
+    <Fact>
+    Public Sub AddingAFolderAndASolutionAddsEachProjectOnce()
+        Dim root As String = MakeProjects(StartupTests.UseTempSettings(registered:=False, expired:=False))
+        InitializeDllData()
+        Dim list As frmMultipleProjects = NewList("Folder and solution")
+
+        CType(Member(list, "fbdProjects"), FolderBrowserDialog).SelectedPath = root
+        AnswerNextDialog("OK")
+        Run(list, "AddProjectsInFolderRecursively")
+        CType(Member(list, "ofdSolution"), OpenFileDialog).FileName = Path.Combine(root, "AB.sln")
+        AnswerNextDialog("Open")
+        Run(list, "AddProjectsInSolution")
+
+        Assert.Equal({"A", "B", "C"}.Select(Function(n) Path.Combine(root, n, n & ".vbproj")), Paths(list))
+        list.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TheVersionFilterShowsOnlyTheChosenVersionsUntilItIsDeleted()
+        Dim root As String = MakeProjects(StartupTests.UseTempSettings(registered:=False, expired:=False))
+        InitializeDllData()
+        File.WriteAllText(Path.Combine(root, "C", "C.vbproj"), File.ReadAllText(Path.Combine(root, "C", "C.vbproj")).Replace("ToolsVersion=""4.0""", "ToolsVersion=""12.0"""))
+        Dim list As frmMultipleProjects = NewList("Filtered")
+        CType(Member(list, "fbdProjects"), FolderBrowserDialog).SelectedPath = root
+        AnswerNextDialog("OK")
+        Run(list, "AddProjectsInFolderRecursively")
+
+        AnswerNextDialog("OK", Sub(f) CType(AllControls(f).OfType(Of CheckedListBox).First, CheckedListBox).SetItemChecked(0, True))
+        Run(list, "FilterByVSVersion")
+        Assert.Equal({"A", "B"}.Select(Function(n) Path.Combine(root, n, n & ".vbproj")), Paths(list))
+
+        AnswerNextDialog("Delete Filter")
+        Run(list, "FilterByVSVersion")
+        Assert.Equal(3, Paths(list).Count)
+        list.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnExportedListFileImportsIntoAnotherList()
+        Dim dir As String = StartupTests.UseTempSettings(registered:=False, expired:=False)
+        Dim root As String = MakeProjects(dir)
+        InitializeDllData()
+        Dim first As frmMultipleProjects = NewList("Exported")
+        CType(Member(first, "fbdProjects"), FolderBrowserDialog).SelectedPath = root
+        AnswerNextDialog("OK")
+        Run(first, "AddProjectsInFolderRecursively")
+        CType(Member(first, "SaveFileDialog1"), SaveFileDialog).FileName = dir & "list.txt"
+        AnswerNextDialog("Save")
+        Run(first, "ExportProjectList")
+
+        Dim second As frmMultipleProjects = NewList("Imported")
+        CType(Member(second, "OpenFileDialog1"), OpenFileDialog).FileName = dir & "list.txt"
+        AnswerNextDialog("Open")
+        Run(second, "ImportProjectList")
+
+        Assert.Equal(Paths(first), Paths(second))
+        Assert.Equal("Imported 3 projects", CType(Member(second, "sbpPathName"), StatusBarPanel).Text)
+        first.Close()
+        second.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AListHoldingA2003ProjectIsNotConvertedWithoutItsFramework()
+        Dim dir As String = StartupTests.UseTempSettings(registered:=False, expired:=False)
+        InitializeDllData()
+        File.WriteAllText(dir & "Old.vbproj", "<VisualStudioProject><VisualBasic ProjectType=""Local"" ProductVersion=""7.10.3077"" SchemaVersion=""2.0"" /></VisualStudioProject>")
+        Dim list As frmMultipleProjects = NewList("Old")
+        Run(list, "AddProjects", CObj(New Object() {dir & "Old.vbproj"}))
+
+        Dim shown As String = ""
+        AnswerNextDialog("Close", Sub(f) shown = f.GetType.Name)
+        Run(list, "ConvertProjects")
+        Assert.Equal(GetType(frmDotNetVersionNotInstalled).Name, shown)
+        list.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ConvertingTwoProjectsWithTwoProcessesConvertsBoth()
+        Dim root As String = MakeProjects(StartupTests.UseTempSettings(registered:=False, expired:=False))
+        InitializeDllData()
+        ApplicationSettings.NbrParallelProcesses = 2
+        WindowMessages.StartMessageListener()
+        Dim list As frmMultipleProjects = NewList("Converted")
+        Run(list, "AddProjects", CObj(New Object() {Path.Combine(root, "A", "A.vbproj"), Path.Combine(root, "B", "B.vbproj")}))
+
+        ' Bare Xvfb has no window manager to activate the dialog, so the test does.
+        Dim successful As String = ""
+        AnswerNextDialog("Close", Sub(f) Run(f, "frmConvertingMultipleProjects_Activated", f, EventArgs.Empty),
+                         Function(f)
+                             successful = CType(Member(f, "lblProjectsSuccessful"), Label).Text
+                             Return CType(Member(f, "lblProjectNo"), Label).Text = "Done"
+                         End Function)
+        Run(list, "ConvertProjects")
+
+        ' The converter processes keep their results in the database of the settings they find,
+        ' which aren't this test's temporary ones; what they convert and report is checked here.
+        Assert.Empty(Errors)
+        Assert.Equal("2", successful)
+        Assert.True(File.Exists(Path.Combine(root, "A_CSharp", "A.cs")))
+        Assert.True(File.Exists(Path.Combine(root, "B_CSharp", "B.cs")))
+        list.Close()
+    End Sub
+
+End Class
