@@ -120,6 +120,7 @@ Public Class frmSnippetConverter
                 Exit Sub
             End If
 
+            ApplicationSettings.SaveAppSetting(SettingsField.ScriptVersion, Me.cboVersion.Text.Trim)
             Dim text As String = ConvertVBStringToCSharp(Me.seVb.Text, ModCommon.VisualStudioVersionFromString(Me.cboVersion.Text.Trim))
 
             Me.seCSharp.Document.Text = text

@@ -704,7 +704,7 @@ Public Module modVbtocs
     Public Function SetDiagnosticsBaseFileName() As String
         Try
             Dim folder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
-            If Not folder Like "*\" Then folder &= "\"
+            If Not folder.EndsWith(Path.DirectorySeparatorChar) Then folder &= Path.DirectorySeparatorChar
             Dim baseFileName As String = folder & "LorneRexDiag"
             ApplicationSettings.DiagnosticsBaseFileName = baseFileName
             Return baseFileName
