@@ -37,6 +37,7 @@ Public Class DatabaseTests
         CloseDatabase()
         ApplicationSettings.IsSqlServer = False
         ApplicationSettings.DatabaseLocation = ""
+        Environment.CurrentDirectory = Path.GetTempPath()
         Directory.Delete(m_Folder, True)
     End Sub
 

@@ -17,6 +17,7 @@ Public Class SharedLayerTests
         ' The options changed here stay in the module: the other tests convert with the defaults.
         ApplicationSettings.RestoreDefaults()
         ApplicationSettings.SettingsFileName = Path.Combine(Path.GetTempPath(), "vbtocs-tests-Settings.xml")
+        Environment.CurrentDirectory = Path.GetTempPath()
         Directory.Delete(m_Folder, True)
     End Sub
 

@@ -98,6 +98,7 @@ End Module"
 
     Public Sub Dispose() Implements IDisposable.Dispose
         ApplicationSettings.ScriptIsAspNet = False
+        Environment.CurrentDirectory = Path.GetTempPath()
         Directory.Delete(m_Folder, True)
     End Sub
 

@@ -58,9 +58,9 @@ Public MustInherit Class VBFileObject
     End Function
 
     Public Sub SetFileNameWithoutDirectory()
-        ' Splits on backslash only: "C:\src\Form1.vb" gives "Form1.vb", and a name without a
-        ' backslash is returned whole.
-        Dim arr As String() = Split(Me.FileName, "\")
+        ' Splits on either separator: "C:\src\Form1.vb" gives "Form1.vb", and a name without one
+        ' is returned whole.
+        Dim arr As String() = Split(Replace(Me.FileName, "/", "\"), "\")
         Me.FileNameWithoutDirectory = arr(UBound(arr))
     End Sub
 End Class
