@@ -50,10 +50,13 @@ Partial Public Class VBProjectFile
                 Exit Sub
             End If
 
-            CreateTargetDirectory()
-            CreatePropertiesDirectory()
-            ' The directory for generated files exists only for VS2008 and later projects.
-            If CurrentProject IsNot Nothing AndAlso CurrentProject.IsVS2008OrGreater() Then CreateGFileDirectory()
+            ' A snippet is converted in memory and has no target directory.
+            If Not IsVBScriptProject() Then
+                CreateTargetDirectory()
+                CreatePropertiesDirectory()
+                ' The directory for generated files exists only for VS2008 and later projects.
+                If CurrentProject IsNot Nothing AndAlso CurrentProject.IsVS2008OrGreater() Then CreateGFileDirectory()
+            End If
             If ApplicationSettings.LogDiagnostics Then WriteDiagnosticLine("Project", "CopyNonVBFiles")
             ' Non-VB files are copied on a separate thread while the pre-conversion steps run. The
             ' thread starts only after the target and properties directories exist.

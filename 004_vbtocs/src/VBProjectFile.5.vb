@@ -653,6 +653,8 @@ Partial Public Class VBProjectFile
             Dim allNbrTargetLines As Integer = 0
             Dim allNbrTargetInError As Integer = 0
 
+            ' The error counts below are of the final pass, so that pass is stored first.
+            UpdateProjectStats(0, 0, 0, 0, 0, 0, 0, Id, Compiler.PassNbr)
             For Each file As VBFile In VbFiles.Values
                 nbrPhysical = file.PhysicalLines.ContentsCount()
                 nbrTarget = file.NbrTargetLines()
