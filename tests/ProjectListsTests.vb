@@ -86,6 +86,21 @@ Public Class ProjectListsTests
         t.Start()
     End Sub
 
+    ''' <summary>The converting dialog's count of projects converted successfully, when it was done.</summary>
+    Private Successful As String = ""
+
+    ''' <summary>
+    ''' When the converting dialog shows: activates it (bare Xvfb has no window manager to do it),
+    ''' waits until it is done and closes it.
+    ''' </summary>
+    Private Sub AnswerConvertingDialog()
+        AnswerNextDialog("Close", Sub(f) Run(f, "frmConvertingMultipleProjects_Activated", f, EventArgs.Empty),
+                         Function(f)
+                             Successful = CType(Member(f, "lblProjectsSuccessful"), Label).Text
+                             Return CType(Member(f, "lblProjectNo"), Label).Text = "Done"
+                         End Function)
+    End Sub
+
     Private Shared Function AllControls(ByVal parent As Control) As List(Of Control)
         Dim list As New List(Of Control)
         For Each c As Control In parent.Controls
@@ -180,22 +195,68 @@ Public Class ProjectListsTests
         Dim list As frmMultipleProjects = NewList("Converted")
         Run(list, "AddProjects", CObj(New Object() {Path.Combine(root, "A", "A.vbproj"), Path.Combine(root, "B", "B.vbproj")}))
 
-        ' Bare Xvfb has no window manager to activate the dialog, so the test does.
-        Dim successful As String = ""
-        AnswerNextDialog("Close", Sub(f) Run(f, "frmConvertingMultipleProjects_Activated", f, EventArgs.Empty),
-                         Function(f)
-                             successful = CType(Member(f, "lblProjectsSuccessful"), Label).Text
-                             Return CType(Member(f, "lblProjectNo"), Label).Text = "Done"
-                         End Function)
+        AnswerConvertingDialog()
         Run(list, "ConvertProjects")
 
         ' The converter processes keep their results in the database of the settings they find,
         ' which aren't this test's temporary ones; what they convert and report is checked here.
         Assert.Empty(Errors)
-        Assert.Equal("2", successful)
+        Assert.Equal("2", Successful)
         Assert.True(File.Exists(Path.Combine(root, "A_CSharp", "A.cs")))
         Assert.True(File.Exists(Path.Combine(root, "B_CSharp", "B.cs")))
         list.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TheVBCompilerErrorsOfAListAreCountedByCodeOnTheSqlServer()
+        StartupTests.UseTempSettings(registered:=False, expired:=False)
+        InitializeDllData()
+        CloseDatabase()
+        ApplicationSettings.IsSqlServer = True
+        Try
+            OpenDatabase()
+            Dim groupId As Integer = GetOrInsertProjectGroupNamed("VB errors")
+            Dim projectId As Integer = InsertProjectGroupProject(groupId, "c:\src\A\A.vbproj")
+            InsertVBCompilerError(projectId, 0, 5, "BC30451", "'y' is not declared.", "A.vb", False, 3, "x = y")
+            InsertVBCompilerError(projectId, 0, 5, "BC30451", "'z' is not declared.", "A.vb", False, 4, "x = z")
+            Dim f As New frmVBErrors(groupId)
+            f.Show()
+            Dim row As ListViewItem = CType(Member(f, "lvErrors"), ListView).Items.Cast(Of ListViewItem).Single
+            Assert.Equal({"BC30451", "2", "1", "'y' is not declared.", "x = y"}, row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(c) c.Text))
+            f.Close()
+        Finally
+            CloseDatabase()
+            ApplicationSettings.IsSqlServer = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheCommandLineOpensTheListAndConvertsItWithoutAClick()
+        Dim root As String = MakeProjects(StartupTests.UseTempSettings(registered:=False, expired:=False))
+        modStartup.StartProgram({"OPEN:Nightly", "CONVERT_ALL"})
+        Dim saved As frmMultipleProjects = NewList("Nightly")
+        Run(saved, "AddProjects", CObj(New Object() {Path.Combine(root, "A", "A.vbproj")}))
+        saved.Close()
+
+        ' Bare Xvfb has no window manager to activate the forms, so the test runs their Activated.
+        Dim main As New frmMain
+        main.Show()
+        Dim deadline As Date = Now.AddSeconds(30)
+        Do Until Application.OpenForms.OfType(Of frmOpenOrCreateProjectGroup).Any OrElse Now > deadline
+            Application.DoEvents()
+        Loop
+        Dim picker As frmOpenOrCreateProjectGroup = Application.OpenForms.OfType(Of frmOpenOrCreateProjectGroup).First
+        Run(picker, "frmOpenOrCreateProjectGroup_Activated", picker, EventArgs.Empty)
+        Dim list As frmMultipleProjects = Application.OpenForms.OfType(Of frmMultipleProjects).Single
+        AnswerConvertingDialog()
+        Run(list, "frmMultipleProjects_Activated", list, EventArgs.Empty)
+
+        Assert.Empty(Errors)
+        Assert.Equal("1", Successful)
+        Assert.True(File.Exists(Path.Combine(root, "A_CSharp", "A.cs")))
+        Assert.Empty(modVbtocs.Commands)
+        list.Close()
+        main.Close()
     End Sub
 
 End Class

@@ -17,8 +17,9 @@ Public Class frmMain
     End Sub
 
     Private Sub frmMain_Shown(sender As Object, e As EventArgs) Handles Me.Shown
-        ' A command line ("OPEN:<list>", "CONVERT_ALL") is run by the project list forms.
-        If HasCommandLineArguments Then ConvertMultipleProjects()
+        ' A command line ("OPEN:<list>", "CONVERT_ALL") is run by the project list forms. The list
+        ' picker opens after this window has been activated, so that the picker is activated next.
+        If HasCommandLineArguments Then BeginInvoke(New MethodInvoker(AddressOf ConvertMultipleProjects))
     End Sub
 
     ''' <summary>

@@ -4,8 +4,9 @@
 ' reaches it over the same SQLite code path as the local database, and hands the T-SQL it sends
 ' to this module, which rewrites the forms the program uses for SQLite: top n, with (nolock),
 ' dbo., convert(varchar(n), x), information_schema.tables, truncate table, set identity_insert,
-' "if (select count(*) ...) = 0 insert ...", and the stored procedures the program EXECs,
-' written from their callers. Text inside quoted literals is never rewritten.
+' "if (select count(*) ...) = 0 insert ...", a number run into the next keyword, and the
+' stored procedures the program EXECs, written from their callers. Text inside quoted literals
+' is never rewritten.
 Imports System.Text.RegularExpressions
 
 Namespace SqlServer
@@ -128,6 +129,8 @@ Namespace SqlServer
                     "(SELECT name AS table_name, CASE type WHEN 'view' THEN 'VIEW' ELSE 'BASE TABLE' END AS table_type " &
                     "FROM sqlite_master WHERE type IN ('table', 'view') AND name NOT LIKE 'sqlite%')", RegexOptions.IgnoreCase)
                 s = ConvertToSubstr(s)
+                ' T-SQL reads "id=1group by" as "id=1 group by"; SQLite wants the space.
+                s = Regex.Replace(s, "\b(\d+)(group|order|and|or)\b", "$1 $2", RegexOptions.IgnoreCase)
                 Dim top As Match = Regex.Match(s, "^(select\s+(distinct\s+)?)top\s+(\d+)\s+", RegexOptions.IgnoreCase)
                 If top.Success Then
                     s = top.Groups(1).Value & s.Substring(top.Length) & " LIMIT " & top.Groups(3).Value
