@@ -50,6 +50,16 @@ Public Class ProjectListsTests
         Return list
     End Function
 
+    ''' <summary>A new list holding project A of MakeProjects, selected.</summary>
+    Private Shared Function ListWithProjectA(ByVal name As String) As frmMultipleProjects
+        Dim root As String = MakeProjects(StartupTests.UseTempSettings(registered:=False, expired:=False))
+        InitializeDllData()
+        Dim list As frmMultipleProjects = NewList(name)
+        Run(list, "AddProjects", CObj(New Object() {Path.Combine(root, "A", "A.vbproj")}))
+        CType(Member(list, "lvProjects"), ListView).Items(0).Selected = True
+        Return list
+    End Function
+
     Private Shared Function Member(ByVal o As Object, ByVal name As String) As Object
         Return o.GetType.GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o)
     End Function
@@ -148,6 +158,39 @@ Public Class ProjectListsTests
     End Sub
 
     <Fact>
+    Public Sub ProjectFilesAndSolutionsDroppedOnTheListAreAdded()
+        Dim root As String = MakeProjects(StartupTests.UseTempSettings(registered:=False, expired:=False))
+        InitializeDllData()
+        Dim list As frmMultipleProjects = NewList("Dropped")
+        Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, {Path.Combine(root, "AB.sln"), Path.Combine(root, "C", "C.vbproj")}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None)
+        Run(list, "lvProjects_DragEnter", list, drop)
+        Run(list, "lvProjects_DragDrop", list, drop)
+        Assert.Equal(DragDropEffects.Copy, drop.Effect)
+        Assert.Equal({"A", "B", "C"}.Select(Function(n) Path.Combine(root, n, n & ".vbproj")), Paths(list))
+        list.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TheVersionScanShowsTheVersionsFoundInTheList()
+        Dim list As frmMultipleProjects = ListWithProjectA("Scanned")
+        Run(list, "SetSelectedProjects", VisualStudioVersionEnum.VS2005)
+        AnswerNextDialog("Close", Sub(f) CType(AllControls(f).First(Function(c) c.Text = "Start Scan"), Button).PerformClick())
+        Run(list, "DetermineVBVersionToolStripMenuItem_Click", list, EventArgs.Empty)
+        Assert.Equal("2010", CType(Member(list, "lvProjects"), ListView).Items(0).SubItems(2).Text)
+        list.Close()
+    End Sub
+
+    <Fact>
+    Public Sub OpeningAVBProjectWithoutVisualStudioSaysItIsNotFound()
+        Dim list As frmMultipleProjects = ListWithProjectA("Opened")
+        Dim shown As String = ""
+        AnswerNextDialog("Cancel", Sub(f) shown = f.GetType.Name)
+        Run(list, "btnOpenVBProject_Click", list, EventArgs.Empty)
+        Assert.Equal(GetType(frmVisualStudioNotFound).Name, shown)
+        list.Close()
+    End Sub
+
+    <Fact>
     Public Sub AnExportedListFileImportsIntoAnotherList()
         Dim dir As String = StartupTests.UseTempSettings(registered:=False, expired:=False)
         Dim root As String = MakeProjects(dir)
@@ -204,6 +247,20 @@ Public Class ProjectListsTests
         Assert.Equal("2", Successful)
         Assert.True(File.Exists(Path.Combine(root, "A_CSharp", "A.cs")))
         Assert.True(File.Exists(Path.Combine(root, "B_CSharp", "B.cs")))
+        list.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AProjectWithCriticalProblemsShowsInItsListAsNotConvertible()
+        Dim dir As String = StartupTests.UseTempSettings(registered:=False, expired:=False)
+        InitializeDllData()
+        Dim groupId As Integer = GetOrInsertProjectGroupNamed("Critical")
+        ' The status a check leaves on a project with critical problems (VBProjectFile).
+        UpdateProjectStatus(InsertProjectGroupProject(groupId, dir & "Empty.vbproj"), ProjectStatus.yPartiallyConverted)
+        Dim list As New frmMultipleProjects(groupId)
+        list.Show()
+        Assert.Empty(Errors)
+        Assert.Equal("Can't Convert", CType(Member(list, "lvProjects"), ListView).Items.Cast(Of ListViewItem).Single.Text)
         list.Close()
     End Sub
 

@@ -103,9 +103,6 @@ Public Class frmDetermineVBVersion
     End Sub
 
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
-        ' Closing after a scan also clears the flag, so callers see False here even if versions
-        ' were already updated.
-        ScanPerformed = False
         Me.Close()
     End Sub
 

@@ -524,10 +524,10 @@ Partial Public Class frmMultipleProjects
 
     Private Sub lvProjects_DragEnter(sender As Object, e As DragEventArgs) Handles lvProjects.DragEnter
         Try
-            ' Accepts list items dragged from a project list, or files dropped from the shell as
-            ' Unicode file names. Everything else is refused.
+            ' Accepts list items dragged from a project list, or files dropped from the shell as a
+            ' file drop. Everything else is refused.
             If e.Data.GetDataPresent("System.Windows.Forms.ListViewItem()") OrElse
-               e.Data.GetDataPresent("FileNameW") Then
+               e.Data.GetDataPresent(DataFormats.FileDrop) Then
                 e.Effect = DragDropEffects.Copy
             Else
                 e.Effect = DragDropEffects.None

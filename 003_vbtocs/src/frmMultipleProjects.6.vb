@@ -27,7 +27,7 @@ Partial Public Class frmMultipleProjects
                     DragProjects.Add(ProjectFileName)
                 Next
 
-            ElseIf eventArgs.Data.GetDataPresent("FileNameW") Then
+            ElseIf eventArgs.Data.GetDataPresent(DataFormats.FileDrop) Then
                 For Each FileName As String In eventArgs.Data.GetData(DataFormats.FileDrop)
                     If IO.Directory.Exists(FileName) Then
                         'file is for existing directory

@@ -284,7 +284,8 @@ Public Module modVbtocs
                 vsVersion = ProjectFileVersion(projectFileName)
             End If
             Dim vsLocation As String = VisualStudioPath(vsVersion)
-            If vsLocation <> "" Then
+            ' The devenv stand-in beside the program only builds: it has no IDE to open a project in.
+            If vsLocation <> "" AndAlso vsLocation <> ApplicationStartupPath() & "devenv.exe" Then
                 System.Diagnostics.Process.Start(vsLocation, """" & projectFileName & """")
             Else
                 If ApplicationSettings.PromptIfVisualStudioNotFound Then

@@ -71,7 +71,7 @@ CREATE VIEW vCompilerErrors AS
 
 -- Lookup rows (ids = enum values)
 INSERT INTO ProjectStatus (Id, Description, ImageIndex) VALUES
-    (1, 'Not Converted Yet', 0), (2, 'Partially Converted', 1), (3, 'Converted Successfully', 2), (4, 'Converted With Errors', 3),
+    (1, 'Not Converted Yet', 0), (2, 'Can''t Convert', 1), (3, 'Converted Successfully', 2), (4, 'Converted With Errors', 3),
     (5, 'Trial Limit Exceeded', 4), (6, 'Can''t Convert', 5);
 INSERT INTO ProblemSeverity (Id, Description, ImageIndex, WarningMessage, WarningTitle) VALUES
     (1, 'Critical', 5, 'Critical problems were found. The project can''t be converted until they are fixed.', 'Critical Problems Found'),
