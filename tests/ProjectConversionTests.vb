@@ -28,7 +28,7 @@ Public Class ProjectConversionTests
     End Sub
 
     ' Writes a VS2010 Windows Forms project with the given files into the temp folder.
-    Private Function WriteProject(ParamArray files As String()) As String
+    Friend Function WriteProject(ParamArray files As String()) As String
         Dim dir As String = Path.Combine(m_Folder, "App")
         Directory.CreateDirectory(dir)
         Dim items As New Text.StringBuilder

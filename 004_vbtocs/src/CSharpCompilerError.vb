@@ -532,6 +532,8 @@ Public MustInherit Class CSharpCompilerError
                     n.VBLineText = VBLineText()
                 End If
                 n.Insert()
+                ' The converting form counts the notes the database gets by this event.
+                If Project IsNot Nothing AndAlso ModDatabase.ShouldReportNote(n.ConversionNoteTypeId) Then Project.RaiseConversionEvent(ConversionEventType.ConversionNote, n.ConversionNoteTypeId, Nothing, "")
             Next
             m_Notes.Clear()
         Catch ex As Exception

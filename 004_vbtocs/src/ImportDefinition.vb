@@ -358,8 +358,8 @@ Public NotInheritable Class ImportedNamespaceIndexedCollection : Inherits VBConv
 	Public Sub New()
 	End Sub
 	Overloads Sub Add(nameSpaceName As String)
-		' The name is both key and value. The Item check keeps one entry per name.
-		If Not Item(nameSpaceName) Then Add(nameSpaceName, nameSpaceName)
+		' The name is both key and value. The Contains check keeps one entry per name.
+		If Not Contains(nameSpaceName) Then Add(nameSpaceName, nameSpaceName)
 	End Sub
 End Class
 

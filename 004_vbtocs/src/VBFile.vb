@@ -606,12 +606,18 @@ Public Class VBFile
 
     ''' <summary>
     ''' Makes the target lines: the usings the file's lines asked for, then each logical line's C#
-    ''' (dead lines as comments) with the try/catch of On Error GoTo ranges around their lines.
+    ''' (dead lines as comments) with the try/catch of On Error GoTo ranges around their lines. VB
+    ''' puts the file's declarations in the project's root namespace: C# gets it around them.
     ''' </summary>
     Public Sub ConvertToTargetLanguage()
         TargetLines = New TargetLineCollection
         AddRequiredUsings()
+        Dim inRootNamespace As Boolean = False
         For Each l As LogicalLine In AllLogicalLines().Contents
+            If Not inRootNamespace AndAlso m_Project IsNot Nothing AndAlso m_Project.RootNamespace <> "" AndAlso IsRootNamespaceMember(l) Then
+                TargetLines.Add("namespace " & m_Project.RootNamespace & vbCrLf & "{")
+                inRootNamespace = True
+            End If
             l.TargetLines.Contents.Clear()
             Dim ranges As ArrayList = Nothing
             Dim rl As RoutineLineAbstract = l.ContainingRoutineLine()
@@ -635,8 +641,18 @@ Public Class VBFile
                 Next
             End If
         Next
+        If inRootNamespace Then TargetLines.Add("}")
         TargetLines.SetPrevNext()
     End Sub
+
+    ''' <summary>
+    ''' A namespace, type, module or delegate, or an attribute line of one; assembly attributes and
+    ''' a script's routines stay outside the namespace.
+    ''' </summary>
+    Private Shared Function IsRootNamespaceMember(ByVal l As LogicalLine) As Boolean
+        If l.IsAttributeLine Then Return l.SecondToken IsNot Nothing AndAlso l.SecondToken.ToTargetLanguage <> "assembly:" AndAlso l.SecondToken.ToTargetLanguage <> "Module:" AndAlso l.NextLogicalLine IsNot Nothing AndAlso IsRootNamespaceMember(l.NextLogicalLine)
+        Return l.IsTypeLine OrElse l.IsModuleLine OrElse l.IsInterfaceLine OrElse l.IsEnumLine OrElse l.IsDelegateLine
+    End Function
 
     ''' <summary>
     ''' C# has no project-wide imports and no Imports lines of its own: every file starts with the
