@@ -310,7 +310,7 @@ Public NotInheritable Class EventLine
 
             Dim eventHandlerString = EventHandlerName()
             res &= eventHandlerString & " " & eventName & "Event;" & vbNewLine & vbNewLine
-            res &= preModifiers & " event " & eventHandlerString & " " & eventName & ";"
+            res &= preModifiers & " event " & eventHandlerString & " " & eventName & EventAccessors(eventName)
         Else
             ' With an As type no delegate is declared, and the field and the event both use the
             ' given type.
@@ -321,11 +321,19 @@ Public NotInheritable Class EventLine
                 res &= modifierString & " "
             End If
             res &= delegateString & " " & eventName & "Event;" & vbNewLine
-            res &= modifierString & " event " & delegateString & " " & eventName & ";"
+            res &= modifierString & " event " & delegateString & " " & eventName & EventAccessors(eventName)
             Return res
         End If
 
         Return res
+    End Function
+
+    ''' <summary>
+    ''' The event's add and remove go to the field that RaiseEvent calls, so its subscribers are
+    ''' the ones raised.
+    ''' </summary>
+    Private Shared Function EventAccessors(ByVal eventName As String) As String
+        Return vbNewLine & "{" & vbNewLine & "add { " & eventName & "Event += value; }" & vbNewLine & "remove { " & eventName & "Event -= value; }" & vbNewLine & "}"
     End Function
 
     ''' <summary>

@@ -246,14 +246,10 @@ Public NotInheritable Class ForEachLine
         sb.Append(s)
 
         sb.Append(")")
-        ' Emits e.g. "item = tempLoopVar_item;" on the next line so the original variable is
-        ' updated on each pass. Skipped while reconverting.
+        ' Emits e.g. "item = tempLoopVar_item;" as the body's first statement so the original
+        ' variable is updated on each pass. Skipped while reconverting.
         If tempLoopVarNameUsed AndAlso Not _Reconverting Then
-            sb.Append(vbNewLine)
-            sb.Append(LoopControlVariable.ToTargetLanguage)
-            sb.Append(" = ")
-            sb.Append(MakeTempLoopVarName)
-            sb.Append(";")
+            PostTempVariableLines.Add(LoopControlVariable.ToTargetLanguage & " = " & MakeTempLoopVarName() & ";")
         End If
         Return sb.ToString
 

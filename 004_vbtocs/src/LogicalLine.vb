@@ -894,7 +894,7 @@ Public MustInherit Class LogicalLine
 
     ''' <summary>
     ''' The whole C# text of the line: closing brace before it, the temporary lines, the line,
-    ''' the lines after it and the opening brace, separated by CRLF. "" when the line is not
+    ''' the opening brace and the lines after it, separated by CRLF. "" when the line is not
     ''' converted. The line's own conversion fills the temporary lists.
     ''' </summary>
     Public Function ToTargetLanguageComplete() As String
@@ -918,10 +918,11 @@ Public MustInherit Class LogicalLine
             parts.Add(tl)
         Next
         If s <> "" OrElse parts.Count = 0 Then parts.Add(s)
+        ' The lines after a line that opens a block are the block's first statements.
+        If ShouldHaveBraceAfterLine Then parts.Add("{")
         For Each tl As String In PostTempVariableLines
             parts.Add(tl)
         Next
-        If ShouldHaveBraceAfterLine Then parts.Add("{")
         Return String.Join(vbCrLf, parts.ToArray)
     End Function
 

@@ -1,0 +1,81 @@
+Imports System.CodeDom.Compiler
+Imports vbtocs
+
+''' <summary>
+''' Lines whose C# must act as the VB does: converted through the engine as the snippet converter
+''' does it, compiled by mcs and run.
+''' </summary>
+Public Class LineConversionDefectsTests
+
+    Public Sub New()
+        ModCommon.DetectDotNetFrameworkVersionsInstalled()
+        ApplicationSettings.DatabaseLocation = Path.Combine(Path.GetTempPath(), "SnippetConversionTests") & Path.DirectorySeparatorChar
+        ApplicationSettings.IsSqlServer = False
+        Assert.True(ModOleDb.OpenDatabase())
+    End Sub
+
+    ''' <summary>
+    ''' Converts the VB, compiles the C# and returns what the class's Shared Run gives.
+    ''' </summary>
+    Private Shared Function ConvertAndRun(vb As String, className As String) As String
+        Dim prj As New VBScriptProject(Split(vb.Replace(vbCrLf, vbLf), vbLf))
+        prj.VisualStudioVersion = VisualStudioVersionEnum.VS2019
+        prj.DoConversion()
+        Dim compiled = New Microsoft.CSharp.CSharpCodeProvider().CompileAssemblyFromSource(New CompilerParameters({"System.dll", "System.Core.dll"}) With {.GenerateInMemory = True},
+                                                                                           "using System;" & vbCrLf & "using System.Collections.Generic;" & vbCrLf & prj.ConvertedText)
+        Assert.Empty(compiled.Errors.Cast(Of CompilerError).Where(Function(e) Not e.IsWarning).Select(Function(e) e.ToString))
+        Return CStr(compiled.CompiledAssembly.GetType(className).GetMethod("Run").Invoke(Nothing, Nothing))
+    End Function
+
+    <Fact>
+    Public Sub ForEachOverAnEarlierVariableRunsItsBodyPerItem()
+        Assert.Equal("a,b,", ConvertAndRun("Public Class Lister
+    Public Shared Function Run() As String
+        Dim people As New List(Of String)({""a"", ""b""})
+        Dim p As String
+        Dim s As String = """"
+        For Each p In people
+            s = s & p
+            s = s & "",""
+        Next
+        Return s
+    End Function
+End Class", "Lister"))
+    End Sub
+
+    <Fact>
+    Public Sub RaisedEventReachesHandlesAndAddHandlerSubscribers()
+        Assert.Equal("h:ann a:ann ", ConvertAndRun("Public Class Store
+    Public Event CustomerAdded(ByVal name As String)
+
+    Public Sub Add(ByVal name As String)
+        RaiseEvent CustomerAdded(name)
+    End Sub
+End Class
+
+Public Class Watcher
+    Private WithEvents m_Store As Store
+    Private Shared Log As String = """"
+
+    Public Shared Function Run() As String
+        Dim s As New Store
+        Dim w As New Watcher(s)
+        s.Add(""ann"")
+        Return Log
+    End Function
+
+    Public Sub New(ByVal s As Store)
+        m_Store = s
+        AddHandler s.CustomerAdded, AddressOf OnAdded
+    End Sub
+
+    Private Sub m_Store_CustomerAdded(ByVal name As String) Handles m_Store.CustomerAdded
+        Log = Log & ""h:"" & name & "" ""
+    End Sub
+
+    Private Sub OnAdded(ByVal name As String)
+        Log = Log & ""a:"" & name & "" ""
+    End Sub
+End Class", "Watcher"))
+    End Sub
+End Class
