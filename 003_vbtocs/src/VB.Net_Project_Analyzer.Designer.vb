@@ -164,11 +164,9 @@ Partial Class frmAlreadyConverted
         '
         'tlpMessage
         '
-        tlpMessage.AutoSize = True
-        tlpMessage.AutoSizeMode = AutoSizeMode.GrowAndShrink
         tlpMessage.ColumnCount = 2
         tlpMessage.ColumnStyles.Add(New ColumnStyle())
-        tlpMessage.ColumnStyles.Add(New ColumnStyle())
+        tlpMessage.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100.0F))
         tlpMessage.Controls.Add(pbHeader, 0, 0)
         tlpMessage.Controls.Add(lblMessage, 1, 0)
         tlpMessage.Location = New Point(3, 8)

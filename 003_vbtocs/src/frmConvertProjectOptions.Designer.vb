@@ -185,6 +185,7 @@ Partial Class frmConvertProjectOptions
         Me.flpOptions.Name = "flpOptions"
         Me.flpOptions.Size = New System.Drawing.Size(599, 137)
         Me.flpOptions.TabIndex = 0
+        Me.flpOptions.WrapContents = False
         '
         'FlowLayoutPanel3
         '

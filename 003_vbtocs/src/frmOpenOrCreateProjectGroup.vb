@@ -177,9 +177,9 @@ Public Class frmOpenOrCreateProjectGroup
                 Return
             End If
 
-            ' Hiding keeps the form alive, so the caller can still read ProjectGroupId afterwards.
+            ' Ending the dialog keeps the form alive, so the caller can still read ProjectGroupId afterwards.
             If m_HideWhenDone Then
-                Me.Hide()
+                Me.DialogResult = DialogResult.OK
             Else
                 Dim frm As New frmMultipleProjects(ProjectGroupId)
                 frm.Show()

@@ -1294,7 +1294,6 @@ Partial Class frmOptions
         '
         'udNbrIndents
         '
-        Me.udNbrIndents.AutoSize = True
         Me.udNbrIndents.Location = New System.Drawing.Point(252, 3)
         Me.udNbrIndents.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.udNbrIndents.Name = "udNbrIndents"
