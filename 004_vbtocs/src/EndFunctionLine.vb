@@ -30,6 +30,9 @@ Public NotInheritable Class EndFunctionLine
 		End If
 
 		p = PreviousSigificantLine
+		' An inlined error handler's lines are written in the catch block, past which the try block
+		' falls through to here: no returning line is taken to stand before this one.
+		If Not p Is Nothing AndAlso p.IsInInlinedErrorHandler Then p = StartingLine
 
 		' A previous line that already converts to "return ..." needs no further return.
 		If Not p Is Nothing AndAlso
@@ -41,8 +44,6 @@ Public NotInheritable Class EndFunctionLine
 		f = CType(StartingLine, FunctionLine)
 
 		If f.GenerateReturnVariable AndAlso f.GenerationNecessary Then
-
-			p = PreviousSigificantLine
 
 			If Not p Is Nothing Then
 				If Not (p.IsAssignmentLine AndAlso

@@ -2,7 +2,8 @@ Option Strict On
 Option Explicit On
 
 ''' <summary>
-''' The lines of an error handler, starting at its label and ending at the first routine exit.
+''' The lines of an error handler, starting at its label and ending at the first routine exit
+''' other than a Return, which stays in the handler with its value.
 ''' </summary>
 Public Class ErrorHandlerLineRange
 	Inherits LineRange
@@ -64,7 +65,7 @@ Public Class ErrorHandlerLineRange
 	End Sub
 
 	Protected Overrides Function ShouldEndRange(ByVal l As LogicalLine) As Boolean
-		If l.IsExitFromRoutine Then
+		If l.IsExitFromRoutine AndAlso Not l.IsReturnLine Then
 			Return True
 		End If
 		Return False

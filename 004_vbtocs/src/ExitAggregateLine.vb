@@ -270,8 +270,8 @@ Public MustInherit Class ExitRoutineLine
     ''' <summary>
     ''' A routine exit is dropped when the previous line already exits or returns. It is also
     ''' dropped when the lines that follow are only inlinable error-handler ranges, chained by Exit
-    ''' lines each followed by a label, with the last range followed by the end of the routine. On
-    ''' any exception the exit is kept.
+    ''' lines each followed by a label, with the last range followed by the end of the routine; a
+    ''' Return, which carries the routine's value, is not. On any exception the exit is kept.
     ''' </summary>
     Public Overrides ReadOnly Property ShouldConvertToTargetLanguage As Boolean
         Get
@@ -283,7 +283,7 @@ Public MustInherit Class ExitRoutineLine
                     Return False
                 Else
                     Dim nextLine As LogicalLine = NextSigificantLine
-                    If nextLine IsNot Nothing AndAlso nextLine.IsLabelLine Then
+                    If nextLine IsNot Nothing AndAlso nextLine.IsLabelLine AndAlso Not IsReturnLine() Then
                         Dim labelLine As LabelLine = nextLine
                         Do While (Not labelLine.ErrorHandlerLineRange Is Nothing) AndAlso
                                 labelLine.ErrorHandlerLineRange.CanBeInlined AndAlso

@@ -51,11 +51,11 @@ Public Class OnErrorLineRange
 
     ''' <summary>
     ''' The range ends at a routine exit, another On Error GoTo label, an On Error GoTo 0, or a
-    ''' label that is the target of an On Error GoTo.
+    ''' label that is the target of an On Error GoTo. A Return stays inside: its value is the try's.
     ''' </summary>
     Protected Overrides Function ShouldEndRange(l As LogicalLine) As Boolean
 
-        If l.IsExitFromRoutine() Then Return True
+        If l.IsExitFromRoutine() AndAlso Not l.IsReturnLine() Then Return True
         If l.IsOnErrorGotoLabelLine() Then Return True
 
         If l.IsOnErrorGotoZeroLine() Then

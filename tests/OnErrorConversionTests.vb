@@ -1,0 +1,46 @@
+Imports vbtocs
+
+''' <summary>
+''' On Error GoTo in a converted project (issue 21, point 5): the handler's lines, Return among
+''' them, go in the catch block, and the function returns the try block's value.
+''' </summary>
+Public Class OnErrorConversionTests
+    Implements IDisposable
+
+    ' The project conversion tests' folder, database and project writer.
+    Private ReadOnly m_Conversion As New ProjectConversionTests
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_Conversion.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AnOnErrorGotoHandlersLinesStayInTheCatchBlock()
+        Dim p As New VBProjectFile(InsertOrFindProject(m_Conversion.WriteProject("Form1.vb",
+"Public Class Form1
+    Inherits System.Windows.Forms.Form
+    Private Function Lookup(ByVal key As String) As String
+        On Error GoTo Handler
+        Return Text.Substring(CInt(key))
+Handler:
+        Return ""none""
+    End Function
+    Public Function Div(ByVal a As Integer, ByVal b As Integer) As Integer
+        On Error GoTo Handler
+        Div = a \ b
+        Exit Function
+Handler:
+        Div = -1
+    End Function
+End Class
+"), VisualStudioVersionEnum.Undetermined), True)
+        p.PopulateKeywordCache()
+        p.FindVBCodeProblems()
+        p.DoConversion()
+        If p.CrossReferenceFileThread IsNot Nothing Then p.CrossReferenceFileThread.Join()
+        Dim cs As String = Text.RegularExpressions.Regex.Replace(File.ReadAllText(Path.Combine(p.TargetDirectory, "Form1.cs")), "\s+", " ")
+        Assert.Contains("try { return Text.Substring(int.Parse(key)); } catch { return ""none""; } }", cs)
+        Assert.Contains("try { returnValue = a / b; } catch { return -1; } return returnValue; }", cs)
+        Assert.Equal(0, p.NbrCompilerErrors())
+    End Sub
+End Class
