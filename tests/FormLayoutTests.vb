@@ -19,6 +19,8 @@ Public Class FormLayoutTests
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseDatabase()
         ApplicationSettings.RestoreDefaults()
+        ' the indent strings are cached from the settings
+        ClearFormatting()
     End Sub
 
     Private Shared Function Find(Of T As Control)(frm As Form, name As String) As T
