@@ -117,7 +117,7 @@ Public Class frmConvertWithMultipleComputers
             With pbStatus
                 .Minimum = 1
                 .Maximum = TotalProjects
-                .Value = 1
+                .Value = .Minimum
             End With
             Me.Timer1.Enabled = True
             MouseNormal()

@@ -283,8 +283,8 @@ Public Module ModDatabase
 
     Public Function GetProblemData(ByVal projectId As Integer) As DataRowCollection
         Dim rows As DataRowCollection = XmlToDataRows(XmlFileName(projectId, "problems"))
-        ' check that problems.xml exists. If it doesn't, return result from Problem table
-        If rows.Count = 0 Then
+        ' check that problems.xml exists and can be read. If not, return result from Problem table
+        If rows Is Nothing OrElse rows.Count = 0 Then
             ' Severity comes through ProblemType.ProblemSeverityId. Rows are sorted by severity
             ' id, file name and line number.
             rows = ExecSqlReturnDataRows("SELECT Problem.Id, ProblemSeverity.ImageIndex, ProblemSeverity.Description AS Severity, ProblemType.ShortDescription " _
