@@ -424,8 +424,10 @@ Public Class frmConversionClient
     Private Sub KillConversionProcesses()
         Try
             UpdateStatus("Killing conversion processes")
-            For Each processname As String In {"vbtocsexe", "vbtocsexe2", "vbtocsexe3", "vbtocsexe4"}
-                For Each aProcess As Process In Process.GetProcessesByName(processname)
+            ' Under Mono every managed process is named mono-sgen, so the converters this client started
+            ' are found first by their ids (Nothing); the names find the others.
+            For Each processname As String In {Nothing, "vbtocsexe", "vbtocsexe2", "vbtocsexe3", "vbtocsexe4"}
+                For Each aProcess As Process In If(processname Is Nothing, Process.GetProcesses.Where(Function(p) ActiveProcesses.ContainsKey(p.Id)).ToArray, Process.GetProcessesByName(processname))
                     If Not aProcess Is Nothing Then
                         UpdateStatus("Killing process " & aProcess.Id)
                         Dim lvi As ListViewItem = Nothing

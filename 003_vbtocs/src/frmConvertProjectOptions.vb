@@ -91,7 +91,7 @@ Public Class frmConvertProjectOptions
                 Exit Sub
             Else
                 ' The stored folder always ends in a backslash.
-                If Strings.Right(destinationFolder, 1) <> "\" Then destinationFolder += "\"
+                If Strings.Right(destinationFolder, 1) <> IO.Path.DirectorySeparatorChar Then destinationFolder += IO.Path.DirectorySeparatorChar
                 If Not IsValidPath(destinationFolder) Then
                     MsgBox("Error - target folder is in an invalid format.", MsgBoxStyle.Critical, "Invalid Target Folder")
                     Exit Sub

@@ -128,9 +128,9 @@ Public Class frmSnippetConverter
 
             Dim execTime As TimeSpan = Now.Subtract(startTime)
 
-            ' Counts the pieces between CR characters, so a trailing line break adds one: "a" &
-            ' vbCrLf & "b" & vbCrLf gives 3.
-            Dim statusText As String = String.Format("{0} lines converted in {1:N2} seconds", Me.seVb.Text.Split(New Char() {Microsoft.VisualBasic.ControlChars.Cr}).Length, execTime.TotalSeconds)
+            ' Counts the pieces between line ends, so a trailing line break adds one: "a" &
+            ' vbCrLf & "b" & vbLf gives 3.
+            Dim statusText As String = String.Format("{0} lines converted in {1:N2} seconds", Me.seVb.Text.Split({vbCrLf, vbLf, vbCr}, StringSplitOptions.None).Length, execTime.TotalSeconds)
             Call Status(statusText)
             Call MouseNormal()
         Catch ex As Exception
@@ -139,8 +139,8 @@ Public Class frmSnippetConverter
     End Sub
 
     Private Function ConvertVBStringToCSharp(ByVal vbCode As String, ByVal version As ModCommon.VisualStudioVersionEnum) As String
-        ' Only CR LF pairs split lines, so text joined by a bare LF stays in one element.
-        Dim lines As String() = Split(vbCode, vbCrLf)
+        ' CR LF, a bare LF and a bare CR each end a line (text pasted or read from a file keeps its own).
+        Dim lines As String() = vbCode.Split({vbCrLf, vbLf, vbCr}, StringSplitOptions.None)
 
         Dim prj As New VBScriptProject(lines)
         prj.VisualStudioVersion = version

@@ -597,7 +597,7 @@ Public Module modVbtocs
     Public Function IsValidPath(ByVal pathString As String) As Boolean
         If Right(pathString, 1) = "\" OrElse Right(pathString, 1) = Path.DirectorySeparatorChar Then pathString = Left(pathString, pathString.Length - 1)
         Try
-            If System.Text.RegularExpressions.Regex.IsMatch(pathString, "^(([a-zA-Z]:|\\)\\)?(((\.)|(\.\.)|([^\\/:\*\?""\|<>\. ](([^\\/:\*\?""\|<>\. ])|([^\\/:\*\?""\|<>]*[^\\/:\*\?""\|<>\. ]))?))\\)*[^\\/:\*\?""\|<>\. ](([^\\/:\*\?""\|<>\. ])|([^\\/:\*\?""\|<>]*[^\\/:\*\?""\|<>\. ]))?$") Then
+            If System.Text.RegularExpressions.Regex.IsMatch(pathString, "^(([a-zA-Z]:|\\)\\|/)?(((\.)|(\.\.)|([^\\/:\*\?""\|<>\. ](([^\\/:\*\?""\|<>\. ])|([^\\/:\*\?""\|<>]*[^\\/:\*\?""\|<>\. ]))?))[\\/])*[^\\/:\*\?""\|<>\. ](([^\\/:\*\?""\|<>\. ])|([^\\/:\*\?""\|<>]*[^\\/:\*\?""\|<>\. ]))?$") Then
                 If Path.GetPathRoot(pathString).Length >= 248 Then
                     Return False
                 Else

@@ -122,7 +122,7 @@ Public Module ApplicationSettings
     ''' </summary>
     Public DatabaseLocation As String = ""
     Public ClientPathToExecutables As String = ""
-    Public ClientCopyExecutablesIfChanged As Boolean = True
+    Public ClientCopyExecutablesIfChanged As Boolean = False
     Public IsSqlServer As Boolean = False
     Public IsSqlServerLocal As Boolean = True
 
