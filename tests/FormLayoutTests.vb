@@ -108,7 +108,7 @@ Public Class FormLayoutTests
         Dim projectName As String = "", targetDirectory As String = "", targetFileName As String = "", overridden As Boolean
         GetProjectTargetNames(InsertOrFindProject(fileName, VisualStudioVersionEnum.Undetermined), projectName, targetDirectory, targetFileName, overridden)
         Assert.True(overridden)
-        Assert.Equal("MineCS\", targetDirectory)
+        Assert.Equal("MineCS" & Path.DirectorySeparatorChar, targetDirectory)
     End Sub
 
 End Class

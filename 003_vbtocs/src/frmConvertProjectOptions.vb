@@ -90,7 +90,7 @@ Public Class frmConvertProjectOptions
                 MsgBox("Error - target folder must be specified.  It cannot be blank.", MsgBoxStyle.Critical, "Blank Target Folder")
                 Exit Sub
             Else
-                ' The stored folder always ends in a backslash.
+                ' The stored folder always ends in a separator (a backslash on Windows).
                 If Strings.Right(destinationFolder, 1) <> IO.Path.DirectorySeparatorChar Then destinationFolder += IO.Path.DirectorySeparatorChar
                 If Not IsValidPath(destinationFolder) Then
                     MsgBox("Error - target folder is in an invalid format.", MsgBoxStyle.Critical, "Invalid Target Folder")
