@@ -32,6 +32,7 @@ Partial Public Class VBProjectFile
                         If Not forEachStatement.LoopControlVariable.Definition Is Nothing Then
                             Dim localVariableDefStatement As New VariableDefinition
                             localVariableDefStatement.Name = New VariableNameToken(forEachStatement.LoopControlVariable.Value)
+                            localVariableDefStatement.Name.Definition = localVariableDefStatement
                             localVariableDefStatement.Type = forEachStatement.LoopControlVariable.Definition
                             localVariableDef = localVariableDefStatement.Name
                             If localVariableDef.IsVariableNameToken AndAlso
