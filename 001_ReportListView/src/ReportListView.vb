@@ -27,7 +27,7 @@ Public Class ReportListView
         For Each item As Windows.Forms.ListViewItem In Me.Items
             ' Matching ignores case and surrounding spaces and returns the first match. SelectTag,
             ' by contrast, needs an exact, case-sensitive match.
-            If Trim(CType(item.Tag, String).ToUpper) = Trim(tag.ToUpper) Then
+            If Trim(UCase(CType(item.Tag, String))) = Trim(UCase(tag)) Then
                 Return item
             End If
         Next
@@ -144,7 +144,13 @@ Public Class ReportListView
             If Not refresh Then
                 Me.Items.Add(item)
             Else
-                Me.ItemTagged(item.Tag)
+                Dim found As Windows.Forms.ListViewItem = Nothing
+                If item.Tag IsNot Nothing Then found = Me.ItemTagged(CType(item.Tag, String))
+                If found Is Nothing Then
+                    Me.Items.Add(item)
+                Else
+                    Me.Items(found.Index) = item
+                End If
             End If
         Next
         SetColors()
