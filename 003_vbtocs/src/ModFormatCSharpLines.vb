@@ -264,7 +264,9 @@ SkipLine:
                 ' header with a constraint.
                 Case TargetLineType.STARTING_BRACKET
                     Dim prevTl As BasicTargetLine = tl.PreviousSignificantTargetLine
-                    If prevTl IsNot Nothing AndAlso prevTl.IsStartingBlock Then
+                    If prevTl Is Nothing Then
+                        potentialUsingLines.Add(tl)
+                    ElseIf prevTl.IsStartingBlock Then
                         potentialUsingLines.Add(prevTl)
                     ElseIf prevTl.LineClassification = TargetLineType.UNDETERMINED AndAlso SearchTargetLineFor(prevTl.Text, " where ") > 0 Then
                         prevTl.LineClassification = TargetLineType.METHOD
