@@ -30,6 +30,10 @@ Public Module ModIcons
                                    ByVal uFlags As Integer) As IntPtr
     End Function
 
+    <DllImportAttribute("user32.dll", SetLastError:=True)>
+    Private Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
+
     Public Function GetIcon(ByVal fileName As String) As Icon
         Try
             Dim fi As New SHFILEINFO()
@@ -39,7 +43,11 @@ Public Module ModIcons
 
             SHGetFileInfo(fileName, 0, fi, Marshal.SizeOf(fi), SHGFI_ICON Or SHGFI_USEFILEATTRIBUTES Or SHGFI_SMALLICON)
 
-            Return Icon.FromHandle(fi.hIcon)
+            Dim shellIcon As Icon = Icon.FromHandle(fi.hIcon)
+            Dim ownedIcon As Icon = CType(shellIcon.Clone(), Icon)
+            shellIcon.Dispose()
+            DestroyIcon(fi.hIcon)
+            Return ownedIcon
 
         Catch ex As Exception
         End Try
@@ -53,6 +61,7 @@ Public Module ModIcons
             Return Nothing
         End If
         Dim bmp As Bitmap = fileIcon.ToBitmap
+        fileIcon.Dispose()
         Return bmp
     End Function
 
