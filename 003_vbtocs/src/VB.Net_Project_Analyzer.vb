@@ -44,7 +44,7 @@ Public Class frmAlreadyConverted
         ' so both strings must stay identical.
         cboProjectAlreadyConverted.Items(0) = "Always show this screen"
         Dim strVal As String = ApplicationSettings.ProjectAlreadyConvertedActionString
-        If strVal = "Prompt" Then
+        If strVal = "Prompt" OrElse strVal = "Prompt how to proceed" Then
             cboProjectAlreadyConverted.Text = "Always show this screen"
         Else
             cboProjectAlreadyConverted.Text = strVal
