@@ -37,10 +37,10 @@ Public Class frmAddEditComputer
                        "select " & txtComputer.Text.SqlStr & "," & udProcesses.Value & "," & txtPassword.Text.SqlStr & "," & _
                            txtUserName.Text.SqlStr & "," & BoolToSql(chkEnabled.Checked))
         Else
-            ' The row is matched on the text box, which Load fills from ComputerName.
+            ' The row is matched on ComputerName, the machine that Load read.
             ExecuteSql("update mccmachine set nbrprocesses=" & udProcesses.Value & ", password=" & txtPassword.Text.SqlStr & ", " & _
                         "username=" & txtUserName.Text.SqlStr & ", enabled=" & BoolToSql(chkEnabled.Checked) & " " & _
-                        "where machine=" & txtComputer.Text.SqlStr)
+                        "where machine=" & ComputerName.SqlStr)
         End If
         Me.Close()
     End Sub
