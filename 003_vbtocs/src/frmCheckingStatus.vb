@@ -112,7 +112,7 @@ Public Class frmCheckingStatus
         LoadComboBox(cboAfterChecking, ApplicationSettings.AfterCheckingActionStrings)
         cboAfterChecking.Items.Item(0) = "Always stop at this screen"
         Select Case ApplicationSettings.AfterCheckingForProblemsActionString
-            Case "Stop at problem summary screen"
+            Case "Prompt For Review"
                 cboAfterChecking.Text = "Always stop at this screen"
             Case Else
                 cboAfterChecking.Text = ApplicationSettings.AfterCheckingForProblemsActionString
@@ -263,7 +263,7 @@ Public Class frmCheckingStatus
                     lblMessage.Height = FindLabelHeight(lblMessage) + 20
 
                     btnConvert.Top = btnViewProblems.Top + btnViewProblems.Height + 10
-                    btnConvert.Enabled = True
+                    btnConvert.Enabled = (highestSeverityId <> 1)
                     btnViewProblems.Enabled = True
                     cboAfterChecking.Enabled = True
                     cboAfterChecking.Visible = True
@@ -425,8 +425,8 @@ Public Class frmCheckingStatus
         If timeLeft.TotalMinutes < 1 Then
             lblEstimatedTimeLeft.Text = "Less than 1 minute"
         Else
-            ' Only the Minutes component is shown, so 90 s shows "1 minutes".
-            lblEstimatedTimeLeft.Text = timeLeft.Minutes & " minutes"
+            ' Whole minutes are shown, so 90 s shows "1 minutes".
+            lblEstimatedTimeLeft.Text = Int(timeLeft.TotalMinutes) & " minutes"
         End If
         lblEstimatedTimeLeft.Refresh()
 
@@ -567,7 +567,7 @@ Public Class frmCheckingStatus
             ' Ignores the changes made while loading the combo.
             If Not Loading Then
                 Dim s As String = cboAfterChecking.Text
-                If s = "Always show this screen" Then s = "Prompt how to proceed"
+                If s = "Always stop at this screen" Then s = "Prompt For Review"
                 ApplicationSettings.AfterCheckingForProblemsActionString = s
                 ApplicationSettings.SaveSettings()
             End If
