@@ -37,7 +37,7 @@ Public Class frmCompileProjects
         ' number settings, and pads it to two digits. With two decimals, "00:01:05.1234567"
         ' becomes "00:01:05.12". ElapsedTime is set only when a batch finishes.
         Dim timeParts As String() = Split(frmCompileProjects.ElapsedTime.ToString, ":")
-        timeParts(UBound(timeParts)) = FormatNumber(timeParts(UBound(timeParts)))
+        timeParts(UBound(timeParts)) = FormatNumber(Val(timeParts(UBound(timeParts))))
         If timeParts(UBound(timeParts)) < 10 Then timeParts(UBound(timeParts)) = "0" & timeParts(UBound(timeParts))
 
         Return String.Join(":", timeParts)
@@ -138,6 +138,7 @@ Public Class frmCompileProjects
                     If RunningProcesses.Count >= ParallelProcesses Then
                         Log("Waiting for exited processes")
                         Do
+                            Application.DoEvents()
                             If RemoveExitedProcesses() Then Exit Do
                             If StopCompiling Then Exit Do
                             If RunningProcesses.Count = 0 Then Exit Do
@@ -152,7 +153,9 @@ Public Class frmCompileProjects
 
             If Not StopCompiling Then
                 For Each p As Process In RunningProcesses
-                    p.WaitForExit()
+                    Do Until p.WaitForExit(100) OrElse StopCompiling
+                        Application.DoEvents()
+                    Loop
                 Next
             End If
 
@@ -287,7 +290,10 @@ Public Class frmCompileProjects
             Dim exitedProcesses As New List(Of Process)
 
             If StopCompiling Then
-                ' After a stop, returning True ends every wait loop at once.
+                ' After a stop, running processes are killed and returning True ends every wait loop at once.
+                For Each p As Process In RunningProcesses
+                    If Not p.HasExited Then p.Kill()
+                Next
                 Return True
             End If
 
@@ -338,6 +344,8 @@ Public Class frmCompileProjects
                     modVbtocs.HandleException(ex)
 
                 End Try
+
+                p.Dispose()
 
 
             Next
