@@ -51,59 +51,66 @@ Public Class frmCompileVB
             ProgressBar1.Maximum = lvProjects.Items.Count
 
             For Each Item As ListViewItem In lvProjects.Items
-                Item.EnsureVisible()
-                Dim Filename As String = Item.Tag
-                ' The version is parsed back from the displayed column text, so
-                ' VisualStudioVersionToString output must round-trip through
-                ' VisualStudioVersionFromString.
-                Dim VisualStudioVersion As VisualStudioVersionEnum = VisualStudioVersionFromString(Item.SubItems(2).Text)
-                If VisualStudioVersion = VisualStudioVersionEnum.Undetermined Then
-                    VisualStudioVersion = ProjectFileVersion(Filename)
-                End If
+                Try
+                    Item.EnsureVisible()
+                    Dim Filename As String = Item.Tag
+                    ' The version is parsed back from the displayed column text, so
+                    ' VisualStudioVersionToString output must round-trip through
+                    ' VisualStudioVersionFromString.
+                    Dim VisualStudioVersion As VisualStudioVersionEnum = VisualStudioVersionFromString(Item.SubItems(2).Text)
+                    If VisualStudioVersion = VisualStudioVersionEnum.Undetermined Then
+                        VisualStudioVersion = ProjectFileVersion(Filename)
+                    End If
 
-                Dim DevEnvPath As String = VisualStudioPath(VisualStudioVersion)
+                    Dim DevEnvPath As String = VisualStudioPath(VisualStudioVersion)
 
-                If DevEnvPath = "" Then
-                    Item.Text = "Visual Studio " + Item.SubItems(2).Text + " not installed"
-                    ' The counters live only in the label text and are parsed back with CInt,
-                    ' which is why they are reset to "0" before each run.
-                    lblUnsuccessful.Text = CInt(lblUnsuccessful.Text) + 1
-                    Item.BackColor = Color.Salmon
-                    Continue For
-                Else
-                    Item.Text = "Compiling..."
-                End If
+                    If DevEnvPath = "" Then
+                        Item.Text = "Visual Studio " + Item.SubItems(2).Text + " not installed"
+                        ' The counters live only in the label text and are parsed back with CInt,
+                        ' which is why they are reset to "0" before each run.
+                        lblUnsuccessful.Text = CInt(lblUnsuccessful.Text) + 1
+                        Item.BackColor = Color.Salmon
+                        Continue For
+                    Else
+                        Item.Text = "Compiling..."
+                    End If
 
-                Application.DoEvents()
+                    Application.DoEvents()
 
-                Dim resultFile As String = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\vbtocs\compilerresults.txt"
+                    Dim resultFile As String = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\vbtocs\compilerresults.txt"
 
-                Dim arguments As String = """" + Filename + """ /build DEBUG /out """ + resultFile + """"
+                    Dim arguments As String = """" + Filename + """ /build DEBUG /out """ + resultFile + """"
 
-                ' The build runs synchronously and every project writes to the same output file,
-                ' so each build must finish and its file be read and deleted before the next build
-                ' starts.
-                System.Diagnostics.Process.Start(DevEnvPath, arguments).WaitForExit()
-                Dim sr As New IO.StreamReader(resultFile)
-                Dim results As String = sr.ReadToEnd()
-                sr.Close()
-                IO.File.Delete(resultFile)
+                    ' The build runs synchronously and every project writes to the same output file,
+                    ' so each build must finish and its file be read and deleted before the next build
+                    ' starts.
+                    System.Diagnostics.Process.Start(DevEnvPath, arguments).WaitForExit()
+                    Dim sr As New IO.StreamReader(resultFile)
+                    Dim results As String = sr.ReadToEnd()
+                    sr.Close()
+                    IO.File.Delete(resultFile)
 
-                CompilerResults.Add(Filename, results)
+                    CompilerResults.Add(Filename, results)
 
 
-                If CompileSuccessful(results) Then
-                    Item.Text = "Compiled Successfully"
-                    lblSuccessful.Text = CInt(lblSuccessful.Text) + 1
-                Else
+                    If CompileSuccessful(results) Then
+                        Item.Text = "Compiled Successfully"
+                        lblSuccessful.Text = CInt(lblSuccessful.Text) + 1
+                    Else
+                        Item.Text = "Compiled Unsuccessfully"
+                        lblUnsuccessful.Text = CInt(lblUnsuccessful.Text) + 1
+                        Item.BackColor = Color.Salmon
+                    End If
+
+                    ProgressBar1.Value += 1
+
+                    Application.DoEvents()
+                Catch ex As Exception
                     Item.Text = "Compiled Unsuccessfully"
                     lblUnsuccessful.Text = CInt(lblUnsuccessful.Text) + 1
                     Item.BackColor = Color.Salmon
-                End If
-
-                ProgressBar1.Value += 1
-
-                Application.DoEvents()
+                    HandleException(ex)
+                End Try
             Next
 
             btnCompile.Enabled = True
