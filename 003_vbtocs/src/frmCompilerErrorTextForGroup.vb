@@ -56,13 +56,17 @@ Public Class frmCompilerErrorTextForGroup
             lvErrors.Items.Clear()
             ' Create a like condition with the errorText.
             errorText = Replace(errorText, "'", "''")
+            errorText = Replace(errorText, "\", "\\")
+            errorText = Replace(errorText, "%", "\%")
+            errorText = Replace(errorText, "_", "\_")
             errorText = Replace(errorText, "[", "\[")
             errorText = Replace(errorText, "]", "\]")
             ' This supplies the closing wildcard, quote and ESCAPE clause, and the query supplies
-            ' the leading '%. The pattern matches the text anywhere in errortext, regardless of
-            ' error number.
+            ' the opening quote. The pattern matches errortext starting with the text, for the
+            ' error number of the selected summary row.
             errorText = errorText + "%' ESCAPE '\'"
-            Dim sql As String = $"select p.vsversion, p.namewithoutdirectory, vblinetext, beforelinetext, afterlinetext, errortext, c.id, p.id, p.vblinesofcode from compilererror c join project p on c.projectid=p.id where projectid in (select projectid from projectgroupproject where projectgroupid={currentProjectGroupId}) and  errortext like '%{errorText}"
+            Dim errorNbr As String = lvErrorText.SelectedItem().Text.SqlStr
+            Dim sql As String = $"select p.vsversion, p.namewithoutdirectory, vblinetext, beforelinetext, afterlinetext, errortext, c.id, p.id, p.vblinesofcode from compilererror c join project p on c.projectid=p.id where projectid in (select projectid from projectgroupproject where projectgroupid={currentProjectGroupId}) and errornumber={errorNbr} and  errortext like '{errorText}"
             For Each row As DataRow In ModDatabaseCommon.ExecSqlReturnDataRows(sql)
                 Dim vsVersion As String = CStr(row(0))
                 Dim projectName As String = CStr(row(1))
@@ -160,9 +164,9 @@ Public Class frmCompilerErrorTextForGroup
             End If
             Dim errorText As String = item.SubItems(1).Text
             Dim newProjectGroup As String = item.Text + " - " + errorText
-            ' The field now points at the new group, so any later reload on this form queries that
-            ' group instead of the original one.
-            currentProjectGroupId = ModDatabaseCommon.GetOrInsertProjectGroupNamed(newProjectGroup)
+            ' The new group is kept in a local, so later reloads on this form still query the
+            ' original group.
+            Dim newProjectGroupId As Integer = ModDatabaseCommon.GetOrInsertProjectGroupNamed(newProjectGroup)
             ' Add the projects in the list to the group.
             Dim projectIds As New List(Of Integer)
             ' A project appears once per error in the list, so duplicate ids are skipped before
@@ -174,10 +178,10 @@ Public Class frmCompilerErrorTextForGroup
                 End If
             Next
             For Each id As Integer In projectIds
-                ModDatabaseCommon.InsertProjectGroupProject(currentProjectGroupId, id)
+                ModDatabaseCommon.InsertProjectGroupProject(newProjectGroupId, id)
             Next
             ' Show the project group.
-            Dim frm As New frmMultipleProjects(currentProjectGroupId)
+            Dim frm As New frmMultipleProjects(newProjectGroupId)
             frm.Show()
         Catch ex As Exception
             HandleException(ex)
