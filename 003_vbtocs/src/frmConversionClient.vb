@@ -142,6 +142,7 @@ Public Class frmConversionClient
                 Case ConversionEventType.ProjectConverted
             End Select
         Catch ex As Exception
+            HandleException(ex)
         End Try
     End Sub
     Private Sub UpdatePctDone(ByVal projectId As Integer, ByVal processId As Integer, ByVal currentProjectPctDone As Integer)
