@@ -92,8 +92,8 @@ Public Class frmConvertWithMultipleComputers
         ' The value is in ticks. Example: at 20% after 2 minutes, 80 * 2 min / 20 = 8 minutes
         ' left.
         Dim t As New TimeSpan(CType(secondsLeft, Long))
-        If t.Minutes > 1 Then
-            Me.lblEstimatedTimeLeft.Text = CStr(t.Minutes) + " minutes"
+        If t.TotalMinutes >= 1 Then
+            Me.lblEstimatedTimeLeft.Text = CStr(Math.Floor(t.TotalMinutes)) + " minutes"
         Else
             Me.lblEstimatedTimeLeft.Text = "Less than 1 minute"
         End If
