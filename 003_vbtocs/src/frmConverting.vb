@@ -115,8 +115,9 @@ Public Class frmConverting
             ' 60 s gives 75 * 60 s / 25 = 180 s, shown as "3 minutes".
             Dim est As Double = ((100 - pct) * (Now.Subtract(Me.m_StartTime)).Ticks) / pct 'est remaining time in ticks
             Dim esttime As New TimeSpan(CType(est, Int64))
-            If esttime.Minutes > 1 Then
-                Me.lblEstimatedTimeLeft.Text = CStr(esttime.Minutes) & " minutes"
+            Dim estMinutes As Integer = CInt(Math.Floor(esttime.TotalMinutes))
+            If estMinutes >= 1 Then
+                Me.lblEstimatedTimeLeft.Text = CStr(estMinutes) & " minutes"
             Else
                 Me.lblEstimatedTimeLeft.Text = "Less than 1 minute"
             End If
@@ -228,6 +229,7 @@ Public Class frmConverting
                 Case Else
             End Select
         Catch ex As Exception
+            HandleException(ex)
         End Try
     End Sub
 
@@ -402,7 +404,7 @@ Public Class frmConverting
             LoadComboBox(Me.cboAfterConverting, ApplicationSettings.AfterConvertingActionStrings)
             Me.cboAfterConverting.Items.Item(0) = "Always stop at this screen"
             s = ApplicationSettings.AfterConvertingActionString
-            If s = "Stop at conversion summary screen" Then
+            If s = "Pause to review conversion statistics" Then
                 Me.cboAfterConverting.Text = "Always stop at this screen"
             Else
                 Me.cboAfterConverting.Text = s
@@ -440,6 +442,7 @@ Public Class frmConverting
         ' Adds one text line's height, measured from "X" in the label's font, to the height
         ' FindLabelHeight returns.
         l.Height = FindLabelHeight(l) + (1.0 * g.MeasureString("X", l.Font).Height)
+        g.Dispose()
     End Sub
 
     Private Sub cboAfterConverting_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboAfterConverting.SelectedIndexChanged
@@ -447,7 +450,7 @@ Public Class frmConverting
             ' Skips saving while the Load handler is setting the initial selection.
             If Not Loading Then
                 Dim s As String = Me.cboAfterConverting.Text
-                If s = "Always show this screen" Then s = "Pause to review conversion statistics"
+                If s = "Always stop at this screen" Then s = "Pause to review conversion statistics"
                 ApplicationSettings.AfterConvertingActionString = s
                 ApplicationSettings.SaveSettings()
             End If
