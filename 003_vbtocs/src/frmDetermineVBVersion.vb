@@ -107,7 +107,12 @@ Public Class frmDetermineVBVersion
     End Sub
 
     Private Sub btnScan_Click(sender As Object, e As EventArgs) Handles btnScan.Click
-        ScanProjectsDetermineVersion()
+        btnScan.Enabled = False
+        Try
+            ScanProjectsDetermineVersion()
+        Finally
+            btnScan.Enabled = True
+        End Try
         ' Set only after the whole scan has returned.
         ScanPerformed = True
     End Sub
