@@ -113,6 +113,7 @@ Public Class frmDotNetVersionNotInstalled
         ' The difference between Height and ClientSize.Height is the title bar and border, so the
         ' client area ends 1.5 lines below the button.
         Me.Height = btnClose.Top + btnClose.Height + (Me.Height - ClientSize.Height) + 1.5 * graphic.MeasureString("X", lblMessage.Font).Height
+        graphic.Dispose()
         Me.Width = flpMain.Width + flpMain.Left + (Me.Width - ClientSize.Width)
         btnClose.Left = (ClientRectangle.Width - btnClose.Width) / 2
 
