@@ -84,9 +84,11 @@ Public Class frmEditNoteTypes
             Dim NoteTypeId As Integer
 
             NoteTypeId = CInt(item.Tag)
-            Dim frm As New frmEditNoteType
-            frm.NoteTypeId = NoteTypeId
-            frm.ShowDialog()
+            Using frm As New frmEditNoteType
+                frm.NoteTypeId = NoteTypeId
+                frm.ShowDialog()
+            End Using
+            Call LoadNotes()
         Catch ex As Exception
             HandleException(ex)
         End Try
