@@ -88,18 +88,20 @@ Public Class frmExceptions
             Next
 
             'Maintain statistics for last exception
-            If exceptionDict.ContainsKey(exceptionNote) = False Then
-                exceptionDict.Add(exceptionNote, New Dictionary(Of String, Int32))
+            If projectName <> "" Then
+                If exceptionDict.ContainsKey(exceptionNote) = False Then
+                    exceptionDict.Add(exceptionNote, New Dictionary(Of String, Int32))
+                End If
+                If exceptionNbr.ContainsKey(exceptionNote) = False Then
+                    exceptionNbr.Add(exceptionNote, 0)
+                End If
+                If exceptionDict(exceptionNote).ContainsKey(exceptionValue) = False Then
+                    exceptionDict(exceptionNote).Add(exceptionValue, 0)
+                End If
+                exceptionDict(exceptionNote)(exceptionValue) += 1
+                exceptionNbr(exceptionNote) += 1
+                nbrExceptions += 1
             End If
-            If exceptionNbr.ContainsKey(exceptionNote) = False Then
-                exceptionNbr.Add(exceptionNote, 0)
-            End If
-            If exceptionDict(exceptionNote).ContainsKey(exceptionValue) = False Then
-                exceptionDict(exceptionNote).Add(exceptionValue, 0)
-            End If
-            exceptionDict(exceptionNote)(exceptionValue) += 1
-            exceptionNbr(exceptionNote) += 1
-            nbrExceptions += 1
 
 
             ToolStripStatusLabel1.Text = nbrExceptions & " exceptions loaded"
