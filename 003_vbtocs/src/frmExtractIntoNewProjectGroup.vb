@@ -55,6 +55,7 @@ Public Class frmExtractIntoNewProjectGroup
 
             lblNbrSourceVbFiles.Text = "0"
             lblNbrSourceVbLines.Text = "0"
+            lblNbrTargetProjects.Text = "0"
             ProgressBar1.Value = 0
 
             Dim nbrDone As Integer = 0
