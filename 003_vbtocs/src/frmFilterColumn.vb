@@ -17,6 +17,7 @@ Public Class frmFilterColumn
         ' SelectedValues is the caller's own list, so OK clears and refills it in place and the
         ' caller reads the result from that list.
         SelectedValues = selectedValueList
+        FilterAction = FilterActionEnum.Cancel
     End Sub
 
     Private Sub FrmFilterColumn_Load(sender As Object, e As EventArgs) Handles MyBase.Load
