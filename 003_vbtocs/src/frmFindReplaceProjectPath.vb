@@ -17,10 +17,11 @@ Public Class frmFindReplaceProjectPath
 			Exit Sub
 		End If
 
-		' Single quotes are doubled so the text can sit inside the SQL string literal.
-		Dim likeText As String = SearchFor.Replace("'", "''")
+		' Single quotes are doubled so the text can sit inside the SQL string literal, and the
+		' LIKE wildcard characters and the escape character are escaped so they match literally.
+		Dim likeText As String = SearchFor.Replace("'", "''").Replace("\", "\\").Replace("%", "\%").Replace("_", "\_")
 
-		Dim count As Integer = ModDatabaseCommon.ExecSqlReturnFirstInt(String.Format("select count(*) from project where name like '%{0}%' or TargetProjectName like '%{0}%' or TargetDirectory like '%{0}%'", likeText), Nothing)
+		Dim count As Integer = ModDatabaseCommon.ExecSqlReturnFirstInt(String.Format("select count(*) from project where name like '%{0}%' escape '\' or TargetProjectName like '%{0}%' escape '\' or TargetDirectory like '%{0}%' escape '\'", likeText), Nothing)
 
 		If MsgBox(count & " projects will be updated.  Continue?", MsgBoxStyle.YesNo, "Confirm Replace") <> vbYes Then Exit Sub
 
@@ -28,7 +29,7 @@ Public Class frmFindReplaceProjectPath
 		ProgressBar1.Maximum = count
 		ProgressBar1.Value = 0
 
-		Dim Sql As String = String.Format("select name, id, TargetProjectName, TargetDirectory from project where name like '%{0}%' or TargetProjectName like '%{0}%' or TargetDirectory like '%{0}%'", likeText)
+		Dim Sql As String = String.Format("select name, id, TargetProjectName, TargetDirectory from project where name like '%{0}%' escape '\' or TargetProjectName like '%{0}%' escape '\' or TargetDirectory like '%{0}%' escape '\'", likeText)
 
 		For Each row As DataRow In ModDatabaseCommon.ExecSqlReturnDataRows(Sql)
 			Dim projectName As String = row(0)
