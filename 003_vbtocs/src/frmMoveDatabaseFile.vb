@@ -27,16 +27,21 @@ Public Class frmMoveDatabaseFile
                 End If
             End If
 
-            ' Only the literal "vbtocs2.mdb" is stripped, case-sensitively, to leave the folder;
-            ' any other target file name is saved as the full path.
-            ApplicationSettings.DatabaseLocation = Replace(topath, "vbtocs2.mdb", "")
-            ApplicationSettings.SaveSettings()
-
             Status("Closing Database")
             ' Close first so that no open connection holds the source file while it is copied.
             CloseDatabase()
             Status("Copying Database")
-            File.Copy(frompath, topath, True)
+            Try
+                File.Copy(frompath, topath, True)
+            Catch
+                OpenDatabase()
+                Throw
+            End Try
+
+            ' Only the literal "vbtocs2.mdb" is stripped, case-sensitively, to leave the folder;
+            ' any other target file name is saved as the full path.
+            ApplicationSettings.DatabaseLocation = Replace(topath, "vbtocs2.mdb", "")
+            ApplicationSettings.SaveSettings()
             Status("Opening new database")
             OpenDatabase()
             Status("Copy complete and using database in new location")
