@@ -273,6 +273,7 @@ Partial Public Class frmMultipleProjects
             If newName.Trim = "" Then Return
             ' GetProjectGroupNamed returns 0 when no list has that name. An existing list with the
             ' name is deleted first so the name stays unique.
+            If GetProjectGroupNamed(newName) = ProjectGroupId Then Return
             If GetProjectGroupNamed(newName) <> 0 Then
                 If MsgBox("Project List Name " & newName & " Already Exists.  Do you want to Overwrite it?",
                           MsgBoxStyle.YesNo, "Name Exists") = MsgBoxResult.No Then Return
@@ -296,7 +297,7 @@ Partial Public Class frmMultipleProjects
             If newName.Trim = "" Then Return
             ' Same overwrite rule as Save As: a list already holding the new name is deleted
             ' before this one takes the name.
-            If GetProjectGroupNamed(newName) <> 0 Then
+            If GetProjectGroupNamed(newName) <> 0 AndAlso GetProjectGroupNamed(newName) <> ProjectGroupId Then
                 If MsgBox("Project List Name " & newName & " Already Exists.  Do you want to Overwrite it?",
                           MsgBoxStyle.YesNo, "Name Exists") = MsgBoxResult.No Then Return
                 DeleteProjectGroup(GetProjectGroupNamed(newName))
@@ -339,6 +340,8 @@ Partial Public Class frmMultipleProjects
             sbpPathName.Text = CStr(m_SolutionsBuilt) & " Solutions Rebuilt"
             MouseNormal()
         Catch ex As Exception
+            HandleException(ex)
+            MouseNormal()
         End Try
     End Sub
 
@@ -382,6 +385,8 @@ Partial Public Class frmMultipleProjects
             sbpPathName.Text = CStr(m_VBProjectsBuilt) & " VB.Net Projects Rebuilt"
             MouseNormal()
         Catch ex As Exception
+            HandleException(ex)
+            MouseNormal()
         End Try
     End Sub
 
