@@ -59,6 +59,7 @@ Partial Public Class frmMultipleProjects
         Dim iNotCompiled As Integer
         Dim Process As Process
         Dim ProcessList As List(Of Process)
+        Dim NotInstalledIds As New List(Of Integer)
         Dim fMultipleProjects As frmCompileProjects
 
         Try
@@ -92,6 +93,7 @@ Partial Public Class frmMultipleProjects
                 If Process Is Nothing Then
                     ' appropriate version of VS not installed
                     Item.Text = "Visual Studio " & Item.SubItems(2).Text & " not installed"
+                    NotInstalledIds.Add(CInt(Item.Tag))
                     Item.BackColor = Color.Salmon
                     iFails += 1
                 Else
@@ -114,6 +116,7 @@ Partial Public Class frmMultipleProjects
             End If
             For Each Item In lvProjects.SelectedItems
                 Dim result As CompileResult
+                If NotInstalledIds.Contains(CInt(Item.Tag)) Then Continue For
                 If fMultipleProjects.CompilerResults.ContainsKey(CInt(Item.Tag)) Then
                     result = fMultipleProjects.CompilerResults(CInt(Item.Tag))
                 Else
