@@ -127,12 +127,13 @@ Partial Public Class frmOptions
             gbNewLines.Width = gbBracesInControlBlocks.Width
             splcCSharpBraces.SplitterDistance = gbBracesInControlBlocks.Width + gbBracesInControlBlocks.Left + 5
 
-            Dim graphics = seBraces.CreateGraphics
+            Using graphics = seBraces.CreateGraphics
 
-            ' The form is wide enough for the tree, the braces options and 64 characters of sample
-            ' code in the editor font. For example, a 200 pixel tree, a 300 pixel splitter
-            ' distance and a 450 pixel string give a width of 950.
-            Width = CInt(tvOptions.Width + splcCSharpBraces.SplitterDistance + graphics.MeasureString(New String("X"c, 64), seBraces.Font).Width)
+                ' The form is wide enough for the tree, the braces options and 64 characters of sample
+                ' code in the editor font. For example, a 200 pixel tree, a 300 pixel splitter
+                ' distance and a 450 pixel string give a width of 950.
+                Width = CInt(tvOptions.Width + splcCSharpBraces.SplitterDistance + graphics.MeasureString(New String("X"c, 64), seBraces.Font).Width)
+            End Using
 
         Catch ex As Exception
 
