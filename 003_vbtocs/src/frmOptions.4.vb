@@ -152,6 +152,7 @@ Partial Public Class frmOptions
             frmSS.ListView = lvStringSubstitutions
             frmSS.IsAdd = True
             frmSS.ShowDialog()
+            frmSS.Dispose()
             ' The dialog works on the list view directly, so the settings are rebuilt from the
             ' list after it closes, whatever the dialog result.
             SaveStringReplacements()
@@ -188,6 +189,7 @@ Partial Public Class frmOptions
                     frmSS.ListView = lvStringSubstitutions
                     frmSS.ListViewItem = li
                     frmSS.ShowDialog()
+                    frmSS.Dispose()
 
                     SaveStringReplacements()
                 End If
