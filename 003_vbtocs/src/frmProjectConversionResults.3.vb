@@ -295,7 +295,7 @@ Partial Public Class frmProjectConversionResults
     Private Function SimpleTargetFileName(ByVal fileName As String) As String
         ' The comparison ignores case. For example, with TargetDirectory "C:\Out\", "c:\out\A.cs"
         ' returns "A.cs".
-        If fileName.ToUpper Like TargetDirectory.ToUpper & "*" Then
+        If fileName.StartsWith(TargetDirectory, StringComparison.OrdinalIgnoreCase) Then
             Return Mid(fileName, TargetDirectory.Length + 1)
         Else
             Return fileName
@@ -414,7 +414,7 @@ Partial Public Class frmProjectConversionResults
                         ' Image 1 is the collapsed state that BeforeExpand and BeforeCollapse swap
                         ' with image 0.
                         fileViewNode = New TreeNode(splat(index), 1, 1)
-                        fileViewNode.Tag = row
+                        fileViewNode.Tag = Nothing
                         fileViewNode.Name = fileViewNode.Text
                         fileNode.Nodes.Add(fileViewNode)
                     End If
@@ -477,7 +477,7 @@ Partial Public Class frmProjectConversionResults
         Try
             node = tvProjectFiles.SelectedNode
             If node Is Nothing Then Return
-            ' Only the project root node has no Tag, so double-clicking it does nothing.
+            ' The project root node and folder nodes have no Tag, so double-clicking them loads no file.
             If node.Tag Is Nothing Then Return
             DR = node.Tag
             ' Column 0 holds the file id and column 1 the full VB file name.
@@ -501,10 +501,17 @@ Partial Public Class frmProjectConversionResults
                 ' build a fresh FileLineCrossReference for the same id.
                 CodeFileLoaded = ""
                 FileIdLoaded = 0
+                Dim prevCrossReference As Object = Nothing
                 If LineCrossReference.ContainsKey(prevFileIdLoaded) Then
+                    prevCrossReference = LineCrossReference(prevFileIdLoaded)
                     LineCrossReference.Remove(prevFileIdLoaded)
                 End If
                 DisplayCode(prevCodeFileLoaded, prevFileIdLoaded)
+                If CodeFileLoaded = "" Then
+                    CodeFileLoaded = prevCodeFileLoaded
+                    FileIdLoaded = prevFileIdLoaded
+                    If prevCrossReference IsNot Nothing Then LineCrossReference(prevFileIdLoaded) = prevCrossReference
+                End If
             End If
         Catch ex As Exception
             Call HandleException(ex)

@@ -166,7 +166,7 @@ Inherits VBConverterObject
         End If
         ' For example, with TargetDirectory "C:\Out\" and extension "cs", "C:\Out\Sub\Form1.cs"
         ' becomes "SUB\FORM1.VB".
-        If isTargetDirectoryPrefixPresent AndAlso (Not (Me.Project) Is Nothing) AndAlso fileName.ToUpper Like Me.Project.TargetDirectory.ToUpper & "*" Then
+        If isTargetDirectoryPrefixPresent AndAlso (Not (Me.Project) Is Nothing) AndAlso fileName.StartsWith(Me.Project.TargetDirectory, StringComparison.OrdinalIgnoreCase) Then
             fileName = Mid(fileName, Me.Project.TargetDirectory.Length + 1)
             fileName = Left(fileName.ToUpper, fileName.Length - ModCSharp.TargetLanguageFileExtension.Length - 1) & ".VB"
             If Me.Project.VbFiles.ContainsKey(fileName) Then

@@ -15,7 +15,7 @@ Partial Public Class VBProjectFile
             For Each nonVbFile As String In NonVbFiles.Values
                 ' Skips files already inside the target folder, for example output from an earlier
                 ' run.
-                If Not nonVbFile Like TargetDirectory & "*" Then
+                If Not nonVbFile.StartsWith(TargetDirectory, StringComparison.Ordinal) Then
                     Dim parts As String() = Split(nonVbFile, "\")
                     Dim localFileName As String = parts(UBound(parts))
                     ' Mid is 1-based, so Directory.Length + 2 skips the project folder and its
