@@ -26,7 +26,7 @@ Partial Public Class frmProjectConversionResults
     Private Sub lvProblems_DoubleClick(sender As Object, e As EventArgs) Handles lvProblems.DoubleClick
         Dim dr = SelectedProblemRow()
         If dr Is Nothing Then Exit Sub
-        Dim moduleName = CStr(dr(ColIx_Problems__VBModule))
+        Dim moduleName = CStr(IIf(IsDBNull(dr(ColIx_Problems__VBModule)), "", dr(ColIx_Problems__VBModule)))
         Dim vbLineNbr = CInt(dr(ColIx_Problems__LineNbr_VB))
         If vbLineNbr = 0 Then
             ShowProblemDetails()
@@ -275,10 +275,10 @@ Partial Public Class frmProjectConversionResults
 
             lblCompilerErrorHeader.Visible = True
 
-            Dim csLineNbr = CInt(dr(ColIx_Errors__LineNbr_CS))
+            Dim csLineNbr = CInt(IIf(IsDBNull(dr(ColIx_Errors__LineNbr_CS)), 0, dr(ColIx_Errors__LineNbr_CS)))
             Dim csText = CStr(IIf(IsDBNull(dr(ColIx_Errors__LineText_CS)), "", dr(ColIx_Errors__LineText_CS)))
 
-            Dim vbLineNbr = CInt(dr(ColIx_Errors__LineNbr_VB))
+            Dim vbLineNbr = CInt(IIf(IsDBNull(dr(ColIx_Errors__LineNbr_VB)), 0, dr(ColIx_Errors__LineNbr_VB)))
             Dim vbText = CStr(IIf(IsDBNull(dr(ColIx_Errors__LineText_VB)), "", dr(ColIx_Errors__LineText_VB)))
 
             If vbLineNbr <> 0 Then
