@@ -165,7 +165,7 @@ Partial Public Class frmProjectConversionResults
         lblCSharpCode.Visible = False
         lblCSharpCodeHorizontal.Visible = False
 
-        tsVB.Left = lblCSharpCode.Left + lblCSharpCode.Width + 5
+        tsVB.Left = lblVbCode.Left + lblVbCode.Width + 5
         tsCS.Visible = False
         tsVB.Visible = True
     End Sub
@@ -248,9 +248,10 @@ Partial Public Class frmProjectConversionResults
                 ' Only the first returned row is used.
                 With results(0)
 
-                    FileNameWithoutDirectory = CStr(.Item("NameWithoutDirectory"))
-                    If IsDBNull(FileNameWithoutDirectory) Then
+                    If IsDBNull(.Item("NameWithoutDirectory")) Then
                         FileNameWithoutDirectory = ""
+                    Else
+                        FileNameWithoutDirectory = CStr(.Item("NameWithoutDirectory"))
                     End If
 
                     FileName = RowAsString(results(0), "Name")
