@@ -528,6 +528,7 @@ Partial Public Class frmProjectConversionResults
             btnSave.Enabled = False
             MouseNormal()
         Catch ex As Exception
+            MouseNormal()
             HandleException(ex)
         End Try
     End Sub
@@ -577,6 +578,7 @@ Partial Public Class frmProjectConversionResults
             btnSaveCS.Enabled = False
             MouseNormal()
         Catch ex As Exception
+            MouseNormal()
             HandleException(ex)
         End Try
     End Sub
@@ -622,7 +624,7 @@ Partial Public Class frmProjectConversionResults
         Try
             ' The Ctrl flag is checked before it is updated. That way the Ctrl key press itself
             ' never triggers a shortcut, and only a later S, Z or Y key does.
-            If vbControlKeyDown Then
+            If vbControlKeyDown AndAlso e.Control Then
                 If e.KeyCode = Keys.S Then
                     SaveVBFile()
                 ElseIf e.KeyCode = Keys.Z Then
@@ -656,7 +658,7 @@ Partial Public Class frmProjectConversionResults
         Try
             ' This works the same way as the VB editor, with its own flag, so Ctrl in one editor
             ' does not affect the other.
-            If csControlKeyDown Then
+            If csControlKeyDown AndAlso e.Control Then
                 If e.KeyCode = Keys.S Then
                     SaveCSharpFile()
                 ElseIf e.KeyCode = Keys.Z Then
