@@ -100,8 +100,8 @@ Partial Class frmProjectGroupStats
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(552, 400)
-        Me.Controls.Add(Me.FlowLayoutPanel1)
         Me.Controls.Add(Me.lvStats)
+        Me.Controls.Add(Me.FlowLayoutPanel1)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "frmProjectGroupStats"
         Me.Text = "Statistics - "
