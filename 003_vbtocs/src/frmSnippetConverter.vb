@@ -70,6 +70,7 @@ Public Class frmSnippetConverter
     Private Sub ClipboardToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClipboardToolStripMenuItem.Click
         Try
             Me.seVb.Text = My.Computer.Clipboard.GetText()
+            vbClicked = True
         Catch ex As Exception
             Call HandleException(ex)
         End Try
@@ -272,7 +273,8 @@ Public Class frmSnippetConverter
 
     ''' <summary>
     ''' The first click clears the startup tips so the user starts from an empty pane. Loading a
-    ''' file or dropping one sets vbClicked first, so that click does not wipe the loaded code.
+    ''' file, pasting from the clipboard or dropping a file sets vbClicked first, so that click
+    ''' does not wipe the loaded code.
     ''' </summary>
     Private Sub seVb_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles seVb.Click
         Try
