@@ -2,23 +2,23 @@ Option Explicit On
 
 Module modAutosizeComboBox
     Private Declare Function SendMessageLong Lib "user32" Alias "SendMessageA" ( _
-            ByVal hwnd As Long, _
-            ByVal wMsg As Long, _
-            ByVal wParam As Long, _
-            ByVal lParam As Long) As Long
+            ByVal hwnd As Integer, _
+            ByVal wMsg As Integer, _
+            ByVal wParam As Integer, _
+            ByVal lParam As Integer) As Integer
     
     Private Declare Function DrawText Lib "user32" Alias "DrawTextA" ( _
-            ByVal hdc As Long, _
+            ByVal hdc As Integer, _
             ByVal lpStr As String, _
-            ByVal nCount As Long, _
-            ByVal lpRect As RECT, _
-            ByVal wFormat As Long) As Long
+            ByVal nCount As Integer, _
+            ByRef lpRect As RECT, _
+            ByVal wFormat As Integer) As Integer
     
     Private Structure RECT
-            Public Left As Long
-            Public Top As Long
-            Public Right As Long
-            Public Bottom As Long
+            Public Left As Integer
+            Public Top As Integer
+            Public Right As Integer
+            Public Bottom As Integer
     End Structure
     
     Private Const CB_SETDROPPEDWIDTH As Integer = 352
