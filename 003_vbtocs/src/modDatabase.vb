@@ -214,7 +214,7 @@ Public Module ModDatabase
                             & " And p.projectstatusid=ps.id"
         Dim colValues As New List(Of String)
         For Each row As DataRow In ExecSqlReturnDataRows(sql)
-            colValues.Add(row.Item(0))
+            colValues.Add(If(IsDBNull(row.Item(0)), "", CStr(row.Item(0))))
         Next
         Return colValues
     End Function
@@ -338,7 +338,8 @@ Public Module ModDatabase
 
     ''' <summary>
     ''' The flag is set before the database is closed and reopened. Settings are saved only after
-    ''' the open succeeds. On failure the flag goes back to False and nothing is saved.
+    ''' the open succeeds. On failure the flag goes back to False, the local database is opened
+    ''' again and nothing is saved.
     ''' </summary>
     Public Function SwitchToSqlServer() As Boolean
         ApplicationSettings.IsSqlServer = True
@@ -351,6 +352,7 @@ Public Module ModDatabase
             Return True
         Else
             ApplicationSettings.IsSqlServer = False
+            OpenDatabase()
             Return False
         End If
     End Function
@@ -369,7 +371,8 @@ Public Module ModDatabase
 
     ''' <summary>
     ''' This mirrors SwitchToSqlServer: settings are saved only on success, and the flag is restored
-    ''' on failure. The message box appears only on success.
+    ''' and the SQL Server database opened again on failure. The message box appears only on
+    ''' success.
     ''' </summary>
     Public Function SwitchToAccess() As Boolean
         ApplicationSettings.IsSqlServer = False
@@ -381,6 +384,7 @@ Public Module ModDatabase
             Return True
         Else
             ApplicationSettings.IsSqlServer = True
+            OpenDatabase()
             Return False
         End If
     End Function
