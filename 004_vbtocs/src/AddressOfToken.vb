@@ -109,11 +109,14 @@ Public NotInheritable Class AddressOfToken
                             For Each loopVar1 In CType(CType(idd, VariableNameToken).LogicalLine, VariableDeclarationLine).Definitions.Contents
                                 With loopVar1
                                     If .Type IsNot Nothing Then
-                                        ' Exit For leaves the loop without returning, so execution
-                                        ' falls through to the System.EventHandler default below.
+                                        ' A generic delegate type leaves the method group bare, with
+                                        ' no constructor text and no closing right paren.
                                         If CurrentProject IsNot Nothing AndAlso CurrentProject.IsVS2005OrGreater AndAlso .GenericTypeValues IsNot Nothing Then
                                             'we already output the Type inside <> above in the addressOf logic
-                                            Exit For
+                                            If NextLogicalToken() IsNot Nothing AndAlso NextLogicalToken.IsIdentifierReferenceToken Then
+                                                CType(NextLogicalToken, IdentifierReferenceToken).OutputRightParenAfterToken = False
+                                            End If
+                                            Return ""
                                         Else
                                             ' The first definition on the declaring line that has
                                             ' a type decides the result.
@@ -208,6 +211,7 @@ Public NotInheritable Class AddressOfToken
                             End If
                             ' "+" is the nested-type separator in reflected names; C# wants ".".
                             strTrtTargetLanguage = Replace(strTrtTargetLanguage, "+", ".")
+                            strTrtTargetLanguage = Split(strTrtTargetLanguage, "`")(0)
                             s = "new " & strTrtTargetLanguage & "("
                             Return True
                         Catch
