@@ -72,7 +72,7 @@ Public NotInheritable Class ArgumentCollection
                 currentToken = currentToken.PrevLogicalToken()
                 If currentToken IsNot Nothing Then
                     currentToken = currentToken.PrevLogicalToken()
-                    If currentToken.IsIdentifierReferenceToken Then
+                    If currentToken IsNot Nothing AndAlso currentToken.IsIdentifierReferenceToken Then
                         Me.IdentifierReferenceToken =
                             CType(currentToken, IdentifierReferenceToken)
                     End If
