@@ -139,7 +139,7 @@ Public Class ArgumentDefinition
 
 
             'Now check redimension lines
-            For Each l As LogicalLine In pLine.LogicalLines.Contents
+            For Each l As LogicalLine In pLine.AllLogicalLines.Contents
                 If l.IsReDimLine() Then
                     Dim rdLine As ReDimLine = l
                     For Each variable As ReDimVariable In rdLine.Variables.Contents
@@ -521,9 +521,9 @@ Public Class ArgumentDefinition
                                 Exit Do
                             End If
                             If namespc <> "" Then
-                                namespc = namespc & "."
+                                namespc = "." & namespc
                             End If
-                            namespc = namespc & nal.Name.ToTargetLanguage
+                            namespc = nal.Name.ToTargetLanguage & namespc
                         End If
                         ' A line that is its own parent is the root, which ends the walk.
                         If (p Is p.Parent) Then
