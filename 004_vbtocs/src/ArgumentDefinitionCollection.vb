@@ -78,7 +78,9 @@ Public Class ArgumentDefinitionCollection
 
     ''' <summary>
     ''' Enough arguments are present when every definition from argCount on is optional, or when a
-    ''' ParamArray is reached first. For example, (a, Optional b) accepts 1 but not 0.
+    ''' ParamArray is reached first. For example, (a, Optional b) accepts 1 but not 0. More
+    ''' arguments than definitions fit only a ParamArray, or no definitions at all, where they index
+    ''' the result (a(1) of an array variable, f(x) of a delegate variable).
     ''' </summary>
     Public Function CompatibleWithCount(ByVal argCount As Integer) As Boolean
         Dim NbrrequiredArg As Integer = NbrRequiredArguments()
@@ -91,7 +93,7 @@ Public Class ArgumentDefinitionCollection
                 If CType(Contents(i1), ArgumentDefinition).IsParamArray Then Return True
                 If Not CType(Contents(i1), ArgumentDefinition).IsOptional Then Return False
             Next
-            Return True
+            Return argCount <= ContentsCount() OrElse ContentsCount() = 0 OrElse HasParamArrayArgument()
         End If
     End Function
 
@@ -135,13 +137,24 @@ Public Class ArgumentDefinitionCollection
 
     Public Function IsClsCompliant() As Boolean
         For Each arg As ArgumentDefinition In Contents
-            ' Any type whose C# name starts with U is treated as unsigned, and so as not
+            ' Any type whose C# name is an unsigned integer type is treated as not
             ' CLS-compliant.
-            If arg.Type IsNot Nothing AndAlso Left(arg.Type.ToTargetLanguage.ToUpper, 1) = "U" Then
+            If arg.Type IsNot Nothing AndAlso IsUnsignedTypeName(arg.Type.ToTargetLanguage) Then
                 Return False
             End If
         Next
         Return True
+    End Function
+
+    Private Shared Function IsUnsignedTypeName(ByVal name As String) As Boolean
+        Dim s As String = name.ToUpper
+        If s.StartsWith("SYSTEM.") Then s = s.Substring(7)
+        Dim n As Integer = 0
+        While n < s.Length AndAlso Char.IsLetterOrDigit(s(n))
+            n += 1
+        End While
+        s = s.Substring(0, n)
+        Return s = "UINT" OrElse s = "ULONG" OrElse s = "USHORT" OrElse s = "UINT16" OrElse s = "UINT32" OrElse s = "UINT64" OrElse s = "UINTPTR"
     End Function
 
     Public Function HasParamArrayArgument() As Boolean
