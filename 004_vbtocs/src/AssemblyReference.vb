@@ -568,7 +568,7 @@ Public NotInheritable Class AssemblyReference
                 'wait, we could add a rule that it would only search up to but not including the dir
                 'with the solution file as otherwise it could search up into a huge directory tree
 
-                Dim assemDll As String = Me.Name & ".dll"
+                Dim assemDll As String = If(referencedAssemblyName <> "", referencedAssemblyName, Me.Name) & ".dll"
                 If searchableDir <> "" Then
 ' Searches searchableDir's subtree, then moves up one parent and repeats, ending at the drive root
 ' where GetParent returns Nothing. Because searchableDir starts with a trailing "\", the first
@@ -882,10 +882,11 @@ AssemblyLoaded:
             'Now just look at all the types with extension methods and classes and load them.
             Dim theTypes() As Type = Nothing
             Try
-                ' If GetTypes throws, theTypes is still Nothing and the method returns without
-                ' scanning.
+                ' If some types fail to load, the ones that loaded are scanned. On any other
+                ' error theTypes is still Nothing and the method returns without scanning.
                 theTypes = ExternalAssembly.Assembly.GetTypes
             Catch ex As Reflection.ReflectionTypeLoadException
+                If ex.Types IsNot Nothing Then theTypes = Array.FindAll(ex.Types, Function(t) t IsNot Nothing)
                 If theTypes Is Nothing Then Return
             Catch ex As Exception
                 HandleException(ex)
@@ -976,8 +977,8 @@ AssemblyLoaded:
                 End If
                 If HintPath <> "" Then
                     builder.Append(vbCrLf)
-                    ' HintPath is written relative to one folder up.
-                    builder.Append("          HintPath = " & Chr(34) & "..\" & HintPath & Chr(34))
+                    ' A HintPath without a drive is written relative to one folder up.
+                    builder.Append("          HintPath = " & Chr(34) & If(InStr(HintPath, ":\") > 0, "", "..\") & HintPath & Chr(34))
                 End If
 
                 If Guid <> "" Then builder.Append(vbCrLf)
@@ -1042,7 +1043,7 @@ AssemblyLoaded:
         'Exports the assembly classes to a csv file
         Try
 
-            Dim strm As New StreamWriter("c:\vassemblies\" & Name & ".csv")
+            Using strm As New StreamWriter("c:\vassemblies\" & Name & ".csv")
 
             For Each theType As System.Type In GetTypes(Assembly.Assembly)
                 Dim rec As String = String.Format("{0},{1},{2},{3}", Name, "Type", theType.Name, theType.FullName)
@@ -1080,7 +1081,7 @@ AssemblyLoaded:
                     strm.WriteLine(rec)
                 Next
             Next
-            strm.Close()
+            End Using
 
         Catch ex As Exception
             HandleException(ex)
