@@ -14,8 +14,8 @@ Public NotInheritable Class AssemblyReferenceCollection
   ''' </summary>
   Public ContentsDict As New Dictionary(Of String, AssemblyReference)
   Public Sub Add(ar As AssemblyReference)
-    Contents.Add(ar)
     ContentsDict.Add(ar.Name.ToUpper, ar)
+    Contents.Add(ar)
   End Sub
   Public Sub Remove(ar As AssemblyReference)
     Contents.Remove(ar)
@@ -64,6 +64,7 @@ Public NotInheritable Class AssemblyReferenceCollection
   'an optimisation to request dll load the keyword cache when project loaded
   ' otherwise first request can be slow
   Public Sub PopulateKeywordCache(pr As VBProjectFile)
+    If _keywordCache Is Nothing Then _keywordCache = New KeywordCache2()
     _keywordCache.PopulateFrom(pr)
   End Sub
   Public Function ContainsAssemblyNamed(name As String) As Boolean
@@ -166,11 +167,18 @@ Public NotInheritable Class AssemblyReferenceCollection
   Public Function ClassesNamed(className As String) As ArrayList
     Dim result As New ArrayList
     Try
-      ' Generic names become their CLR form with arity 1. "List<T>" becomes "List`1", and so does
-      ' "Dictionary<K,V>".
+      ' Generic names become their CLR form with their arity. "List<T>" becomes "List`1", and
+      ' "Dictionary<K,V>" becomes "Dictionary`2".
       Dim loc As Integer = InStr(className, "<")
       If loc > 0 Then
-        className = Left(className, loc - 1) & "`1"
+        Dim arity As Integer = 1
+        Dim depth As Integer = 0
+        For Each c As Char In className.Substring(loc)
+          If c = "<"c Then depth += 1
+          If c = ">"c Then depth -= 1
+          If c = ","c AndAlso depth = 0 Then arity += 1
+        Next
+        className = Left(className, loc - 1) & "`" & arity
       End If
       For Each ar In Contents
         result.AddRange(ar.ClassesNamed(className))
