@@ -304,10 +304,10 @@ Public NotInheritable Class AssignmentLine
 			End If
 		End If
 		If ApplicationSettings.ConvertToMinusMinus Then
-			If AssignmentToken.IsSubtractionEqualsToken AndAlso rs = "1" Then
+			If AssignmentToken.IsSubtractionEqualsToken AndAlso rs = "1" AndAlso Not IsObjectType(LeftSideTokens.TypeToTargetType(False)) Then
 				sb.Append("--;")
 				GoTo Cont
-			ElseIf AssignmentToken.IsEqualsToken AndAlso LeftSideTokens.ContentsCount = 1 AndAlso RightSideTokens.ContentsCount = 3 AndAlso LeftSideTokens.Token(0).Value.ToUpper = RightSideTokens.Token(0).Value.ToUpper AndAlso RightSideTokens.Token(1).IsSubtractionToken AndAlso RightSideTokens.Token(2).ToTargetLanguage = "1" Then
+			ElseIf AssignmentToken.IsEqualsToken AndAlso LeftSideTokens.ContentsCount = 1 AndAlso RightSideTokens.ContentsCount = 3 AndAlso LeftSideTokens.Token(0).Value.ToUpper = RightSideTokens.Token(0).Value.ToUpper AndAlso RightSideTokens.Token(1).IsSubtractionToken AndAlso RightSideTokens.Token(2).ToTargetLanguage = "1" AndAlso Not IsObjectType(LeftSideTokens.TypeToTargetType(False)) Then
 				sb.Append("--;")
 				GoTo Cont
 			End If
@@ -334,7 +334,7 @@ Public NotInheritable Class AssignmentLine
 				If eType = "" Then eType = RightSideTokens.TypeToTargetType(expType)
 				If IsStringType(vType) AndAlso IsNumericType(eType) Then
 					Dim targetExpType As String = StandardTargetNumericType(eType)
-					sb.Append(" = System.Convert.ToString(" & targetExpType & ".Parse(" & ls & ") - " & rs & ");")
+					sb.Append(" = System.Convert.ToString(" & targetExpType & ".Parse(" & ls & ") " & Left(AssignmentToken.Value, AssignmentToken.Value.Length - 1) & " " & rs & ");")
 					GoTo Cont
 				End If
 			End If
