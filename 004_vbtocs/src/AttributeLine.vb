@@ -71,10 +71,10 @@ Public NotInheritable Class AttributeLine
 			If SecondToken IsNot Nothing AndAlso (SecondToken.ToTargetLanguage = "assembly:" OrElse SecondToken.ToTargetLanguage = "Module:") Then Return True
 			Dim nll As LogicalLine = NextLogicalLine
 			' Skips further attribute lines to reach the line they annotate.
-			While nll IsNot Nothing And nll.IsAttributeLine
+			While nll IsNot Nothing AndAlso nll.IsAttributeLine
 				nll = nll.NextLogicalLine
 			End While
-			If nll.IsNamedAggregateLogicalLine Then Return False 'This would be an attribute for a procedure or class
+			If nll IsNot Nothing AndAlso nll.IsNamedAggregateLogicalLine Then Return False 'This would be an attribute for a procedure or class
 			Return True 'This would be a mid-routine MsgBox attribute warning
 		Else
 			Return True
