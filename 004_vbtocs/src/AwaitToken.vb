@@ -18,10 +18,7 @@ Public Class AwaitToken
         If rla Is Nothing Then
             Return False
         End If
-        If rla.Modifiers Is Nothing Then
-            Return False
-        End If
-        If rla.Modifiers.IsAsync Then
+        If rla.Modifiers IsNot Nothing AndAlso rla.Modifiers.IsAsync Then
             Return True
         End If
         ' Walks back from the token. An unmatched "(" ends the search. An Async token seen after a
