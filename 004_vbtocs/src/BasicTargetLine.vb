@@ -315,7 +315,7 @@ Public Class BasicTargetLine
                     LineClassified = True
                     Return LineClassification
                 Case "while"
-                    If w.Substring((w.Length - 1), 1) = ";" Then
+                    If s.Substring((s.Length - 1), 1) = ";" Then
                         Me.LineClassification = TargetLineType.WHILE_END_DO
                         LineClassified = True
                         Return LineClassification
