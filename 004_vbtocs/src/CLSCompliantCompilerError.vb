@@ -49,7 +49,7 @@ Inherits CSharpCompilerError
         ' For example, LineText "a] int F()" gives insertPos 2 and the result "a][attr] int F()".
         If insertPos = 0 Then
             result = "[" & attr & "]" & Me.LineText
-        ElseIf insertPos > 1 Then
+        Else
             result = Left(Me.LineText, insertPos) & "[" & attr & "]"
             If Me.LineText.Length > insertPos Then result = result & Mid(Me.LineText, insertPos + 1)
         End If
