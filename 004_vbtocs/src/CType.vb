@@ -271,8 +271,8 @@ Public NotInheritable Class TypeConversionStatement
                         ' Only enum targets with known types on both sides reach the int.Parse
                         ' paths below. Otherwise the value falls through to a plain cast.
                         If Not TypeNameTokens.Type Is Nothing AndAlso Not Expression.TypeToTargetType Is Nothing AndAlso TypeNameTokens.Type.IsEnum() Then
-                            If Expression.TypeToTargetType.ToUpper() = "STRING" Then
-                                Return "int.Parse(" & Expression.ToTargetLanguage() & ")"
+                            If IsStringType(Expression.TypeToTargetType) Then
+                                Return CastTo("int.Parse(" & Expression.ToTargetLanguage() & ")", TargetType)
 							ElseIf WillBeConvertedToString() Then
                                 Return CastTo("int.Parse(" & Expression.ToTargetLanguage() & ")", TargetType)
                             End If
