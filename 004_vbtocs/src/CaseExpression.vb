@@ -1036,7 +1036,7 @@ Public NotInheritable Class CharacterToken : Inherits LiteralToken
       ' quote, the apostrophe and the backslash need C# escapes inside a char literal. Every other
       ' character is copied as is.
       Case """"""
-        s = "'\"" + "'"
+        s = "'\""'"
       Case "'"
         s = "'\''"
       Case "\"
