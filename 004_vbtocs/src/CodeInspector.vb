@@ -34,7 +34,8 @@ Partial Public Class CodeInspector
 
         ' Only the first file's helpers feed pr.Header.Namespaces here. The later pass adds every
         ' file's referenced namespaces through AddUniqueHeaderNamespace.
-        Dim af As VBFile = TryCast(pr.Project.Files(0), VBFile)
+        Dim af As VBFile = Nothing
+        If pr.Project.Files.Count > 0 Then af = TryCast(pr.Project.Files(0), VBFile)
         If af IsNot Nothing AndAlso af.Options IsNot Nothing Then
             For Each sh As CodeSmithHelper In af.Options.CodeSmithHelpers.Contents
                 For Each s As String In sh.ReferencedNamespaces.Contents
