@@ -199,7 +199,7 @@ local_return:
                 ' = 5, producing "Dir(p, FileAttribute.Normal);".
                 dir_start = dir_start + 3 + expression_len       '3=Len("Dir")
                 'Not sure if the expression length function accounts for line continueation characters.
-                Dim new_line = LineBeforeColumn() & (Left(lac, dir_start) & ", FileAttribute.Normal" & Right(lac, lac.Length - dir_start))
+                Dim new_line = lbc & (Left(lac, dir_start) & ", FileAttribute.Normal" & Right(lac, lac.Length - dir_start))
                 Fixed = True
                 Return new_line
             Case "get_Range"
@@ -273,8 +273,11 @@ local_return:
             ' A VB call like GetCommandLineArgs(1) indexes the returned array; it becomes
             ' GetCommandLineArgs()[1].
             Case "GetCommandLineArgs"
-                Fixed = True
-                Return ChangeToFunctionWithNoArgsReturningArray(lbc, lac)
+                Dim array_line = ChangeToFunctionWithNoArgsReturningArray(lbc, lac)
+                If array_line <> "" Then
+                    Fixed = True
+                    Return array_line
+                End If
             ' Indexer calls are reported under the name this. Type.Missing goes before the "]" of
             ' a .Range[...] access: "this.ws.Range[a]" -> "this.ws.Range[a, Type.Missing]".
             Case "this"
@@ -389,7 +392,7 @@ local_return:
             ' "MoveTo(a, b);" -> "MoveTo(a, b, Type.Missing);".
             start_index = ModMain.FindMatchingRightParen(lac, start_index - 2)
             If start_index = -1 Then
-                Return LineBeforeColumn() & lac
+                Return lbc & lac
             End If
             Dim args As String
             ' An empty list takes the argument without a leading comma.
