@@ -36,10 +36,17 @@ Public NotInheritable Class CompilerErrorCS0011
     End Function
 
     Private Function AssemblyName() As String
-        ' Takes the last space-separated word and strips quotes and a trailing period, e.g.
-        ' 'Foo.Core'. becomes Foo.Core.
+        ' Takes the last space-separated word (or the simple name of a quoted full display name)
+        ' and strips quotes and a trailing period, e.g. 'Foo.Core'. becomes Foo.Core.
         Dim parts() As String = ErrorText.Split(New Char() {" "c})
         Dim asmName As String = parts(UBound(parts))
+
+        If asmName.Contains("=") Then
+            Dim quoted() As String = ErrorText.Split(New Char() {"'"c})
+            If quoted.Length >= 3 Then
+                asmName = quoted(UBound(quoted) - 1).Split(New Char() {","c})(0).Trim()
+            End If
+        End If
 
         asmName = Replace(asmName, "'", "")
 
