@@ -60,10 +60,9 @@ Public NotInheritable Class CompilerErrorCS0019
                 ' to the bitwise rewrites below.
                 If LeftType() = "int" OrElse LeftType() = "double" Then
                     If IsNumeric(E1) Then
-                        ' CInt rounds, so a literal such as 0.4 becomes false and 0.6 becomes
-                        ' true. A literal outside the Integer range makes CInt throw
-                        ' OverflowException.
-                        If CInt(E1) = 0 Then
+                        ' CDbl keeps the fraction, so any nonzero literal becomes true and only
+                        ' zero becomes false.
+                        If CDbl(E1) = 0 Then
                             E1 = "false"
                         Else
                             E1 = "true"
@@ -76,7 +75,7 @@ Public NotInheritable Class CompilerErrorCS0019
                 End If
                 If RightType() = "int" OrElse RightType() = "double" Then
                     If IsNumeric(E2) Then
-                        If CInt(E2) = 0 Then
+                        If CDbl(E2) = 0 Then
                             E2 = "false"
                         Else
                             E2 = "true"
@@ -129,6 +128,8 @@ Public NotInheritable Class CompilerErrorCS0019
                                 newline &= " || " & terms(index)
                                 lookOnlyAtFirst = 0
                             End If
+                        Else
+                            newline &= " || " & terms(index)
                         End If
                     End If
                     Continue For
@@ -208,7 +209,7 @@ Public NotInheritable Class CompilerErrorCS0019
                 Return newline
             ElseIf sop = "&" Then
                 'string only on right
-                newline &= "System.Convert.ToString(int) " & E1 & sop & " (int) " & E2 & trailingExp
+                newline &= "System.Convert.ToString((int) " & E1 & sop & " (int) " & E2 & ")" & trailingExp
                 FixMethod = ModFixMethod.FixMethod.CS0019_And_Int_To_String
                 Fixed = True
                 InsertConversionNote(ModConversionNoteType.ConversionNoteType.Type_converted_for_operator)
@@ -330,14 +331,14 @@ Public NotInheritable Class CompilerErrorCS0019
                 End If
                 index1 = ModCommon.SearchTargetLineFor(LineText(), square & ";")
                 If index1 > 1 Then
-                    newline = Left(LineText(), index1 - 1) & Left(square, square.Length - 1) & "();" & Mid(LineText(), index1 + square.Length + 1)
+                    newline = Left(LineText(), index1 - 1) & square.Trim() & "();" & Mid(LineText(), index1 + square.Length + 1)
                     FixMethod = ModFixMethod.FixMethod.CS0019_Well_Known_Method_Group2
                     Fixed = True
                     Return True
                 End If
                 index1 = ModCommon.SearchTargetLineFor(LineText(), square & ")")
                 If index1 > 1 Then
-                    newline = Left(LineText(), index1 - 1) & Left(square, square.Length - 1) & "())" & Mid(LineText(), index1 + square.Length + 1)
+                    newline = Left(LineText(), index1 - 1) & square.Trim() & "())" & Mid(LineText(), index1 + square.Length + 1)
                     FixMethod = ModFixMethod.FixMethod.CS0019_Well_Known_Method_Group3
                     Fixed = True
                     Return True
@@ -423,7 +424,7 @@ Public NotInheritable Class CompilerErrorCS0019
                     If idDef Is Nothing OrElse
                             idDef IsNot Nothing AndAlso
                             idDef.IsMethod() AndAlso (reftoken.NextLogicalToken() Is Nothing OrElse Not reftoken.NextLogicalToken().IsLeftParenToken()) Then
-                        newstring = Left(rightExp, index + str.Length) & "()" & Mid(rightExp, index + str.Length + 1)
+                        newstring = Left(rightExp, index + str.Length - 1) & "()" & Mid(rightExp, index + str.Length)
                         Return newstring.Trim
                     End If
                 End If
@@ -583,7 +584,7 @@ Public NotInheritable Class CompilerErrorCS0019
 
         If type = "char" AndAlso exp Like "'*'" Then Return 5
         If type = "char" AndAlso (exp Like "char.ToUpper(*" OrElse exp Like "char.ToLower(*" OrElse exp Like "*.KeyChar") Then Return 4
-        If type = "bool" AndAlso exp Like "System.Convert.ToChar(*)" Then Return 3
+        If type = "char" AndAlso exp Like "System.Convert.ToChar(*)" Then Return 3
 
         If type = "decimal" AndAlso exp Like "*M" AndAlso IsNumeric(Left(exp, exp.Length - 1)) Then
             Return 5
