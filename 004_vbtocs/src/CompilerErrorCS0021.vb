@@ -24,6 +24,7 @@ Public NotInheritable Class CompilerErrorCS0021
         ' through to the object-array cast.
         If CurrentProject IsNot Nothing AndAlso CurrentProject.IsVS2010OrGreater() AndAlso
             TypeName() = "object" AndAlso
+            Not firstLeftBracketIndex = 0 AndAlso
             ApplicationSettings.UseDynamicKeyword AndAlso
             Project.TargetFrameworkSupportsDynamic Then
             ' C# dynamic needs the Microsoft.CSharp assembly at compile time. The compiler
