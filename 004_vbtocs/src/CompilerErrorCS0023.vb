@@ -21,7 +21,7 @@ Public NotInheritable Class CompilerErrorCS0023
             If [Type]() = "method" AndAlso afterLine.Length > 0 AndAlso Left(afterLine, 1) = "(" Then
                 Dim index As Integer = FindMatchingRightParen(afterLine, 0)
                 If afterLine.Length > index + 1 AndAlso Mid(afterLine, index + 2, 1) = "." Then
-                    While Mid(afterLine, index) = ")"
+                    While Mid(afterLine, index, 1) = ")"
                         index -= 1
                     End While
                     ' "()" goes just before the matching ')', so "(a.M).P" becomes "(a.M()).P".
