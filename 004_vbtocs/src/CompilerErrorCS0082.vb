@@ -23,6 +23,9 @@ Public NotInheritable Class CompilerErrorCS0082
         ElseIf logLine.IsPropertyGetLine() Then
             aggregateLine = logLine.ContainingPropertyLine()
         End If
+        If aggregateLine Is Nothing Then
+            Return MyBase.FixLine()
+        End If
         Dim closingLine As AggregateClosureLine = aggregateLine.ClosingLine()
         If closingLine Is Nothing Then
             Return MyBase.FixLine()
