@@ -72,8 +72,8 @@ Public NotInheritable Class CompilerErrorCS0103
             If Not ll Is Nothing AndAlso
                     (Not ll.ContainingPropertySetLine Is Nothing) Then
                 'Case C.
-                newLine = LineBeforeColumn() & "value" & Right(after, after.Length - 6)
-                Return False
+                newLine = LineBeforeColumn() & "value" & Right(after, after.Length - 7)
+                Return True
             End If
         End If
 
@@ -370,7 +370,7 @@ Public NotInheritable Class CompilerErrorCS0103
     Private Function MakeNewLineReplaceFirstTerm(newIdent As String) As String
         Dim after = LineAfterColumn()
         Dim n = SearchTargetLineFor(after, ".", 1)
-        Dim newLine = LineBeforeColumn() & newIdent & CStr(IIf(n > 0, Mid(after, n), ""))
+        Dim newLine = LineBeforeColumn() & newIdent & CStr(If(n > 0, Mid(after, n), ""))
         Return newLine
     End Function
     Public Overrides Function FixLine() As String
@@ -793,6 +793,7 @@ Public NotInheritable Class CompilerErrorCS0103
                 'if Name = MyArray(...)
                 'and target line = " MyArray( ... )"
                 'Change the parentheses to square brackets.
+                Dim originalAfter = after
                 Mid(after, Name.Length + 1, 1) = "["
                 ' FindMatchingRightParen returning -1 means no match. The bracket is left alone
                 ' when the closing paren is the second-last character and nothing precedes the
@@ -807,6 +808,7 @@ Public NotInheritable Class CompilerErrorCS0103
                         Return LineBeforeColumn() & after
                     End If
                 End If
+                after = originalAfter
             End If
 
 
