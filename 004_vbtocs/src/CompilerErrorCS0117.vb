@@ -151,6 +151,8 @@ Public NotInheritable Class CompilerErrorCS0117
                 newLine.Append(beforeText)
                 endIndex = InStr(LineAfterColumn, "." & MemberName)
                 If endIndex <> 0 Then
+                    newLine = New StringBuilder(LineBeforeColumn())
+                    afterText = LineAfterColumn()
                     ' For afterText "x.returnValue + 1" with endIndex 2, this keeps "x.", adds the
                     ' routine name, then keeps " + 1" from position 14.
                     newLine.Append(Microsoft.VisualBasic.Left(afterText, endIndex))
@@ -346,11 +348,10 @@ Public NotInheritable Class CompilerErrorCS0117
                             newLine = New StringBuilder
                             newLine.Append(LineBeforeColumn())
 
-                            ' The Mid statement never changes the length of afterText; it replaces
-                            ' at most the shorter of memName.Length and newMbr.Length characters,
-                            ' so this rewrite keeps its length only for names of equal length,
-                            ' such as a change of case.
-                            Mid(afterText, endIndex, memName.Length) = newMbr
+                            ' The member text is replaced whole by newMbr, so names of any length,
+                            ' such as a change of case or a rename, are written in full.
+                            afterText = Microsoft.VisualBasic.Left(afterText, endIndex - 1) & newMbr _
+                                     & Microsoft.VisualBasic.Mid(afterText, endIndex + memName.Length)
                             newLine.Append(afterText)
                             Fixed = True
                             Return newLine.ToString
@@ -361,6 +362,7 @@ Public NotInheritable Class CompilerErrorCS0117
                 
             End If
             '== Next check for common case of incorrect case
+            If IsRenamedTerm(memName) Then newTerm = UnrenameTerm(memName) Else newTerm = memName & "_Renamed"
             newLine = New StringBuilder
             FixMethod = ModFixMethod.FixMethod.CS0117_Name_Rename
             If identStart > 1 Then
@@ -372,6 +374,12 @@ Public NotInheritable Class CompilerErrorCS0117
                 Return MyBase.FixLine()
             End If
 
+            ' Nothing follows the member, so newLine already holds the whole line with the
+            ' qualifier kept and the member renamed.
+            If identStart > 1 Then
+                Fixed = True
+                Return newLine.ToString
+            End If
             Return CorrectTerm(newTerm, newLine, ltext, identLine)
         End If
         
@@ -425,7 +433,11 @@ Public NotInheritable Class CompilerErrorCS0117
             ' member.
             Dim newName As String = "ToString()." & memName
             FixMethod = ModFixMethod.FixMethod.CS0117_Well_Known_Case
-            CorrectTerm(newName, newLine, lineText, identLine)
+            If identStart > 2 Then
+                newLine.Append(Microsoft.VisualBasic.Left(lineText, identStart - 1) & newName)
+                newLine.Append(Microsoft.VisualBasic.Right(identLine, identLine.Length - memName.Length))
+                Fixed = True
+            End If
             Return True
         End If
 
@@ -437,7 +449,7 @@ Public NotInheritable Class CompilerErrorCS0117
             Fixed = True
             FixMethod = ModFixMethod.FixMethod.CS0117_Remove_Default_Property_Name
             Return True
-        ElseIf identStart > 2 AndAlso Mid(lineText, identStart + memName.Length, 1) = "(" Then
+        ElseIf identStart > 2 AndAlso IsWellKnownDefaultProperty() AndAlso Mid(lineText, identStart + memName.Length, 1) = "(" Then
             newLine.Append(Microsoft.VisualBasic.Left(lineText, identStart - 2) & "[")
             Dim s As String = Microsoft.VisualBasic.Right(identLine, identLine.Length - memName.Length - 1)
             Dim i As Integer
@@ -692,7 +704,7 @@ Public NotInheritable Class CompilerErrorCS0117
             For Each cLine As vbtocs.ClassLine In Project.ClassLines.Contents
                 ' The class name is compared without regard to case, and the first match wins.
                 If String.Compare(cLine.Name.Value, mName2, True) = 0 Then
-                    mName2 = cLine.Name.FullyQualifiedName & "."
+                    mName2 = cLine.Name.FullyQualifiedName
                     Exit For
                 End If
             Next
@@ -703,7 +715,7 @@ Public NotInheritable Class CompilerErrorCS0117
 
 
         Return If(typeName.Length > tLength, Microsoft.VisualBasic.Left(typeName, typeName.Length - tLength), "") _
-            & mName2 & Me.LineAfterColumn
+            & mName2 & "." & Me.LineAfterColumn
 
     End Function
 
@@ -860,7 +872,8 @@ CorrectName:
                 ' list is skipped. The character after the name must not be a letter or digit, so
                 ' "Foo" does not match "FooBar".
                 If parenLevel = 0 AndAlso Mid(afterColumn, i + 1, memName.Length) = memName _
-                      AndAlso Not Char.IsLetterOrDigit(Mid(afterColumn, i + memName.Length + 1, 1).ToCharArray()(0)) Then
+                      AndAlso (i + memName.Length >= afterColumn.Length _
+                      OrElse Not Char.IsLetterOrDigit(afterColumn.Chars(i + memName.Length))) Then
                     ' Character i of afterColumn sits at Column() + i - 1 in LineText, and the
                     ' member starts one past the dot. For Column 5 and a dot at i = 3, the result
                     ' is 8.

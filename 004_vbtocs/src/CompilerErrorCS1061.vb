@@ -528,7 +528,7 @@ LateBind:
 				Case "."
 					If pc = 0 AndAlso
 						Mid(lt1, p + 1, tm.Length) = tm AndAlso
-						Not Char.IsLetterOrDigit(Mid(lt1, p + tm.Length + 1, 1).ToCharArray()(0)) Then
+						(p + tm.Length >= lt1.Length OrElse Not Char.IsLetterOrDigit(Mid(lt1, p + tm.Length + 1, 1).ToCharArray()(0))) Then
 						Return p + Column
 					End If
 			End Select
