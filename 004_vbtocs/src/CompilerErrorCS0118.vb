@@ -35,7 +35,7 @@ Public NotInheritable Class CompilerErrorCS0118
                         If lrl.Name.ToTargetLanguage("").ToUpper = ksTerm.ToUpper Then
                             ' In VB a function or property assigns its result through its own
                             ' name; here that use becomes the C# local "returnValue".
-                            ks = ls & "returnValue" & Mid(lsFixed, Identifier.Length + 1)
+                            ks = ls & "returnValue" & Mid(lsFixed, ksTerm.Length + 1)
                             Fixed = True
                             Return ks
                         End If
