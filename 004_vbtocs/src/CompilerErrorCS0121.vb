@@ -64,7 +64,7 @@ Public NotInheritable Class CompilerErrorCS0121
 
         ' This finds the first position whose raw parameter text differs between the candidates.
         ' argIndex records which calling argument gets the cast.
-        For i As Integer = 0 To firstArgs.Length - 1
+        For i As Integer = 0 To Math.Min(firstArgs.Length, secondArgs.Length) - 1
             If firstArgs(i) <> secondArgs(i) Then
                 lastTypeSeen = firstArgs(i).Trim
                 ' A generic "T" cannot be cast to, so the second candidate's concrete type is
@@ -78,7 +78,7 @@ Public NotInheritable Class CompilerErrorCS0121
             End If
         Next
 
-        ' Both lists agree over the first's length. If the second is longer, the calls differ only
+        ' Both lists agree over the shorter length. If the second is longer, the calls differ only
         ' by extra parameters, so go straight to overload scoring with the second list.
         If lastTypeSeen = "" Then
             If secondArgs.Length > firstArgs.Length Then
@@ -239,7 +239,7 @@ TryCondAccess:
                     Dim theArg As String
                     theArg = cat.ToTargetLanguage("")
                     Dim s1 As Boolean = False
-                    If cat.TypeToTargetType(s1) <> argsToUse(ctr) Then
+                    If cat.TypeToTargetType(s1) <> Trim(argsToUse(ctr)) Then
                         theArg = ModMain.CastTo(theArg, Trim(argsToUse(ctr)))
                     End If
                     If ctr > 0 Then newText &= ", "
