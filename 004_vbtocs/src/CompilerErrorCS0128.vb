@@ -25,7 +25,15 @@ Public NotInheritable Class CompilerErrorCS0128
 
 			' Assumes the line is a variable declaration. Any other kind of line fails the
 			' cast and goes to the Catch fallback.
-			Dim vd As VariableDefinition = CType(DirectCast(LogicalLine(), VariableDeclarationLine).Definitions(0), VariableDefinition)
+			Dim vdl As VariableDeclarationLine = DirectCast(LogicalLine(), VariableDeclarationLine)
+			Dim vd As VariableDefinition = CType(vdl.Definitions(0), VariableDefinition)
+			For Each d As Object In vdl.Definitions.Contents
+				Dim dv As VariableDefinition = CType(d, VariableDefinition)
+				If String.Equals(dv.Name.Value, Name(), StringComparison.OrdinalIgnoreCase) Then
+					vd = dv
+					Exit For
+				End If
+			Next
 			Dim newName As String = RenameVariable(vd.Name.Value)
 
 			vd.Name.Value = newName
