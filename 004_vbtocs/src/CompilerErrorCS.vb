@@ -378,10 +378,11 @@ Public Class CompilerErrorCS0283
             ' Outside any routine the constant becomes a readonly static field. Inside a routine
             ' the const keyword is removed, leaving a local variable. Both branches record the
             ' same conversion note.
+            ' Only the first "const", the keyword, is replaced, so a name holding "const" stays.
             If IsNothing(LL.ContainingRoutineLine) Then
-                NewText = TargetLineReplace(LineText, "const", "readonly static")
+                NewText = TargetLineReplace(LineText, "const", "readonly static", 1)
             Else
-                NewText = TargetLineReplace(LineText, "const", "")
+                NewText = TargetLineReplace(LineText, "const", "", 1)
             End If
             Fixed = True
             InsertConversionNote(ConversionNoteType.Const_keyword_removed)

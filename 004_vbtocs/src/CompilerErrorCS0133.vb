@@ -1,4 +1,5 @@
 Imports System.CodeDom.Compiler
+Imports System.Text.RegularExpressions
 
 Public NotInheritable Class CompilerErrorCS0133
 	Inherits CSharpCompilerError
@@ -19,13 +20,13 @@ Public NotInheritable Class CompilerErrorCS0133
 
 		Dim ll As LogicalLine = LogicalLine()
 		' Outside a routine, const becomes a readonly static field. Inside a routine only the
-		' keyword is removed, since locals cannot be readonly. Every "const" in lbc is
+		' keyword is removed, since locals cannot be readonly. Every whole-word "const" in lbc is
 		' replaced.
 		If Not IsNothing(ll) Then
 			If IsNothing(ll.ContainingRoutineLine()) Then
-				newLine = Replace(lbc, "const", "readonly static") & lac
+				newLine = Regex.Replace(lbc, "\bconst\b", "readonly static") & lac
 			Else
-				newLine = Replace(lbc, "const", "") & lac
+				newLine = Regex.Replace(lbc, "\bconst\b", "") & lac
 			End If
 			Fixed = True
 			InsertConversionNote(ModConversionNoteType.ConversionNoteType.Const_keyword_removed)
