@@ -29,7 +29,7 @@ Public NotInheritable Class CompilerErrorCS0149
 		' Example: "f(a)(2);" becomes "f(a)[2];".
 		p1 = SearchTargetLineBackwordsFor(lac, ")(")
 		If p1 > 0 Then
-			p2 = FindMatchingRightParen(lac, p1 + 1)
+			p2 = FindMatchingRightParen(lac, p1)
 			If p2 <> -1 Then
 				lbc = lbc & Left(lac, p1) & "["
 				lbc = lbc & Mid(lac, p1 + 2, p2 - p1 - 1) & "]"
