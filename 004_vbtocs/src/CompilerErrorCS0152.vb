@@ -16,6 +16,7 @@ Public NotInheritable Class CompilerErrorCS0152
 	Public Overrides Function FixLine() As String
 		Dim nl As BasicTargetLine
 		Dim brackets As Integer
+		Dim firstLine As Boolean = True
 
 		nl = TargetLine()
 
@@ -26,9 +27,10 @@ Public NotInheritable Class CompilerErrorCS0152
 		Do While brackets >= 0 AndAlso Not IsNothing(nl)
 			If nl.IsStartingBracket() Then brackets += 1
 			If nl.IsEndingBracket() Then brackets -= 1
-			If brackets = 0 AndAlso (nl.IsCaseStatement() OrElse nl.IsDefaultStatement()) Then Exit Do
+			If Not firstLine AndAlso brackets = 0 AndAlso (nl.IsCaseStatement() OrElse nl.IsDefaultStatement()) Then Exit Do
 			If brackets < 0 Then Exit Do
 			nl.CommentOutLine()
+			firstLine = False
 			nl = nl.NextTargetLine()
 		Loop
 
