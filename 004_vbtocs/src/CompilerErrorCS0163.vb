@@ -17,7 +17,7 @@ Public NotInheritable Class CompilerErrorCS0163
 	Overrides Function FixLine() As String
 		Dim theName As String = LabelName()
 		' The forward search starts two lines after the error line.
-		Dim currentTargetLine As BasicTargetLine = TargetLine.NextTargetLine.NextTargetLine
+		Dim currentTargetLine As BasicTargetLine = TargetLine?.NextTargetLine?.NextTargetLine
 
 		Dim i As Integer = 0
 		' When the error line is itself the default label, it is the target and no search is
