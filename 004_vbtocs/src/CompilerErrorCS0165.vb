@@ -89,7 +89,7 @@ Public NotInheritable Class CompilerErrorCS0165
 
 		' For "returnValue", a generated "T returnValue;" line is rewritten in place to "T
 		' returnValue = <default>;".
-		If VarName() = "returnValue" Then
+		If VarName() = "returnValue" AndAlso currentLine IsNot Nothing Then
 			Dim routineLine As RoutineLineAbstract = CType(currentLine, RoutineLineAbstract)
 			Dim v As TargetLine = Nothing
 			If currentLine.IsFunctionLine() Then
