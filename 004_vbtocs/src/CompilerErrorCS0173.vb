@@ -26,7 +26,7 @@ Public Class CompilerErrorCS0173
 			End If
 		End If
 		Dim comma As Integer = SearchTargetLineFor(after, " :") - 1
-		If comma = 0 Then Return MyBase.FixLine()
+		If comma <= 0 Then Return MyBase.FixLine()
 		Dim secondType = "object"
 		' When the first type is a System type and the second is null, the cast is to its nullable
 		' form instead of object.
