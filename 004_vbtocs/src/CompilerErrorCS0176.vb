@@ -44,7 +44,7 @@ Public NotInheritable Class CompilerErrorCS0176
 			Dim definition = IdentifierReferenceTokenDefinitionFor(token)
 			If Not definition Is Nothing Then
 				Dim s = definition.FullName
-				Dim x As Integer = InStr(s, LastTermOfMemberName())
+				Dim x As Integer = InStrLast(s, LastTermOfMemberName())
 				Dim temp() As String = Split(memberName, ".")
 				If x > 1 Then
 					memberName = Left(s, x - 1) & temp(UBound(temp))
