@@ -61,6 +61,7 @@ Public NotInheritable Class CompilerErrorCS0206
                 .PreviousTargetLine = up
 
                 down.NextTargetLine = .NextTargetLine
+                down.PreviousTargetLine = Me.TargetLine
                 .NextTargetLine.PreviousTargetLine = down
                 .NextTargetLine = down
 

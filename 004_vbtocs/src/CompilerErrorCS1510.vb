@@ -43,6 +43,7 @@ Public NotInheritable Class CompilerErrorCS1510
             tempVL.NextTargetLine = TargetLine
             tempVL.PreviousTargetLine = TargetLine.PreviousTargetLine
             TargetLine.PreviousTargetLine.NextTargetLine = tempVL
+            TargetLine.PreviousTargetLine = tempVL
             VBFile.TargetLines.PackLines()
 
             result = lbc & qualifier & Right(lac, lac.Length - ErrorFrag.Length)
