@@ -25,14 +25,16 @@ Public NotInheritable Class CompilerErrorCS0221
             ' wrong:  v=(short)Value.... 
             ' right:  v=unchecked((short)Value)...
 
-            Dim first_paren As Integer = InStr(after, ") ")
-            ' first_paren is the 1-based position of ")" in ") ", so the operand starts two
-            ' characters later.
-            Dim after_len As Integer = ExpressionLength(Mid(after, first_paren + 2))
+            Dim first_paren As Integer = InStr(after, ")")
+            ' first_paren is the 1-based position of the cast's ")", so the operand starts one
+            ' character later, or two when a space follows it.
+            Dim op_start As Integer = first_paren + 1
+            If Mid(after, op_start, 1) = " " Then op_start += 1
+            Dim after_len As Integer = ExpressionLength(Mid(after, op_start))
 
             ' Example: before "v = (", after "short) 70000;", operand length 5 gives "v =
             ' unchecked((short) 70000);".
-            Dim fixed_text As String = Left(before, before.Length - 1) & " unchecked((" & Left(after, first_paren + 1 + after_len) & ")" & Right(after, after.Length - first_paren - 1 - after_len)
+            Dim fixed_text As String = Left(before, before.Length - 1) & " unchecked((" & Left(after, op_start - 1 + after_len) & ")" & Mid(after, op_start + after_len)
 
             InsertConversionNote(ModConversionNoteType.ConversionNoteType.Unchecked_syntax_used)
             Me.Fixed = True
@@ -41,12 +43,14 @@ Public NotInheritable Class CompilerErrorCS0221
             ' wrong:  v=Value.... 
             ' right:  v=unchecked((short)Value)...
 
-            Dim first_paren As Integer = InStr(after, ") ")
-            Dim after_len As Integer = ExpressionLength(Mid(after, first_paren + 2))
+            Dim first_paren As Integer = InStr(after, ")")
+            Dim op_start As Integer = first_paren + 1
+            If Mid(after, op_start, 1) = " " Then op_start += 1
+            Dim after_len As Integer = ExpressionLength(Mid(after, op_start))
 
             ' Here the column is on the cast's own "(", skipped by Mid from 2 because
             ' "unchecked((" supplies it.
-            Dim fixed_text As String = before & "unchecked((" & Mid(after, 2, first_paren + after_len) & ")" & Right(after, after.Length - first_paren - 1 - after_len)
+            Dim fixed_text As String = before & "unchecked((" & Mid(after, 2, op_start - 2 + after_len) & ")" & Mid(after, op_start + after_len)
             Me.Fixed = True
             Return fixed_text
         End If
