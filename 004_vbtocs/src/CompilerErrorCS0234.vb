@@ -105,6 +105,7 @@ Public NotInheritable Class CompilerErrorCS0234
                     Project.CommentOutAllTargetLinesEqualTo(LineText())
                     TargetLanguageCompiler.ForceRecompile = True
                 End If
+                Return newLine
             End If
         End If
 
@@ -242,14 +243,15 @@ Public NotInheritable Class CompilerErrorCS0234
 
         Dim newIdent = ChangeWellKnownIdentifier(referencedIdent)
         If referencedIdent <> newIdent Then
-            Fixed = True
             newLine = beginCurrentLine & newIdent & Mid(fullReference, IdentifierLength(fullReference) + 1)
             ' A line already tried is not proposed again, so the repair cannot cycle on the same
             ' text.
             If Not TargetLine.LineAlreadyTried(newLine) Then
+                Fixed = True
                 FixMethod = FixMethod.CS0234_Well_Known_Identifier
                 Return newLine
             End If
+            newLine = beginCurrentLine
         End If
 
         If TakeOffTerm(referencedIdent, newLine, beginCurrentLine, beginLogicalLine) Then
@@ -348,11 +350,12 @@ Public NotInheritable Class CompilerErrorCS0234
         If ix > 0 Then
             If IdentifierReferenceToken(lbc, lac) IsNot Nothing Then
                 Dim accessClause = Left(ident, ix - 1) & Mid(ident, ix + TypeName().Length + 1)
+                Dim candidate = lbc & accessClause & Mid(lac, IdentifierLength(lac) + 1)
                 If (IdentifierReferenceToken(lbc, lac).Value Like accessClause & "*") _
-                   AndAlso (Not TargetLine.LineAlreadyTried(newLine)) Then
+                   AndAlso (Not TargetLine.LineAlreadyTried(candidate)) Then
                     FixMethod = FixMethod.CS0234_Remove_Term
                     Fixed = True
-                    newLine = lbc & accessClause & Mid(lac, IdentifierLength(lac) + 1)
+                    newLine = candidate
                     Return True
                 End If
             End If
@@ -368,6 +371,7 @@ Public NotInheritable Class CompilerErrorCS0234
     Private Function TryOriginalVBTerm(ByRef newLine As String, lbc As String, lac As String) As Boolean
 
         Dim originalToken As Token = IdentifierReferenceToken(lbc, lac)
+        Dim priorLine = newLine
         If (originalToken IsNot Nothing) AndAlso
            (originalToken.Value <> CompleteTypeNameInText(lbc, lac)) Then
             Dim termBegin = ""
@@ -387,6 +391,7 @@ Public NotInheritable Class CompilerErrorCS0234
                 Fixed = True
                 Return True
             End If
+            newLine = priorLine
         End If
         Return False
 
