@@ -273,7 +273,8 @@ Public NotInheritable Class CompilerErrorCS0246
             Dim t = IdentifierReferenceToken()
             If Not IsNothing(t) Then
                 ' Tries each deleted import as a qualifier and keeps the first that resolves. The
-                ' token's Value is overwritten on every attempt.
+                ' token's Value is overwritten on every attempt and restored when none resolves.
+                Dim originalValue As String = t.Value
                 For Each namespaceFromDelsUsings As String In VBFile.DeletedImportNames
                     t.Value = namespaceFromDelsUsings & "." & TypeName()
                     t.ResolveIdentifier(False)
@@ -287,6 +288,10 @@ Public NotInheritable Class CompilerErrorCS0246
                         Return s
                     End If
                 Next
+                If t.Value <> originalValue Then
+                    t.Value = originalValue
+                    t.ResolveIdentifier(False)
+                End If
             End If
         End If
 
