@@ -121,6 +121,7 @@ Public Class CompilerErrorCS0535
                             tl1.NextTargetLine = tl2
                             tl2.PreviousTargetLine = tl1
                             tl2.NextTargetLine = nextTL
+                            If Not nextTL Is Nothing Then nextTL.PreviousTargetLine = tl2
                             If Not p.File Is Nothing Then p.File.TargetLines.PackLines()
                             Fixed = True
                             Return LineText()
@@ -147,7 +148,7 @@ Public Class CompilerErrorCS0535
                             'Also, assume it is a method by default... now see if it matches the full name
                             If routinesplit(1) = FullName Then
                                 'Might as well fix it here
-                                Dim modifiedsignature As String = "public " & routinesplit(0) & " " & InterfaceMemberName()
+                                Dim modifiedsignature As String = "public " & routinesplit(0) & " " & Mid(FullName, InStr(FullName, ".") + 1)
                                 CType(p.TargetLines.Contents(0), TargetLine).Text = modifiedsignature
                                 Fixed = True
                                 ShouldForceFix = True
