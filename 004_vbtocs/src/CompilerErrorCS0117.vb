@@ -457,8 +457,8 @@ Public NotInheritable Class CompilerErrorCS0117
             Dim parenCount As Integer = 0
             ' Nested parentheses are copied as they are. Only the parenthesis that closes the
             ' member's argument list, at depth -1, becomes "]". For s = "f(x))+1", the output
-            ' after "r[" is "f(x)]+1". If that parenthesis is never found, the whole remainder is
-            ' copied without "]" and True is still returned.
+            ' after "r[" is "f(x)]+1". If that parenthesis is never found, nothing is kept and
+            ' False is returned.
             For i = 0 To s.Length - 1
                 c = s.Chars(i)
                 If c = "("c Then
@@ -478,8 +478,8 @@ Public NotInheritable Class CompilerErrorCS0117
                     newLine.Append(c.ToString)
                 End If
             Next
-            FixMethod = ModFixMethod.FixMethod.CS0117_Replace_Parens_With_Brackets
-            Return True
+            newLine.Clear()
+            Return False
         Else
             Return False
         End If

@@ -179,7 +179,7 @@ Public NotInheritable Class CompilerErrorCS1061
 					' When no corrected casing is known, the sender cast is skipped and the
 					' indexer and default-property fixes are tried instead.
 					If correctCase = "" Then GoTo GiveUp
-					Dim newLine As String = IIf(lb.Length = 7, "", Left(lb, lb.Length - 7)) & "((Control) sender)." & la
+					Dim newLine As String = IIf(lb.Length = 7, "", Left(lb, lb.Length - 7)) & "((Control) sender)." & correctCase & Mid(la, MemberName.Length + 1)
 
 					Fixed = True
 					Return newLine
@@ -485,8 +485,7 @@ LateBind:
 						newLine.Append(t(k).ToString)
 				End Select
 			Next
-			FixMethod = ModFixMethod.FixMethod.CS0117_Replace_Parens_With_Brackets
-			Return True
+			Return False
 		End If
 		Return False
 	End Function

@@ -44,9 +44,8 @@ Public MustInherit Class CompilerErrorTypeDoesntContainDefinition
                 If Not TypeMemberInformation.Contains(sName.ToUpper) Then
                     TypeMemberInformation.Add(sName.ToUpper, oMI.Name)
                 End If
-                ' Accessor names are also indexed without their prefix, but the stored value stays
-                ' the accessor name. For example, "get_Text" becomes key "TEXT". That key returns
-                ' "get_Text" unless the property Text was added first.
+                ' Accessor names are also indexed without their prefix, and that key returns the
+                ' member's own name. For example, "get_Text" gives key "TEXT" with "Text".
                 If sName Like "get_*" OrElse sName Like "set_*" OrElse sName Like "add_*" Then
                     If sName.Length > 4 Then
                         sName = Mid(sName, 5)
@@ -58,7 +57,7 @@ Public MustInherit Class CompilerErrorTypeDoesntContainDefinition
                     End If
                 End If
                 If Not TypeMemberInformation.Contains(sName.ToUpper) Then
-                    TypeMemberInformation.Add(sName.ToUpper, oMI.Name)
+                    TypeMemberInformation.Add(sName.ToUpper, sName)
                 End If
             Next
         End If
