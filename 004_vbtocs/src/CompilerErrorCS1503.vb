@@ -272,7 +272,7 @@ Public NotInheritable Class CompilerErrorCS1503
 							TargetLine.NextTargetLine.PreviousTargetLine = el
 							el.NextTargetLine = TargetLine.NextTargetLine
 							TargetLine.NextTargetLine = el
-							el.PreviousTargetLine = CreateTempLine
+							el.PreviousTargetLine = TargetLine
 							VBFile.TargetLines.PackLines()
 						Else
 							CreateTempLine.PreviousTargetLine = TargetLine.PreviousTargetLine
@@ -586,7 +586,7 @@ Public NotInheritable Class CompilerErrorCS1503
 	''' The second word of the error text, e.g. "1:", gives argument number 1.
 	''' </summary>
 	Public Function ArgumentNumber() As Integer
-		Return Replace(ErrorTextWord(1), ":", "")
+		Return Replace(Replace(ErrorTextWord(1), ":", ""), "'", "")
 	End Function
 
 	''' <summary>
