@@ -140,7 +140,16 @@ Public NotInheritable Class CompilerErrorCS1545
                 fixedLine = LineBeforeColumn() & Left(rightOfColumn, periodPosition - 1) & "." & GetAccessorMethodName() & "("
             End If
             ' Example: "o.Item[1];" becomes "o.get_Item(1);".
-            fixedLine = fixedLine & Right(rightOfColumn, rightOfColumn.Length - pos)
+            If pos = 0 Then
+                ' A plain read such as "o.Prop;" becomes "o.get_Prop();".
+                Dim nameLength As Integer = 0
+                While nameLength < rightOfColumn.Length AndAlso (Char.IsLetterOrDigit(rightOfColumn.Chars(nameLength)) OrElse rightOfColumn.Chars(nameLength) = "_"c)
+                    nameLength = nameLength + 1
+                End While
+                fixedLine = fixedLine & ")" & Mid(rightOfColumn, nameLength + 1)
+            Else
+                fixedLine = fixedLine & Right(rightOfColumn, rightOfColumn.Length - pos)
+            End If
 
             FixMethod = ModFixMethod.FixMethod.CS1545_Getter
 
