@@ -85,7 +85,7 @@ Public NotInheritable Class CompilerErrorCS1546
             methodName = AccessorMethodName()
             fixedLine = LineBeforeColumn() & AccessorMethodName()
             If methodName Like "get_*" Then
-                methodName = methodName & Mid(rightOfColumn, pos)
+                fixedLine = fixedLine & Mid(rightOfColumn, pos)
 
                 FixMethod = ModFixMethod.FixMethod.CS1546_Last_Period
                 Fixed = True
