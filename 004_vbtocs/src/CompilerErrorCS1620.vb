@@ -112,7 +112,7 @@ Public Class CompilerErrorCS1620
                 TargetLine.NextTargetLine.PreviousTargetLine = closeLine
                 closeLine.NextTargetLine = TargetLine.NextTargetLine
                 TargetLine.NextTargetLine = closeLine
-                closeLine.PreviousTargetLine = tl
+                closeLine.PreviousTargetLine = TargetLine
                 VBFile.TargetLines.PackLines()
             Else
                 ' The declaration goes directly in front of this line.
