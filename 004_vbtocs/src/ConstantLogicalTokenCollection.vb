@@ -33,7 +33,11 @@ Public NotInheritable Class ConstantLogicalTokenCollection
                     If t.NextLogicalToken().IsFalseToken() Then
                         n += 1
                         list.Insert(list.Count - 1, "!")
+                    ElseIf t.NextLogicalToken().IsIdentifierReferenceToken() Then
+                        list.Add("==")
                     Else
+                        ' A comparison with a value, e.g. _MyType = "WindowsForms", keeps only the
+                        ' name; ConditionalIfThenLine expects "_MyType" from it.
                         Return CStr(list(list.Count - 1))
                     End If
                 End If
