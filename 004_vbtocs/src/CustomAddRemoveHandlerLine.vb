@@ -42,14 +42,14 @@ Public MustInherit Class CustomAddRemoveHandlerLine
         IsInferredType = False
         Dim k As Integer
 
-        ' Without "As" at token 4, the type is left inferred and TypeName is Nothing.
-        If Not Tokens.Token(i + 4).IsAsToken Then
+        ' Without "As" after the parameter name, the type is left inferred and TypeName is Nothing.
+        If Not Tokens.Token(j + 1).IsAsToken Then
             IsInferredType = True
             TypeName = Nothing
             k = j
         Else
-            TypeName = New TypeNameToken(Tokens.Token(i + 5))
-            k = i + 5
+            TypeName = New TypeNameToken(Tokens.Token(j + 2))
+            k = j + 2
         End If
 
         ' The definition spans from the name through the type. With an inferred type it covers
