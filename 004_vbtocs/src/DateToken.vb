@@ -40,7 +40,7 @@ Public NotInheritable Class DateToken
         ' Removes every # in the text, not just the delimiters.
         Dim s As String = Replace(Value, "#", "")
         Try
-            Dim dt As Date = CDate(s)
+            Dim dt As Date = Date.Parse(s, System.Globalization.CultureInfo.InvariantCulture)
             ' At midnight the time arguments are dropped, giving new DateTime(year, month, day).
             If dt.Hour = 0 AndAlso dt.Minute = 0 AndAlso dt.Second = 0 AndAlso dt.Millisecond = 0 Then
                 s = "new DateTime(" & dt.Year & ", " & dt.Month & ", " & dt.Day & ")"
@@ -54,8 +54,8 @@ Public NotInheritable Class DateToken
                 End If
             End If
         Catch ex As Exception
-            ' Text that CDate cannot parse is left for DateTime.Parse to handle when the converted
-            ' program runs.
+            ' Text that Date.Parse cannot read is left for DateTime.Parse to handle when the
+            ' converted program runs.
             s = "DateTime.Parse(""" + s + """)"
         End Try
         ' Applied to every result, including the DateTime.Parse fallback.
