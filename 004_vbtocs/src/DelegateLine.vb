@@ -121,6 +121,8 @@ Public Class DelegateLine
 							pos2 = CType(t, LeftParenToken).MatchingRightParenToken.LogicalLineIndex
 
 							GoTo ArgumentsParsing
+						Else
+							GoTo ArgumentsParsed
 						End If
 					End If
 				End If
