@@ -151,10 +151,10 @@ Public NotInheritable Class EnumMemberLine
 				Dim needsUnchecked As Boolean
 				needsUnchecked = True
 
-				' A ten-character literal starting "0x8" has the top bit set. For example,
+				' A ten-character literal whose first hex digit is 8 through F has the top bit set. For example,
 				' 0x80000000 is 2147483648, above int's 2147483647, so it is wrapped in
 				' unchecked((int) ...) unless the enum's type is System.UInt32.
-				If target Like "0x8*" AndAlso target.Length = 10 Then
+				If target Like "0x[89A-Fa-f]*" AndAlso target.Length = 10 Then
 					If Not Parent Is Nothing AndAlso Parent.IsEnumLine Then
 						Dim enumLine As EnumLine = CType(Parent, EnumLine)
 						If Not enumLine.Type Is Nothing AndAlso enumLine.Type.IsTypeNameToken Then

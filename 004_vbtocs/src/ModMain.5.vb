@@ -50,10 +50,10 @@ Partial Public Module ModMain
             dest = exp
         ElseIf toType = "int" AndAlso fromType = "System.Int32" OrElse fromType = "int" AndAlso toType = "System.Int32" Then
 
-            ' A hex literal of ten characters starting 0x8, such as 0x80000000 (2147483648), is
-            ' above int.MaxValue (2147483647), so C# types it as uint; unchecked((int) ...) lets
-            ' it compile as the negative int.
-            If exp.Length = 10 AndAlso exp Like "0x8*" Then
+            ' A hex literal of ten characters whose first hex digit is 8 through F, such as 0x80000000
+            ' (2147483648), is above int.MaxValue (2147483647), so C# types it as uint;
+            ' unchecked((int) ...) lets it compile as the negative int.
+            If exp.Length = 10 AndAlso exp Like "0x[89A-Fa-f]*" Then
                 dest = "unchecked((int) " & exp & ")"
             ElseIf exp Like "*U" AndAlso exp.Length > 1 AndAlso IsNumericLiteral(Left(exp, (exp.Length - 1))) Then
                 dest = CastToInt(exp)
