@@ -44,7 +44,7 @@ Public NotInheritable Class EventLine
 	Public Shared ReadOnly Property Match(u As UndefinedLine) As Boolean
 		Get
 			If CurrentProject IsNot Nothing AndAlso CurrentProject.IsVS2005OrGreater Then
-				If Not u.Tokens.AnyTokenIs(GetType(EventToken)) OrElse u.Tokens.AnyTokenIs(GetType(CustomToken)) Then
+				If u.Tokens.AnyTokenIs(GetType(EventToken)) AndAlso Not u.Tokens.AnyTokenIs(GetType(CustomToken)) Then
 					u.Tokens.AnyTokenIs(GetType(EventToken))
 					Return True
 				End If
