@@ -473,7 +473,7 @@ Public NotInheritable Class ExternalMemberInfo
             ' Memoised only after a successful pass; an exception path is not cached and is
             ' retried next time.
             If _IsIndexableSet Then Return _IsIndexable
-            Dim ai As ExternalType = ExternalType.InstanceFor(m_MemberInfo.GetType)
+            Dim ai As ExternalType = ExternalType.InstanceFor(IndexableCandidateType())
             If ai.IsIndexable Then
                 _IsIndexable = True
             ElseIf m_MemberInfo.MemberType = MemberTypes.Property Then
@@ -500,6 +500,16 @@ Public NotInheritable Class ExternalMemberInfo
     End Function
     Private _IsIndexable As Boolean = False
     Private _IsIndexableSet As Boolean = False
+
+    Private Function IndexableCandidateType() As Type
+        Select Case m_MemberInfo.MemberType
+            Case MemberTypes.Field
+                Return CType(m_MemberInfo, FieldInfo).FieldType
+            Case MemberTypes.Method
+                Return CType(m_MemberInfo, MethodInfo).ReturnType
+        End Select
+        Return m_MemberInfo.GetType
+    End Function
 
     Public Overrides Function IsTypeWithDefaultProperty() As Boolean
         Try
