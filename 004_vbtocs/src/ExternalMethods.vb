@@ -38,7 +38,7 @@ Public MustInherit Class ExternalMethodLine
     Public Property CharsetModifier As CharsetModifierToken
 
     Public Function HasArguments() As Boolean
-        Return m_Arguments.ContentsCount() > 0
+        Return m_Arguments IsNot Nothing AndAlso m_Arguments.ContentsCount() > 0
     End Function
 
     Private m_Arguments As ArgumentDefinitionCollection
@@ -109,10 +109,19 @@ Public MustInherit Class ExternalMethodLine
         End If
         Dim argsIndexBegin As Integer=IndexOfFirstTokenType(GetType(LeftParenToken),0)
         If argsIndexBegin=-1 Then Return False
-        ' The last right paren closes the list, so parentheses inside the arguments stay within
-        ' the range.
+        ' The right paren matching the first left paren closes the list, so parentheses inside the
+        ' arguments stay within the range and those of an array return type stay outside it.
         Dim argsIndexEnd As Integer=IndexOfLastTokenType(GetType(RightParenToken))
         If argsIndexEnd=-1 Then Return False
+        Dim depth As Integer=0
+        For i As Integer=argsIndexBegin To argsIndexEnd
+            If TypeOf Tokens.Contents(i) Is LeftParenToken Then depth+=1
+            If TypeOf Tokens.Contents(i) Is RightParenToken Then depth-=1
+            If depth=0 Then
+                argsIndexEnd=i
+                Exit For
+            End If
+        Next
         ' Empty parentheses succeed with Arguments left Nothing, and the output then has an empty
         ' parameter list.
         If argsIndexBegin = argsIndexEnd - 1 Then Return True
