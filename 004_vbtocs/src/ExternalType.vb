@@ -764,12 +764,16 @@ Public Class ExternalType
                 If Not GetMemberNonMatches.Contains(nonMatchKey) OrElse _
                         Not CType(GetMemberNonMatches(nonMatchKey), Hashtable).Contains(bf) Then
 
-                    Dim key As String = m_Type.FullName() & "|" & nonMatchKey & "|" & bf.ToString
-                    If Not SharedGetMember.ContainsKey(key) Then
+                    If m_Type.FullName() Is Nothing Then
                         mi = m_Type.GetMember(name, bf)
-                        SharedGetMember.Add(key, mi)
+                    Else
+                        Dim key As String = m_Type.FullName() & "|" & nonMatchKey & "|" & bf.ToString
+                        If Not SharedGetMember.ContainsKey(key) Then
+                            mi = m_Type.GetMember(name, bf)
+                            SharedGetMember.Add(key, mi)
+                        End If
+                        mi = CType(SharedGetMember(key), MemberInfo())
                     End If
-                    mi = CType(SharedGetMember(key), MemberInfo())
 
                     ' popular names such as "path" and "controls" used to be searched for
                     ' over and over. Keep a cache of unsuccesful searches to avoid searching
@@ -943,7 +947,7 @@ Found:
 
             ' Instance properties only; types supplies the index parameter types used to choose
             ' among indexed overloads.
-            pi = m_Type.GetProperty(name, bf, Nothing, GetType(Object), types, Nothing)
+            pi = m_Type.GetProperty(name, bf, Nothing, Nothing, types, Nothing)
             If pi Is Nothing Then Return Nothing
 
             Return ExternalMemberInfo.InstanceFor(pi)
