@@ -149,6 +149,7 @@ Public NotInheritable Class ForEachLine
                             AppendType(sb, CType(CType(idt, PropertyNameToken).LogicalLine, PropertyLine).ReturnTypeString)
                         End If
                         sb.Append(" " & MakeTempLoopVarName())
+                        idt = Nothing
                     End If
                 Else
                     If Not insertedVar Then
