@@ -151,7 +151,7 @@ Public NotInheritable Class ForLine
         ElseIf AnyEqual("short",
                         New String() {startExpressionType, endExpressionType,
                                       stepExpressionType}) Then
-            impliedType = InstanceForNumericType("")
+            impliedType = InstanceForNumericType("short")
         ElseIf AnyEqual("byte",
                         New String() {startExpressionType, endExpressionType,
                                       stepExpressionType}) Then
@@ -257,7 +257,7 @@ Public NotInheritable Class ForLine
             If Not LoopControlVariable Is Nothing AndAlso Not LoopControlVariable.Definition Is Nothing Then
                 loopControlVarDef = LoopControlVariable.Definition
             ElseIf Not LoopControlVariableDef Is Nothing AndAlso Not LoopControlVariableDef.Type Is Nothing Then
-                loopControlVarDef = LoopControlVariableDef.Type
+                loopControlVarDef = LoopControlVariableDef.Name
             End If
             If Not IsNothing(loopControlVarDef) AndAlso
                 Not IsNothing(loopControlVarDef.Type) AndAlso
