@@ -76,7 +76,7 @@ Public Class FromSource
                         End If
                     Loop
 
-                    ArrayDefinition = New ArrayDefinitionTokenCollection(tc, startPos + 3, closePos)
+                    ArrayDefinition = New ArrayDefinitionTokenCollection(tc, curTok.LogicalLineIndex - tc(0).LogicalLineIndex, closePos)
 
                 End If
 
