@@ -57,9 +57,9 @@ Public Class GenericTypeDefinition
                 ' The nested list runs from the Of token up to just before the matching right
                 ' parenthesis.
                 GenericTypeDefinitions = New GenericTypeDefinitionCollection(t2.LogicalLine, t2.NextLogicalToken.LogicalLineIndex, rpt.LogicalLineIndex - 1)
-                ' Parsing continues from the closing parenthesis so that a following As can be
+                ' Parsing continues after the closing parenthesis so that a following As can be
                 ' found.
-                t2 = rpt
+                t2 = rpt.NextLogicalToken
             Else
                 ' Consecutive parenthesis groups, as in "T()()", merge into one array definition
                 ' that ends at the last matching parenthesis.
@@ -75,7 +75,7 @@ Public Class GenericTypeDefinition
         If t2 IsNot Nothing AndAlso t2.IsAsToken Then
             t2 = t2.NextLogicalToken
             If t2 IsNot Nothing Then
-                InterfaceDefinition = New TokenCollection(line.Tokens, startIndex + 2, endIndex)
+                InterfaceDefinition = New TokenCollection(line.Tokens, t2.LogicalLineIndex, endIndex)
             End If
         End If
     End Sub
