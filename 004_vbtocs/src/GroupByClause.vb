@@ -266,6 +266,19 @@ Public Class GroupByClause
 
                 If KeyExpressions.Count > 1 Then sb.Append("}")
 
+                If ListFields.Count > 0 Then
+                    sb.Append(", " & varName & " => ")
+                    If ListFields.Count > 1 Then sb.Append("new {")
+                    valCount = 0
+                    For Each lex In ListFields
+                        If valCount > 0 Then sb.Append(", ")
+                        lex.Expression.ApplyLambdaInputVariable(varName, currentVariables)
+                        sb.Append(lex.ConvertToTargetLanguage("", "", Nothing, True, False))
+                        valCount += 1
+                    Next
+                    If ListFields.Count > 1 Then sb.Append("}")
+                End If
+
                 ' Select receives each group, so keys are read through .Key and aggregates are
                 ' called on the group itself.
                 sb.Append(").Select(")
