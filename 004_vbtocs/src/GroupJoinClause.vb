@@ -132,8 +132,13 @@ Public Class GroupJoinClause
             End If
             ' see whether Or Not the term's definition does refer to the aggregate parameter expressions
             For Each lex In Me.IntoClause.AggregateExpressions
-                If lex.Name.ToUpper = term.TermUpper Then
+                Dim varName As String = lex.Name
+                If varName = "" Then
+                    varName = lex.Expression.FirstLogicalToken.ToTargetLanguage
+                End If
+                If varName.ToUpper = term.TermUpper Then
                     term.Definition = lex.RangeNameToken
+                    If term.Definition Is Nothing Then term.Definition = lex.Expression.FirstLogicalToken
                     term.ResolutionType = ResolutionType.LINQ_RANGE_VARIABLE
                     Return True
                 End If
