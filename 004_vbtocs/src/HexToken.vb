@@ -15,8 +15,8 @@ Public NotInheritable Class HexToken
     End Sub
     Default Public Shadows ReadOnly Property Match(token As String) As Boolean
         Get
-            ' Fewer than 3 characters can never hold "&H" plus a digit. The prefix check is
-            ' case-sensitive and skips one leading sign.
+            ' Fewer than 3 characters can never hold "&H" plus a digit. The prefix check
+            ' ignores case and skips one leading sign.
             If token.Length < 3 Then
                 Return False
             Else
@@ -26,7 +26,7 @@ Public NotInheritable Class HexToken
                 Else
                     firstTwo = Left(token, 2)
                 End If
-                If firstTwo = "&H" Then
+                If UCase(firstTwo) = "&H" Then
                     Return True
                 Else
                     Return False
@@ -49,6 +49,9 @@ Public NotInheritable Class HexToken
         str = Replace(str, "US", "")
         str = Replace(str, "I", "")
         str = Replace(str, "UI", "U")
+        If HasLeadingSign(str) Then
+            Return Left(str, 1) & "0x" & Mid(str, 2)
+        End If
         Return "0x" & str
     End Function
 End Class

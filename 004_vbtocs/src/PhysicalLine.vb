@@ -661,7 +661,7 @@ Public NotInheritable Class PhysicalLine
                             ' An "&" right after any character other than a space, quote or ")" is
                             ' kept in the current token, as in a type character suffix. Before O,
                             ' H or B it begins a numeric literal prefix such as "&H", and before
-                            ' "=" it is held to form "&=". Only uppercase O, H and B are checked.
+                            ' "=" it is held to form "&=". O and B are checked in uppercase, H in either case.
                             If i > 0 Then
                                 If chars(i - 1) <> " "c AndAlso chars(i - 1) <> """"c AndAlso chars(i - 1) <> ")"c Then
                                     tokenText = tokenText & c
@@ -673,7 +673,7 @@ Public NotInheritable Class PhysicalLine
 
                             If i < ubChars Then
                                 Select Case chars(i + 1)
-                                    Case "O"c, "H"c, "B"c, "="c
+                                    Case "O"c, "H"c, "h"c, "B"c, "="c
                                         tokenText = c
                                         pos = i
                                     Case Else
