@@ -26,11 +26,12 @@ Public Class IdentifierReferenceToken
 	Public CallingArguments As ArgumentCollection
 	Public IsResolving As Boolean = False
 	''' <summary>
-	''' Set by the first check of a bare Recordset type and then kept for the rest of the process,
-	''' across projects.
+	''' Set by the first check of a bare Recordset type and then kept until a different project is
+	''' checked.
 	''' </summary>
 	Private Shared projectRefersToAdodb As Boolean = False
 	Private Shared adodbChecked As Boolean = False
+	Private Shared adodbCheckedProject As VBProjectFile = Nothing
 
 	Public Sub New()
 		MyBase.New()
@@ -2541,9 +2542,10 @@ ContinueIsYieldKeyword:
 		Dim typeDef As String = def.Type.ToTargetLanguage().ToUpper
 		If typeDef = "ADODB.RECORDSET" Then Return True
 		If typeDef = "RECORDSET" AndAlso Not Me.Project Is Nothing Then
-			If Not adodbChecked Then
+			If Not adodbChecked OrElse Not Object.ReferenceEquals(adodbCheckedProject, Me.Project) Then
 				projectRefersToAdodb = Me.Project.References.ContainsAssemblyNamed("adodb")
 				adodbChecked = True
+				adodbCheckedProject = Me.Project
 			End If
 			If projectRefersToAdodb Then Return True
 		End If
