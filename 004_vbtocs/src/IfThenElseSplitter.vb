@@ -124,13 +124,13 @@ OriginalString:
         ' Any parse failure is reported and treated as having no continuation.
         Try
 
-            ' testResults is the same list as State.Lines, so every line added here also stays in
+            ' testResults is a copy of State.Lines, so lines added here do not stay in
             ' the state.
-            Dim testResults As ArrayList = State.Lines
+            Dim testResults As New ArrayList(State.Lines)
             If Not splitResults Is Nothing Then
                 testResults.AddRange(splitResults)
             End If
-            testResults.Add(line)
+            testResults.Add(nextLine)
 
 
             Dim vbFile As New VBFile
