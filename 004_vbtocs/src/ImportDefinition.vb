@@ -55,9 +55,9 @@ Public NotInheritable Class ImportDefinition : Inherits VBConverterObject
 		End If
 
 		If CurrentProject IsNot Nothing AndAlso CurrentProject.IsVS2005OrGreater Then
-			' The search for "(" covers the whole line, so the result is used only if it lies
+			' The search for "(" starts at this clause, so the result is used only if it lies
 			' inside this clause and is followed by Of.
-			Dim tokenIx As Integer = Me.Line.Tokens.IndexOfFirstTokenType(GetType(LeftParenToken), -1)
+			Dim tokenIx As Integer = Me.Line.Tokens.IndexOfFirstTokenType(GetType(LeftParenToken), startIndex)
 			If tokenIx <> -1 AndAlso tokenIx > startIndex AndAlso tokenIx < endIndex - 1 AndAlso Line.Tokens(tokenIx + 1).IsOfToken Then
 				Dim lpt As Token = Line.Tokens(tokenIx)
 				ParseGenericTypeValues(lpt, GenericTypeValues)
@@ -488,11 +488,12 @@ Public NotInheritable Class InheritsLine : Inherits NonAggregateLogicalLine
 
 			' The base class is the second token; the first is the Inherits keyword.
 			cl.SuperclassToken = New SuperclassReferenceToken(Me.SecondLogicalToken)
+			cl.SuperclassToken.LogicalLineTokenCollection.Line = cl
 
 			' The inherits token needs to be after the classname
 			Dim t As Token = ThirdLogicalToken()
 			' When the base name is the last token, this falls through and the line is still
-			' accepted by the final Else, without setting the superclass token's line.
+			' accepted by the final Else.
 			If t IsNot Nothing Then
 				If t.IsLeftParenToken Then
 					Dim lp As LeftParenToken = CType(t, LeftParenToken)
@@ -504,7 +505,6 @@ Public NotInheritable Class InheritsLine : Inherits NonAggregateLogicalLine
 					End If
 				End If
 
-				cl.SuperclassToken.LogicalLineTokenCollection.Line = cl
 				Return True
 			End If
 		End If
