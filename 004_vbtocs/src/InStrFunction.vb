@@ -42,7 +42,7 @@ Public Class InStrFunction
         Else
             ' A start position is assumed for an integer first argument with three or four
             ' arguments, or for any four-argument call.
-            If Me.NbrCallingArguments > 2 AndAlso (typeName.ToUpper = "SYSTEM.INT32" OrElse typeName.ToUpper = "INT" OrElse typeName.ToUpper = "INT32") Then
+            If Me.NbrCallingArguments > 2 AndAlso (typeName.ToUpper = "SYSTEM.INT32" OrElse typeName.ToUpper = "INT" OrElse typeName.ToUpper = "INT32" OrElse typeName.ToUpper = "SYSTEM.INT64" OrElse typeName.ToUpper = "LONG" OrElse typeName.ToUpper = "INT64" OrElse typeName.ToUpper = "SYSTEM.INT16" OrElse typeName.ToUpper = "SHORT" OrElse typeName.ToUpper = "INT16") Then
                 style = 2
             ElseIf Me.NbrCallingArguments = 4 Then
                 style = 2
@@ -86,11 +86,14 @@ Public Class InStrFunction
             Return result
         End If
 
-        ' fold a following integer addition or subtraction into the trailing + 1
+        ' fold a following integer addition or subtraction into the trailing + 1, unless an
+        ' operator that binds tighter follows the integer
         If nextToken IsNot Nothing Then
             If nextToken.IsAdditionToken OrElse nextToken.IsSubtractionToken Then
                 Dim valueToken As Token = nextToken.NextLogicalToken()
-                If valueToken IsNot Nothing AndAlso valueToken.IsInteger Then
+                Dim afterToken As Token = Nothing
+                If valueToken IsNot Nothing Then afterToken = valueToken.NextLogicalToken()
+                If valueToken IsNot Nothing AndAlso valueToken.IsInteger AndAlso (afterToken Is Nothing OrElse afterToken.OperatorPrecedence >= nextToken.OperatorPrecedence) Then
                     ' For example, InStr(s, "x") - 1 gives offset -1 + 1 = 0, emitted as
                     ' s.IndexOf("x") + 0.
                     Dim offset As Integer = CInt(DirectCast(valueToken, IntegerToken).Value)
