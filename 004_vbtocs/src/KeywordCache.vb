@@ -75,8 +75,8 @@ Public Class KeywordCache
                         'Therefore let's merge them in to this collection of possible keywords.
                         Try
 
-                            ' These names keep their reflected case while the type names above are
-                            ' upper-cased, and Hashtable keys compare case-sensitively.
+                            ' AddKeyword upper-cases these names to match the type names above, as
+                            ' Hashtable keys compare case-sensitively.
                             For Each em As ExternalModule In ar.Item(True).ExternalModules.Contents
                                 Try
                                     AddKeyword(em.Name, ar)
@@ -126,6 +126,7 @@ Public Class KeywordCache
     ''' list. Identity is by reference, not by name.
     ''' </summary>
     Private Sub AddKeyword(ByVal key As String, ByVal a As AssemblyReference)
+        key = key.ToUpper
         If Contains(key) Then
             Dim list As System.Collections.ArrayList = GetAssemblyRefrences(key)
             For Each ItemAr As AssemblyReference In list
