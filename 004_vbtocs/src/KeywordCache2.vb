@@ -64,9 +64,9 @@ Public Class KeywordCache2
                     Dim b As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
                     ' Restricts deserialization to the type names listed in KeywordCacheBinder.
                     b.Binder = New KeywordCacheBinder
-                    Dim s As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
-                    h = DirectCast(b.Deserialize(s), Hashtable)
-                    s.Close()
+                    Using s As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+                        h = DirectCast(b.Deserialize(s), Hashtable)
+                    End Using
 
                     ' Only the keys are used; the stored values are ignored.
                     For Each key As String In h.Keys
@@ -129,9 +129,10 @@ Public Class KeywordCache2
             Try
                 For Each em As ExternalModule In a(True).ExternalModules.Contents
                     Try
-                        ' The module name goes into the cache but not into h, so it is absent from
+                        ' The module name goes into the cache and into h, so it is also written to
                         ' the cache file.
                         AddKeyword(em.Name.ToUpper, a)
+                        HashTableAdd(h, em.Name.ToUpper, 0)
                         For Each mi As Reflection.EventInfo In em.m_Type.GetEvents
                             AddKeyword(mi.Name.ToUpper, a)
                             HashTableAdd(h, mi.Name.ToUpper, 0)
