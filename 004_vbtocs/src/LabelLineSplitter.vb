@@ -26,7 +26,7 @@ Public NotInheritable Class LabelLineSplitter
             splitLines.Add(s)
             Return splitLines
         End If
-        Dim colonPos As Integer = SearchTargetLineFor(s, ":")
+        Dim colonPos As Integer = SearchTargetLineFor(s2, ":")
         ' A colon position below 2 leaves no room for a label name, so the line stays whole.
         If colonPos < 2 Then
             splitLines.Add(s)
