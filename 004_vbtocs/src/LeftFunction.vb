@@ -27,12 +27,13 @@ Public Class LeftFunction
     Public Overrides Function ToTargetLanguage(Optional qualifier As String = "") As String
         Dim ctc = CallingArgument(0)
         Dim res = ctc.ToTargetLanguage
-        ' Without parentheses, .Substring would bind only to the last operand. For example, Left(a
-        ' & b, 3) becomes (a + b).Substring(0, 3).
+        ' Without parentheses, .Substring would bind only to the last operand. The count is capped
+        ' at the length, as Left gives the whole string for a longer count. For example, Left(a &
+        ' b, 3) becomes (a + b).Substring(0, Math.Min(3, (a + b).Length)).
         If ctc.NeedsParenthesisToCast Then
             res = "(" & res & ")"
         End If
-        Return res & ".Substring(0, " & CallingArgument(1).ToTargetLanguage + ")"
+        Return res & ".Substring(0, Math.Min(" & CallingArgument(1).ToTargetLanguage & ", " & res & ".Length))"
     End Function
 
 End Class
