@@ -254,7 +254,7 @@ Public NotInheritable Class LineClassifier
             ElseIf EnumLine.Match(undefinedLine) Then
                 Return New EnumLine(undefinedLine)
             ElseIf (OnErrorLine.Match(undefinedLine)) Then
-                If (OnErrorLine.Match(undefinedLine)) Then
+                If Not (OnErrorResumeNextLine.Match(undefinedLine)) Then
                     If (OnErrorGotoZeroLine.Match(undefinedLine)) Then
                         Return New OnErrorGotoZeroLine(undefinedLine)
                     ElseIf (OnErrorGotoMinusOneLine.Match(undefinedLine)) Then
