@@ -124,9 +124,6 @@ Public MustInherit Class LineSplitter
                 ' Drops the trailing "_" and anything after it, but keeps the blank before it. For
                 ' example, "a = b _  " becomes "a = b ".
                 line = Strings.Left(line, RTrim(line).Length - 1)
-                ' Records where the join happens: the output line the joined text will become, and
-                ' the column where the next physical line starts.
-                VBFile.SaveLineContinuation(destLineNumber + 1, line.Length)
                 'Save the the .??? construct beginning
                 s = RTrim(line)
                 ' If the kept text ends in ".", the blank before the "_" is trimmed as well, so
@@ -134,6 +131,9 @@ Public MustInherit Class LineSplitter
                 If s.Length > 0 AndAlso Strings.Right(s, 1) = "." Then
                     line = s
                 End If
+                ' Records where the join happens: the output line the joined text will become, and
+                ' the column where the next physical line starts.
+                VBFile.SaveLineContinuation(destLineNumber + 1, line.Length)
             Else
                 ' Only called once a statement is complete, that is, when the current physical
                 ' line does not continue.
