@@ -61,6 +61,7 @@ Public MustInherit Class LinqJoinClause
                             ret.Append(", ")
                         End If
                         expr.LeftSide.ApplyLambdaInputVariable(varName, currentVariables)
+                        ret.Append("k" & count & " = ")
                         ret.Append(expr.LeftSide.ToTargetLanguage(""))
                         count += 1
                     Next
@@ -82,6 +83,7 @@ Public MustInherit Class LinqJoinClause
                         If count > 0 Then
                             ret.Append(", ")
                         End If
+                        ret.Append("k" & count & " = ")
                         ret.Append(expr.RightSide.ToTargetLanguage(""))
                         count += 1
                     Next
