@@ -52,7 +52,12 @@ Public Class LogicalLineCollection
 
         ' Scans backward or forward from the estimate, collecting equal original line numbers. The
         ' scan stops at the first entry on the far side of the requested number.
-        If loc >= origLineNumber Then
+        If x >= origLineNumber Then
+            ' Entries after an estimate on the requested number may share it, so the backward
+            ' scan starts from the last of them.
+            While loc < ContentsCount() - 1 AndAlso CType(Contents(loc + 1), LogicalLine).OriginalLineNumber() = origLineNumber
+                loc += 1
+            End While
             For i = loc To 0 Step -1
                 ll = CType(Contents(i), LogicalLine)
                 If ll.OriginalLineNumber() = origLineNumber Then
