@@ -319,7 +319,7 @@ Public Module ModDatabase
                         ' Rows with Id 0 are left out, so a lookup from the cache never yields 0,
                         ' the value returned when something fails.
                         If id <> 0 Then
-                            Dim ErrorCodeStr As String = r.Item(1)
+                            Dim ErrorCodeStr As String = CStr(r.Item(1)).Trim.ToUpper()
 
                             ' When error codes repeat, the first row read wins, because
                             ' Hashtable.Add throws on a duplicate key.
@@ -562,7 +562,7 @@ Public Module ModDatabase
 
         c = value.ToCharArray()
         nmbrDots = 0
-        If value = "" Then Return True
+        If value.Trim("-"c, "."c) = "" Then Return True
         For i = 0 To UBound(c)
             If IsDigit(CStr(c(i))) = False And CStr(c(i)) <> "." And CStr(c(i)) <> "-" Then
                 Return True
