@@ -198,6 +198,7 @@ Public Module ModDatabaseCommon
 
     Function InsertProjectGroupProject(projectGroupId As Integer, projectFileName As String) As Integer
         Dim projectId As Integer = InsertOrFindProject(projectFileName)
+        If projectId = 0 Then Return 0
         Return InsertProjectGroupProject(projectGroupId, projectId)
     End Function
 

@@ -195,6 +195,7 @@ Public Module ModDatabaseCommon
 
     Public Function InsertProjectGroupProject(ByVal projectGroupId As Integer, ByVal projectFileName As String) As Integer
         Dim projectId As Integer = InsertOrFindProject(projectFileName)
+        If projectId = 0 Then Return 0
         Return InsertProjectGroupProject(projectGroupId, projectId)
     End Function
 
