@@ -174,7 +174,6 @@ Public Module ModFixMethod
         CS0246_Comment_Out_Using_Statement4
         CS0246_Fix_Using_Statement
         CS0246_Well_Known_Case
-        CS0246_Type_Name_Fixed_Current_Compile = 24610
         CS0246_Comment_Out_Using_Statement5
         CS0246_Change_Case_First_Letter
         CS0246_Value
@@ -185,6 +184,7 @@ Public Module ModFixMethod
         CS0246_Use_Full_Type_From_CS1503
         CS0246_Navigation
         CS0246_Fix_CS0122_Case
+        CS0246_Type_Name_Fixed_Current_Compile
 
         CS0266_Cast = 26600
         CS0266_Value
