@@ -602,7 +602,9 @@ doneIndentingThisRound:
                     ' The header line before the brace is pushed, not the brace itself, so the
                     ' closing brace can take its END_ type from the header.
                     Dim startBlock As BasicTargetLine = bl.PreviousSignificantTargetLine()
-                    If Not startBlock Is Nothing AndAlso startBlock.IsStartingBlock() Then
+                    If startBlock Is Nothing Then
+                        bracketStack.Add(bl)
+                    ElseIf startBlock.IsStartingBlock() Then
                         bracketStack.Add(startBlock)
                     ElseIf startBlock.LineClassification = TargetLineType.UNDETERMINED _
                             AndAlso ModCommon.SearchTargetLineFor(startBlock.Text, " where ") > 0 Then
