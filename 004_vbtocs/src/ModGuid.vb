@@ -9,10 +9,11 @@ Module ModGuid
         Try
             l.Add(r.GetValue(""))
             For Each s As String In r.GetSubKeyNames
-                Dim k2 As RegistryKey = r.OpenSubKey(s)
-                For Each tmp As String In GetValues(k2)
-                    l.Add(tmp)
-                Next
+                Using k2 As RegistryKey = r.OpenSubKey(s)
+                    For Each tmp As String In GetValues(k2)
+                        l.Add(tmp)
+                    Next
+                End Using
             Next
             Return l
         Catch ex As Exception
@@ -23,9 +24,12 @@ Module ModGuid
         Try
             Dim Key As RegistryKey = Registry.ClassesRoot.OpenSubKey("TypeLib")
             If IsNothing(Key) Then GetTypeLibNameForGuid = "" : Exit Function
+            Dim Parent As RegistryKey = Key
             Key = Key.OpenSubKey(guid)
+            Parent.Close()
             If Not IsNothing(Key) Then
                 Dim l As ArrayList = GetValues(Key)
+                Key.Close()
                 ' The first value that names an existing file wins; "" means none was found or the
                 ' lookup failed.
                 For Each s As String In l
