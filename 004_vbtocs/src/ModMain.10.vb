@@ -55,14 +55,12 @@ Partial Public Module ModMain
     '''</summary>
     Public Function ReplaceCaseInsensitive(ByVal orig As String, ByVal fromString As String, ByVal toString As String) As String
         Try
-            ' Only occurrences spelled with the same casing as the first match are replaced. For
-            ' example, replacing "abc" in "Abc ABC Abc" swaps only both "Abc" occurrences.
+            ' Every occurrence is replaced whatever its casing. For example, replacing "abc" in
+            ' "Abc ABC Abc" swaps all three occurrences.
             Dim i As Integer = InStr(orig.ToUpper, fromString.ToUpper)
-            ' InStr is 1-based and returns 0 for no match, so Mid below takes the match at its
-            ' original casing.
+            ' InStr returns 0 for no match.
             If i = 0 Then Return orig
-            Dim s As String = Mid(orig, i, fromString.Length)
-            Return Replace(orig, s, toString)
+            Return Replace(orig, fromString, toString, 1, -1, CompareMethod.Text)
         Catch ex As Exception
             HandleException(ex)
             Return orig
@@ -403,8 +401,8 @@ LoopPoint:
             ' Not found.  Return Nothing:
             Return Nothing
         Catch ex As Exception
-            ' A failure while reading the solution returns Nothing without reporting the
-            ' exception.
+            ' A failure while reading the solution is reported and returns Nothing.
+            HandleException(ex)
             Return Nothing
         End Try
 
@@ -461,7 +459,7 @@ LoopPoint:
         ' rk stays Nothing for a hive not listed below. OpenSubKey then throws, and the message
         ' ends up in ErrInfo.
         Dim rk As Microsoft.Win32.RegistryKey = Nothing
-        Dim rkOpen As Microsoft.Win32.RegistryKey
+        Dim rkOpen As Microsoft.Win32.RegistryKey = Nothing
         Dim s As String = ""
 
         Select Case Hive
@@ -495,6 +493,7 @@ LoopPoint:
             If ErrInfo = "" And s = "" Then
                 ErrInfo = "No value found for requested registry key"
             End If
+            If rkOpen IsNot Nothing Then rkOpen.Close()
         End Try
 
         Return s
@@ -589,6 +588,7 @@ LoopPoint:
                 If System.IO.Directory.Exists(sllist) Then
                     dlllist.Add(sllist)
                 End If
+                key.Close()
             End If
             key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Wow6432Node\Microsoft\Microsoft SDKs\Silverlight\" + version + "\AssemblyFoldersEx")
             If key IsNot Nothing Then
@@ -603,7 +603,9 @@ LoopPoint:
                     If System.IO.Directory.Exists(sllist) Then
                         dlllist.Add(sllist)
                     End If
+                    key2.Close()
                 Next keyname
+                key.Close()
             End If
             Return dlllist
         Catch ex As Exception
@@ -662,7 +664,7 @@ LoopPoint:
             End If
             ' Only String and Boolean are mapped to C# keywords; other names pass through
             ' unchanged.
-            pType = Replace(pType, "System.String", "string")
+            pType = System.Text.RegularExpressions.Regex.Replace(pType, "System\.String\b", "string")
             pType = Replace(pType, "System.Boolean", "bool")
             If g Then pType = "ref " & pType
             Return pType
