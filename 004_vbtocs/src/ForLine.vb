@@ -132,7 +132,7 @@ Public NotInheritable Class ForLine
                     New String() {startExpressionType, endExpressionType,
                                   stepExpressionType}) Then
             impliedType = InstanceForNumericType("double")
-        ElseIf AnyEqual("single",
+        ElseIf AnyEqual("float",
                         New String() {startExpressionType, endExpressionType,
                                       stepExpressionType}) Then
             impliedType = InstanceForNumericType("single")

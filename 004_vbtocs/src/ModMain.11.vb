@@ -222,7 +222,7 @@ Partial Public Module ModMain
                     End If
                     sb.Append(argName)
                     sb.Append(": ")
-                    If arg.ShouldAddRef AndAlso callingArg.PutRefInFrontOfArg(arg) Then
+                    If Not arg Is Nothing AndAlso arg.ShouldAddRef AndAlso callingArg.PutRefInFrontOfArg(arg) Then
                         sb.Append("ref ")
                     End If
                     sb.Append(callingArg.ToTargetLanguage())
@@ -446,7 +446,7 @@ Partial Public Module ModMain
             Case "DOUBLE"
                 Return "double"
             Case "SINGLE", "FLOAT"
-                Return "single"
+                Return "float"
             Case "DECIMAL"
                 Return "decimal"
             Case "INT16", "SHORT"

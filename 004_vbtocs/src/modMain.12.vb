@@ -263,8 +263,8 @@ Partial Public Module ModMain
         ' double, as Visual Basic's / operator does.
         If type1 = "double" OrElse type2 = "double" Then
             Return "double"
-        ElseIf type1 = "single" OrElse type2 = "single" Then
-            Return "single"
+        ElseIf type1 = "float" OrElse type2 = "float" Then
+            Return "float"
         ElseIf type1 = "decimal" OrElse type2 = "decimal" Then
             Return "decimal"
         Else
