@@ -54,8 +54,8 @@ Partial Public Module ModMain
           Else
             Return "System.Convert.ToDateTime(""#01/01/0001 12:00:00 AM#"")"
           End If
-        Case "TIMESPAN" : Return "new TimeSpan(null)"
-        Case "SYSTEM.TIMESPAN" : Return "new System.TimeSpan(null)"
+        Case "TIMESPAN" : Return "new TimeSpan()"
+        Case "SYSTEM.TIMESPAN" : Return "new System.TimeSpan()"
         Case "SYSTEM.DRAWING.POINT" : Return "new System.Drawing.Point()"
         Case "REGEXOPTIONS" : Return "RegexOptions.None"
         Case "SYSTEM.DRAWING.SIZE"
@@ -359,19 +359,19 @@ Partial Public Module ModMain
     Try
       Dim line As String = str
       Dim pos As Integer = 0
-      Dim lastPos As Integer = 0
+      Dim searchStart As Integer = 1
       Dim nbrReplacementsMade As Integer = 0
       While True
-        pos = ModCommon.SearchTargetLineFor(line, fromString)
-        ' Each pass searches from the start of the line again. If the replacement puts fromString
-        ' back at the same spot, the loop stops here instead of running forever.
-        If pos = lastPos Then Return line
+        pos = SearchTargetLineFor(line, fromString, searchStart)
+        ' A shorter replacement shortens the line on each pass, so the next pass searches from
+        ' the start again (and finds a hit that the replacement joins up, as in "  ," with " ,").
+        ' Any other searches from just after the inserted text, so the loop cannot run forever.
         If pos = 0 Then Return line
         line = Left(line, pos - 1) & toString & Mid(line, pos + fromString.Length)
         nbrReplacementsMade += 1
         ' A count of 0 means replace every occurrence.
         If nbrReplacements > 0 AndAlso nbrReplacementsMade >= nbrReplacements Then Return line
-        lastPos = pos
+        searchStart = If(Len(toString) < Len(fromString), 1, pos + Len(toString))
       End While
     Catch ex As Exception
       HandleException(ex)
@@ -452,7 +452,7 @@ Partial Public Module ModMain
     Try
       If t Is Nothing Then Return Nothing
       Dim membersByName As Hashtable
-      Dim typeName As String = t.Name.ToUpper
+      Dim typeName As String = t.ToString.ToUpper
       ' The binding flags take effect only when a type is first cached. Later calls reuse that set
       ' whatever includeProtected is.
       If Not members.ContainsKey(typeName) Then
