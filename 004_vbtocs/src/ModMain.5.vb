@@ -62,7 +62,7 @@ Partial Public Module ModMain
             End If
         ElseIf toType = "" OrElse fromType = "" Then
             dest = exp
-        ElseIf SearchTargetLineFor(exp, "=>", 1) > 0 Then
+        ElseIf SearchTargetLineFor(exp, "=>", 1) > 0 AndAlso Not (Not CurrentProject Is Nothing AndAlso CurrentProject.IsVS2008OrGreater AndAlso exp Like "() =>*" AndAlso toType = "System.Delegate") Then
             dest = exp
         ElseIf Not ft Is Nothing AndAlso Not tt Is Nothing AndAlso tt.IsEnum AndAlso IsIntegerType(fromType) Then
             dest = CastTo(exp, toType)
@@ -125,9 +125,9 @@ Partial Public Module ModMain
                         Case "double", "System.Double", "float", "System.Single", "single", "long"
                             dest = ConvertToType(exp, "int", fromType)
                         Case "decimal", "System.Decimal"
-                            ' A literal accepted by CSharpDecimalMatch loses its last character.
-                            ' Any other decimal goes through CastToInt.
-                            Return If(CSharpDecimalMatch(exp.Trim), Left(exp, exp.Length - 1), CastToInt(exp.Trim))
+                            ' A whole-number literal accepted by CSharpDecimalMatch loses its last
+                            ' character. Any other decimal goes through CastToInt.
+                            Return If(CSharpDecimalMatch(exp.Trim) AndAlso IsIntegerLiteral(Left(exp.Trim, exp.Trim.Length - 1)), Left(exp.Trim, exp.Trim.Length - 1), CastToInt(exp.Trim))
                         Case "object", "System.Object", "string", "System.String", "bool", "System.Boolean"
                             Return If(exp = "null", exp, "System.Convert.ToInt32(" & exp.Trim & ")")
                         Case "uint"
@@ -289,9 +289,9 @@ Partial Public Module ModMain
                             Return exp
                         Case "string", "System.String"
                             ' C# has no direct cast from string to DateTime?, so the expression is
-                            ' cast to object first.
-                            Return CastTo(CastTo(exp, "object"), toType)
-                        Case "Object", "System.Object"
+                            ' converted to DateTime, which C# widens to DateTime?.
+                            Return ConvertToType(exp, "System.DateTime", fromType)
+                        Case "object", "System.Object"
                             Return CastTo(exp, toType)
                         Case Else
                             dest = exp
@@ -314,7 +314,7 @@ Partial Public Module ModMain
                     End Select
                 Case "System.Drawing.Bitmap"
                     Select Case fromType
-                        Case "System.Drawing.Image", "object"
+                        Case "System.Drawing.Image", "object", "System.Object"
                             dest = CastTo(exp, toType)
                         Case Else
                             dest = exp
