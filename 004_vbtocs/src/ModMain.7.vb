@@ -57,8 +57,8 @@ Partial Public Module ModMain
                         Case "DECIMAL", "SYSTEM.DECIMAL"
                             ' A match loses its last character, so the literal's suffix must be
                             ' exactly one character long.
-                            If CSharpDecimalMatch(exp.trim) Then
-                                Return Left(exp, exp.Length - 1)
+                            If CSharpDecimalMatch(exp.trim) AndAlso IsIntegerLiteral(Left(exp.Trim, exp.Trim.Length - 1)) Then
+                                Return Left(exp.Trim, exp.Trim.Length - 1)
                             Else
                                 Return CastToInt(exp.trim)
                             End If
@@ -128,8 +128,8 @@ Partial Public Module ModMain
                 Case "CHAR", "SYSTEM.CHAR"
 
                     'char m = '3';
-                    If IsNumeric(exp) Then
-                        ' A number becomes a character literal of its text, so 3 gives '3' (the
+                    If IsNumeric(exp) AndAlso exp.Length = 1 Then
+                        ' A one-character number becomes a character literal of its text, so 3 gives '3' (the
                         ' digit character), not (char)3.
                         Return "'" & exp & "'"
                     ElseIf exp.length = 3 AndAlso Left(exp, 1) = """" AndAlso Right(exp, 1) = """" Then
@@ -154,7 +154,7 @@ Partial Public Module ModMain
                             Return exp & ".ToCharArray()"
                         Case "CHAR", "SYSTEM.CHAR"
                             Return exp & ".ToString().ToCharArray()"
-                        Case "OBJECT"
+                        Case "OBJECT", "SYSTEM.OBJECT"
                             Return CastTo(exp, "char []")
                     End Select
                     ' Unlisted source types are passed through without conversion.
