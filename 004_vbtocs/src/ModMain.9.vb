@@ -29,7 +29,7 @@ Partial Public Module ModMain
         End If
 
         Select Case typeStr
-            Case "INT", "INT32", "INT16", "SHORT", "DOUBLE", "FLOAT", "LONG", "INT64", "DECIMAL", "INTEGER"
+            Case "INT", "INT32", "INT16", "SHORT", "DOUBLE", "FLOAT", "SINGLE", "BYTE", "SBYTE", "LONG", "INT64", "DECIMAL", "INTEGER"
                 Return True
             Case "UINT", "UINT16", "USHORT", "UINT32", "UINT64", "ULONG"
                 Return True
@@ -225,6 +225,10 @@ Partial Public Module ModMain
             Return lac
         End If
 
+
+        If CountArguments(lac) <= 1 Then
+            Return Microsoft.VisualBasic.Left(lac, parenPos) + Microsoft.VisualBasic.Mid(lac, rParenPos + 1)
+        End If
 
         lastArgPos = ArgumentPos(lac, CountArguments(lac))
         ' lastArgPos is 1-based, so Left keeps the text before the separator that precedes the
