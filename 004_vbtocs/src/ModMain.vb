@@ -486,6 +486,7 @@ Partial Public Module ModMain
                         f.Title = "Error Copying File"
                         f.Message = ex.Message
                         f.ShowDialog()
+                        f.Dispose()
 
                         ' The choice is read from the shared FileErrorAction on frmFileError, not
                         ' from the dialog instance f.
@@ -554,6 +555,7 @@ Partial Public Module ModMain
                         fileErrorForm.Title = "Error Copying File"
                         fileErrorForm.Message = ex.Message
                         fileErrorForm.ShowDialog()
+                        fileErrorForm.Dispose()
 
                         Select Case frmFileError.FileErrorAction
                             Case FileErrorType.Abort
