@@ -651,6 +651,7 @@ Public Module ModOleDb
                 If IsOpenDataReaderException(ex) Then
                     CloseDatabase()
                     OpenDatabase()
+                    cmd.Connection = Con
                     cntOpenDataReader += 1
                     If cntOpenDataReader <= 50 Then Continue Do
                 End If
@@ -1360,12 +1361,15 @@ Public Module ModOleDb
         Dim connCnt As Integer
         Do
             Try
-                BasicExecuteSql(sql)
+                Dim cmd As SqliteCommand = New SqliteCommand(SqlServer.SqlServerStandIn.Sql(con, sql), con)
+                cmd.ExecuteNonQuery()
                 Exit Do
             Catch ex As Exception
                 If IsOpenDataReaderException(ex) Then
+                    Dim wasShared As Boolean = con Is ModOleDb.Con
                     CloseDatabase()
                     OpenDatabase()
+                    If wasShared Then con = ModOleDb.Con
                     connCnt += 1
                     If connCnt <= 50 Then Continue Do
                 End If
@@ -1447,7 +1451,11 @@ Public Module ModOleDb
             Dim xmlFile As XmlReader
             xmlFile = XmlReader.Create(fileName, New XmlReaderSettings())
             Dim ds As New DataSet("dataset1")
-            ds.ReadXml(xmlFile)
+            Try
+                ds.ReadXml(xmlFile)
+            Finally
+                xmlFile.Close()
+            End Try
             If ds.Tables.Count = 0 Then
                 Return New DataTable().Rows
             End If
