@@ -479,7 +479,7 @@ NextLine:
 				ElseIf ch = ">" Then
 					ch = Mid(line, name + 3, 1)
 					If ch = "" Then
-						ch = Mid(CStr(lines(lineNbr + 1)), 1)
+						If lineNbr + 1 < lines.Count Then ch = Mid(CStr(lines(lineNbr + 1)), 1, 1)
 						If ch <> "<" Then Return False 'takes care of "<" and ">" as comparison operators on consecutive lines.
 					End If
 				End If
