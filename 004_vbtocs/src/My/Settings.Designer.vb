@@ -268,7 +268,7 @@ Namespace My
             "                var eventHandler = MapChanged;" & vbCrLf & _
             "                if (eventHandler != null)" & vbCrLf & _
             "                {" & vbCrLf & _
-            "                    eventHandler(this, new ObservableDictionaryChangedEventArgs(CollectionChange.ItemInserted, key));" & vbCrLf & _
+            "                    eventHandler(this, new ObservableDictionaryChangedEventArgs(change, key));" & vbCrLf & _
             "                }" & vbCrLf & _
             "            }" & vbCrLf & _
             vbCrLf & _
