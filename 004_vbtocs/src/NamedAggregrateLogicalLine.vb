@@ -210,7 +210,9 @@ Public MustInherit Class NamedAggregrateLogicalLine
                     firstArgumentToken = rightGenericTypeToken.NextLogicalToken()
                     If Not firstArgumentToken Is Nothing AndAlso firstArgumentToken.IsLeftParenToken() Then
                         firstParamIndex = firstArgumentToken.LogicalLineIndex
-                        lastParamIndex = DirectCast(firstArgumentToken, LeftParenToken).MatchingRightParenToken().LogicalLineIndex
+                        Dim lastParamToken As RightParenToken = DirectCast(firstArgumentToken, LeftParenToken).MatchingRightParenToken()
+                        If lastParamToken Is Nothing Then Return False
+                        lastParamIndex = lastParamToken.LogicalLineIndex
                         ' Skips the search below, which would take the "(Of" paren as the
                         ' parameter list.
                         GoTo startArguments
@@ -650,10 +652,9 @@ Public NotInheritable Class NamespaceIndexedCollection
             ' See if this namespace has been defined to ensure the capitalization is right.
             Dim nameSpaceFound As Boolean = False
             For Each nsLine As NamespaceLine In nlc.Contents
-                ' Found is set only when an existing line's spelling differs, and the new line
-                ' then takes that spelling. An identical spelling leaves Found False, so the
-                ' prefix search still runs. Nothing entries are skipped.
-                If Not nsLine Is Nothing AndAlso nsLine.Name.Value <> nameSpaceLine.Name.Value Then
+                ' Found is set by the first existing line, and the new line then takes that
+                ' spelling, so the prefix search does not run. Nothing entries are skipped.
+                If Not nsLine Is Nothing Then
                     nameSpaceLine.Name.Value = nsLine.Name.Value
                     nameSpaceFound = True
                     Exit For
