@@ -33,7 +33,7 @@ Public NotInheritable Class NotToken
 			Dim bIsArray As Boolean
 			Dim t As IIdentifierDefinition = s1.Type(bIsArray)
 			' A non-array Enum operand means a bitwise Not.
-			If Not bIsArray AndAlso t.IsEnum Then Return True
+			If Not bIsArray AndAlso Not t Is Nothing AndAlso t.IsEnum Then Return True
 			Dim targetType As String = s1.TypeToTargetType
 			If ModMain.IsBooleanType(targetType) Then Return False
 			If ModMain.IsNumericType(targetType) Then Return True
