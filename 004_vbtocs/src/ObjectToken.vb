@@ -10,7 +10,7 @@ Public NotInheritable Class ObjectToken
 
 	Public Overrides ReadOnly Property Keyword() As String
 		Get
-			Return "Object Object"
+			Return "Object"
 		End Get
 	End Property
 
