@@ -40,9 +40,19 @@ Public NotInheritable Class OctalToken
 	End Property
 
 	Overrides Function ToTargetLanguage(Optional ByVal qualifier As String = "") As String
-		' Drops the first two characters and prefixes "0". For example, "&O17" becomes "017".
-		Dim s As String = Right(Value, Value.Length - 2)
-		Return "0" & s
+		' Keeps any sign, drops the "&O" prefix and writes the octal digits as a decimal number. For example, "&O17" becomes "15".
+		Dim sign As String = ""
+		Dim s As String = Value
+		If HasLeadingSign(s) Then
+			sign = Left(s, 1)
+			s = Mid(s, 2)
+		End If
+		s = Mid(s, 3)
+		Dim n As Integer = 0
+		While n < s.Length AndAlso s(n) >= "0"c AndAlso s(n) <= "7"c
+			n += 1
+		End While
+		Return sign & Convert.ToUInt64(Left(s, n), 8).ToString() & Mid(s, n + 1)
 	End Function
 
 End Class
