@@ -75,13 +75,14 @@ Public Class OnClause
 					sb.Append(expr.RightSide.ToTargetLanguage(""))
 				End If
 			Else
-				' Several keys become anonymous objects compared as a whole, e.g. "new {a.X, a.Y}
-				' equals new {b.X, b.Y}". Both lists keep the same order.
+				' Several keys become anonymous objects compared as a whole, e.g. "new {k0 = a.X, k1 = a.Y}
+				' equals new {k0 = b.X, k1 = b.Y}". Both lists keep the same order and member names.
 				sb.Append("new {")
 
 				Dim i As Integer = 0
 				For Each expr As OnExpression In Expressions
 					If i > 0 Then sb.Append(", ")
+					sb.Append("k" & i.ToString() & " = ")
 					sb.Append(expr.LeftSide.ToTargetLanguage(""))
 					i += 1
 				Next
@@ -91,6 +92,7 @@ Public Class OnClause
 				i = 0
 				For Each expr As OnExpression In Expressions
 					If i > 0 Then sb.Append(", ")
+					sb.Append("k" & i.ToString() & " = ")
 					sb.Append(expr.RightSide.ToTargetLanguage(""))
 					i += 1
 				Next
