@@ -126,9 +126,9 @@ Public NotInheritable Class OnErrorGotoLabelLine
 			Dim s As String = "//On Error Goto " & Label.ToTargetLanguage("") & " LorneRex Warning: could not be converted to try/catch - logic too complex"
 			' File and project ids fall back to 0 when either is absent. The note and the event
 			' accompany the commented-out statement.
-			Dim c As New ConversionNote(ConversionNoteType.On_Error_Goto_Too_Complex, IIf(Not File Is Nothing, File.Id, 0), IIf(Not Project Is Nothing, Project.Id, 0), 0, TargetLineText.Trim, s.Trim, OriginalLineNumber, Text, True)
+			Dim c As New ConversionNote(ConversionNoteType.On_Error_Goto_Too_Complex, If(Not File Is Nothing, File.Id, 0), If(Not Project Is Nothing, Project.Id, 0), 0, TargetLineText.Trim, s.Trim, OriginalLineNumber, Text, True)
 			c.Insert()
-			Project.RaiseConversionEvent(MC.ConversionEventType.ConversionNote, ConversionNoteType.On_Error_Goto_Too_Complex, Nothing, "")
+			If Not Project Is Nothing Then Project.RaiseConversionEvent(MC.ConversionEventType.ConversionNote, ConversionNoteType.On_Error_Goto_Too_Complex, Nothing, "")
 			Return s
 		End If
 		If OnErrorLineRange.RequiresVariableToConvert Then
