@@ -56,6 +56,9 @@ Public Module ModFormatCSharpLines
                 blNext = bl.NextTargetLine
                 lt = Trim(bl.Text)
                 lt = StripWhitespace(lt)
+                ' The first line of a multi-line string keeps its trailing whitespace, which is
+                ' part of the string.
+                If bl.IsStartOfMultiLineString Then lt = bl.Text.TrimStart(WhitespaceChars)
 
                 'decrement indents if closing brace started line
                 'or if case statement

@@ -6,6 +6,7 @@ Public NotInheritable Class PhysicalLine
     Public HasLineContinuation As Boolean = False
     Public LineContinuations As ArrayList ' indexes where line continuations follow within the line (as a result of strings and dates spanning more than 1 line)
     Private IsLastLine As Boolean
+    Private RawLine As String ' the line as passed to the constructor, before trailing whitespace is dropped
     Public HasImplicitLineContinuation As Boolean = False ' indicate that this line ends with an undefined symbol to signify an implicit VB.Net Line Continuation
     Public HasMultiLineString As Boolean = False ' indicate that this line contains a multi-line string
     Public Token As String = ""
@@ -35,8 +36,10 @@ Public NotInheritable Class PhysicalLine
     Sub New(ByVal line As String, ByVal lineNumber As Integer, ByVal vbFile As VBFile, ByVal lineContinuations As ArrayList, ByVal isLastLine As Boolean)
 
         MyBase.New(vbFile)
-        ' Trailing whitespace is dropped here; leading whitespace is removed in Parse.
+        ' Trailing whitespace is dropped here (RawLine keeps it for a string still open at the end of
+        ' the line); leading whitespace is removed in Parse unless the line continues such a string.
         Text = RTrim(line)
+        RawLine = line
         File = vbFile
         Me.LineNumber = lineNumber
         Me.LineContinuations = lineContinuations
@@ -208,7 +211,11 @@ Public NotInheritable Class PhysicalLine
     Public Sub Parse(Optional ByVal raiseErrorEvents As Boolean = True)
         Dim i As Integer
         Try
-            Dim s As String = StripStartWhitespace(Me.Text)
+            Dim s As String = Me.Text
+            If Not (Not CurrentProject Is Nothing AndAlso CurrentProject.IsVS2015OrGreater AndAlso Not PreviousLine() Is Nothing AndAlso PreviousLine.HasMultiLineString) Then
+                s = StripStartWhitespace(Me.Text)
+            End If
+            Dim leadingCount As Integer = Me.Text.Length - s.Length
             ' Continuation indexes were measured against Text. Subtracting the count of leading
             ' whitespace re-bases them onto s. Example: four leading spaces turn an index of 10
             ' into 6.
@@ -459,7 +466,7 @@ Public NotInheritable Class PhysicalLine
                             ' not for "<>".
                             If Me.CanNextTokenBeAttributeStart(logicalLine) Then
                                 If logicalLine.FirstToken Is Nothing OrElse Not logicalLine.FirstToken.IsCaseToken Then
-                                    If (i + i >= chars.Length) OrElse chars(i + 1) <> ">" Then
+                                    If (i + 1 >= chars.Length) OrElse chars(i + 1) <> ">" Then
                                         inAttribute = True
                                         AddToken(tokenText, pos, logicalLine, inAttribute)
                                         AddAttributeStartToken(i, logicalLine, inAttribute)
@@ -913,7 +920,8 @@ Public NotInheritable Class PhysicalLine
                 If inString Then
                     multiLineStringPending = True
                     HasMultiLineString = True
-                    Me.Token = tokenText & vbNewLine
+                    Dim rawText As String = If(RawLine Is Nothing, Me.Text, RawLine)
+                    Me.Token = tokenText & Mid(rawText, leadingCount + s.Length + 1) & vbNewLine
                 End If
             End If
 
@@ -980,7 +988,7 @@ Public NotInheritable Class PhysicalLine
         If s.Length < 3 Then
             Return False
         ElseIf s.Length = 3 Then
-            If s = "REM" Then
+            If u = "REM" Then
                 Return True
             Else
                 Return False
