@@ -19,14 +19,17 @@ Public Class PostData
 
             ' On success status holds the status description and dataLine the response body; any
             ' exception instead leaves its message in dataLine and returns False.
-            Dim resp As HttpWebResponse = req.GetResponse()
+            Using resp As HttpWebResponse = req.GetResponse()
             status = resp.StatusDescription
-            Dim dataStream As Stream = resp.GetResponseStream()
-            Dim reader As New StreamReader(dataStream)
+            Using dataStream As Stream = resp.GetResponseStream()
+            Using reader As New StreamReader(dataStream)
             dataLine = reader.ReadToEnd()
             reader.Close()
             dataStream.Close()
             resp.Close()
+            End Using
+            End Using
+            End Using
             Return True
         Catch e As Exception
             dataLine = e.Message
@@ -67,18 +70,20 @@ Public Class PostData
             ' The request stream is closed before the response is read.
             dataStream.Close()
 
-            Dim resp As HttpWebResponse = req.GetResponse()
+            Using resp As HttpWebResponse = req.GetResponse()
             status = resp.StatusDescription
 
             dataStream = resp.GetResponseStream()
 
-            Dim reader As New StreamReader(dataStream)
+            Using reader As New StreamReader(dataStream)
 
             dataLine = reader.ReadToEnd()
 
             reader.Close()
             dataStream.Close()
             resp.Close()
+            End Using
+            End Using
             Return True
         Catch e As Exception
             dataLine = e.Message
