@@ -258,7 +258,11 @@ j3:
         ' auto-property carries none.
         If CurrentProject IsNot Nothing AndAlso CurrentProject.IsVS2015OrGreater AndAlso _
             ApplicationSettings.UseRoslyn AndAlso HasDefaultValue() Then
-            s.Append(" = " & DefaultValue.ToTargetLanguage("") & ";")
+            If DefaultValue IsNot Nothing Then
+                s.Append(" = " & DefaultValue.ToTargetLanguage("") & ";")
+            Else
+                s.Append(" = " & InitialValueToTargetLanguage() & ";")
+            End If
         End If
 
         Return s.ToString
@@ -360,6 +364,8 @@ j3:
 
         If DefaultValue IsNot Nothing Then
             s.Append(DefaultValue.ToTargetLanguage("") & ";")
+        Else
+            s.Append(InitialValueToTargetLanguage() & ";")
         End If
 
         s.Append(vbCrLf)
