@@ -130,7 +130,7 @@ Public NotInheritable Class PropertySetLine
 
         p.ForceSharedIfInModule()
 
-        Dim modifiersText As String = p.Modifiers.ToTargetLanguage("")
+        Dim modifiersText As String = If(p.Modifiers IsNot Nothing, p.Modifiers.ToTargetLanguage(""), "")
         Dim s As New System.Text.StringBuilder
 
         If modifiersText <> "" Then
