@@ -33,10 +33,11 @@ Public NotInheritable Class ReDimVariable
     End Function
 
     ''' <summary>
-    ''' The owning ReDim line is found through the name token's logical line.
+    ''' The owning ReDim line is found through the target's logical line, so it is found also when
+    ''' Name is Nothing.
     ''' </summary>
     Public Function ReDimLine() As ReDimLine
-        Return CType(Name.LogicalLine, ReDimLine)
+        Return CType(ReDimObject.LogicalLine, ReDimLine)
     End Function
 
     ''' <summary>
@@ -45,7 +46,7 @@ Public NotInheritable Class ReDimVariable
     ''' </summary>
     Public Overrides Function ToTargetLanguage(Optional qualifier As String = "") As String
         Dim s1 As String
-        If IsNothing(Name.Definition) Then
+        If IsNothing(Name()) OrElse IsNothing(Name.Definition) Then
             s1 = TargetObjectClass
         Else
             Dim t As IIdentifierDefinition = Name.Definition.Type
