@@ -18,6 +18,9 @@ Public NotInheritable Class ReDimVariableCollection
             Dim nextStart As Integer = currentStart + 1
             While currentStart < endIndex
                 Dim currentEnd As Integer = 0
+                While nextStart < endIndex AndAlso Not line.Token(nextStart).IsLeftParenToken
+                    nextStart = nextStart + 1
+                End While
 ResetWhile:
                 ' Walks consecutive paren groups so that in "a(1)(2)" the bounds are the final
                 ' "(2)".
