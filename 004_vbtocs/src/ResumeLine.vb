@@ -27,7 +27,7 @@ Public NotInheritable Class ResumeLine
         End If
 
         Label = New LabelIdentifierToken(Me.SecondLogicalToken)
-        Return False
+        Return True
     End Function
 
     Public Overrides Function IsResumeLine() As Boolean
