@@ -368,7 +368,7 @@ Public MustInherit Class RoutineLineAbstract
             End If
 
             Dim i As Integer = 2
-            While TempVarNames.ContainsKey(fixedTempVariableName & i.ToString())
+            While TempVarNames.ContainsKey(fixedTempVariableName & i.ToString()) OrElse Identifiers().ContainsIdentifier(fixedTempVariableName & i.ToString())
                 i += 1
             End While
 
@@ -775,7 +775,7 @@ NextGL:
         Dim ehLabels As New ArrayList
         For Each ehr As ErrorHandlerLineRange In ErrorHandlerLineRanges
             For Each gl As GotoLine In ehr.GotoLines
-                ehLabels.Add(gl.LabelLine)
+                If gl.LabelLine IsNot Nothing Then ehLabels.Add(gl.LabelLine)
             Next
             For Each rl As ResumeLine In ehr.ResumeLines
                 If rl.LabelLine IsNot Nothing Then ehLabels.Add(rl.LabelLine)
