@@ -55,7 +55,7 @@ Public NotInheritable Class SameNamedIdentifierTokenCollection
 
             ' Only the last term of a dotted name is matched by its calling arguments. Earlier
             ' terms fall through to the prefix matching below.
-            If term.IsLastTerm Then
+            If term.IsLastTerm AndAlso term.Token.IsIdentifierReferenceToken Then
                 If term.Token.IsIdentifierReferenceToken Then
                     If term.Token.PrevLogicalToken IsNot Nothing AndAlso term.Token.PrevLogicalToken.IsAddressOfToken Then
                         ' Certainly the only member if this is being pointed to by &.
