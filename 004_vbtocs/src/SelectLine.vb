@@ -97,7 +97,7 @@ Public NotInheritable Class SelectLine
 
         ' Determine the expression type:
         Select Case Expression.TypeToTargetType
-            Case "int", "char", "string", "long", "ulong", "ushort", "int16", "int32", "int64", "unt16", "unt32", "unt64", "short", _
+            Case "int", "uint", "char", "string", "long", "ulong", "ushort", "int16", "int32", "int64", "uint16", "uint32", "uint64", "short", _
                 "System.Int32", "System.Int16", "System.Int64", "System.UInt32", "System.UInt16", "System.UInt64"
                 Return True      ' I think they're all compatible with the switch statement.
             Case Else
