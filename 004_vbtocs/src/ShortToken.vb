@@ -13,7 +13,7 @@ Public NotInheritable Class ShortToken
     End Function
     Public Overrides ReadOnly Property Keyword() As String
         Get
-            Return "Short Short"
+            Return "Short"
         End Get
     End Property
 End Class
