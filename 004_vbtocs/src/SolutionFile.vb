@@ -13,8 +13,8 @@ Public NotInheritable Class SolutionFile
         ReadFile()
     End Sub
     Public Sub ReadFile()
-        ' Any failure is swallowed. Lines or ProjectDefinitions can then stay Nothing, and a later
-        ' For Each over them throws.
+        ' Any failure is swallowed. Lines or ProjectDefinitions that were not yet set are then left
+        ' as empty lists, so a later For Each over them still runs.
         Try
             Me.Lines = ReadFileToLines(Me.FileName, False, "")
             ProjectDefinitions = New ArrayList
@@ -26,6 +26,8 @@ Public NotInheritable Class SolutionFile
                 End If
             Next
         Catch e As Exception
+            If Me.Lines Is Nothing Then Me.Lines = New ArrayList
+            If ProjectDefinitions Is Nothing Then ProjectDefinitions = New ArrayList
         End Try
     End Sub
     Public Property FileName() As String
