@@ -47,13 +47,13 @@ Public Class SplitFunction : Inherits BuiltInStatement
                 cnstChar = "'""'"
             End If
         ElseIf delim.ContentsCount = 1 AndAlso delim.Token(0).IsVbCrLfToken Then
-            ' vbCrLf becomes '\n', so the split happens on the line feed only.
-            cnstChar = "'\n'"
+            ' vbCrLf becomes the two-character string "\r\n", so the split happens on the whole pair.
+            cnstChar = "new string[] { ""\r\n"" }, System.StringSplitOptions.None"
         End If
 
         If cnstChar = "" Then
-            ' Any other delimiter is converted and only its first character is used.
-            cnstChar = delim.ToTargetLanguage & ".ToCharArray()[0]"
+            ' Any other delimiter is converted and used as a whole string.
+            cnstChar = "new string[] { " & delim.ToTargetLanguage & " }, System.StringSplitOptions.None"
         End If
 
         Dim newStr As String = CallingArgument(0).ToTargetLanguage
