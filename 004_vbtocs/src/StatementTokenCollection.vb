@@ -449,9 +449,9 @@ Public Class StatementTokenCollection
 								Dim argumentsEnd As RightParenToken = CType(thisToken.NextLogicalToken, LeftParenToken).MatchingRightParenToken
 								If argumentsEnd IsNot Nothing Then
 									Dim referencedTypeName As String = CType(referencedDefinition.Type, IVBConverterObject).ToTargetLanguage
-									' A non-array variable indexed with one argument takes the
-									' element type from its generic arguments.
-									If Me.Token(1).IsLeftParenToken AndAlso verboseType IsNot Nothing AndAlso leadingToken.CallingArguments.ContentsCount = 1 AndAlso typeID.IsVariableNameToken AndAlso CType(typeID, VariableNameToken).IsArray = False Then
+									' The leading non-array variable indexed with one argument takes
+									' the element type from its generic arguments.
+									If thisToken Is leadingToken AndAlso Me.Token(1).IsLeftParenToken AndAlso verboseType IsNot Nothing AndAlso leadingToken.CallingArguments.ContentsCount = 1 AndAlso typeID.IsVariableNameToken AndAlso CType(typeID, VariableNameToken).IsArray = False Then
 										referencedTypeName = verboseType.FullName
 									End If
 									numericType = BiggestNumericType(numericType, referencedTypeName)
