@@ -104,7 +104,7 @@ Public Structure StringReplacement
     End Function
 
     Public Function IsVBReplacement() As Boolean
-        If VbCs.ToUpper Like "VB*" Then
+        If If(VbCs, "").ToUpper Like "VB*" Then
             Return True
         Else
             Return False
