@@ -1119,6 +1119,9 @@ Public NotInheritable Class PhysicalLine
         If Not CurrentProject Is Nothing AndAlso CurrentProject.IsVS2015OrGreater AndAlso u.PhysicalLinePos = 0 AndAlso
             Not PreviousLine() Is Nothing AndAlso PreviousLine.HasMultiLineString Then
             u.IsMultiLine = True
+            ' The C# form was built when the constructor set Value; setting it again rebuilds it
+            ' for a multi-line literal.
+            u.Value = tokenText
         End If
 
         logicalLine.AddTokenType(TokenTypes.STRING_TOKEN)

@@ -52,8 +52,9 @@ Public Class StringToken
     Private Sub StoreTargetLanguageString()
         Dim s As String
         ' Backslashes are doubled before quotes become \", or the new escape would be doubled too.
-        ' Example: VB a\b""c becomes C# "a\\b\"c".
-        If InStr(Value,"\") > 0 Then
+        ' Example: VB a\b""c becomes C# "a\\b\"c". A multi-line literal in a VS2015-or-later project
+        ' becomes @-verbatim and keeps its backslashes single.
+        If (InStr(Value,"\") > 0) AndAlso (((CurrentProject Is Nothing) OrElse (Not CurrentProject.IsVS2015OrGreater)) OrElse (Not IsMultiLine)) Then
             s = Replace(Value,"\","\\")
         Else
             s = Value
@@ -122,7 +123,7 @@ Public Class StringToken
                                     End If
                                     ' Also accepts s.ToCharArray()(i): two paren groups after a
                                     ' name ending in .ToCharArray, in any case.
-                                    If leftParen.PrevLogicalToken IsNot Nothing Then
+                                    If (leftParen IsNot Nothing) AndAlso (leftParen.PrevLogicalToken IsNot Nothing) Then
                                         If leftParen.PrevLogicalToken.IsRightParenToken Then
                                             T = leftParen.PrevLogicalToken
                                             If T.PrevLogicalToken IsNot Nothing Then
