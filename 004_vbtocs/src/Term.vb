@@ -532,6 +532,7 @@ Public NotInheritable Class Term
         End If
 
 DontAddParens_NotSet:
+        _AddParens = False
         _AddParensReturnValue = False
         _AddParensSet = True
         Return False
