@@ -10,7 +10,8 @@ Public NotInheritable Class TermCollection
     Public Contents As Term() = {}
     Private Brackets() As Char = {"["c, "]"c}
     ''' <summary>
-    ''' Shared cache of split term arrays, keyed by the raw identifier text. The default Hashtable
+    ''' Shared cache of split term arrays, keyed by the raw identifier text, with a "global::" prefix
+    ''' when a leading Global segment may be stripped for the token's project. The default Hashtable
     ''' compares keys case-sensitively, so "Foo.Bar" and "foo.bar" are split and stored separately.
     ''' </summary>
     Public Shared TermArray As New Hashtable()
@@ -66,14 +67,22 @@ Public NotInheritable Class TermCollection
         End If
 
         Dim allTerms() As String
+        Dim globalAllowed As Boolean = Not token Is Nothing AndAlso Not token.Project Is Nothing AndAlso token.Project.IsNotVS2003
+        Dim cacheKey As String = identifier
+        If globalAllowed Then cacheKey = "global::" & identifier
 
         ' A cache hit skips splitting, but IsGlobal still has to be worked out from the text for
         ' this token's project.
-        If (Not identifier Is Nothing) AndAlso TermArray.ContainsKey(identifier) Then
-            allTerms = TermArray(identifier)
+        If (Not identifier Is Nothing) AndAlso TermArray.ContainsKey(cacheKey) Then
+            allTerms = TermArray(cacheKey)
 
-            If String.Compare(identifier, 0, "GLOBAL.", 0, 7, StringComparison.CurrentCultureIgnoreCase) = 0 AndAlso Not token Is Nothing AndAlso Not token.Project Is Nothing AndAlso token.Project.IsNotVS2003 Then
-                IsGlobal = True
+            Dim cachedCleaned As String = Trim(Replace(Replace(identifier, "[", ""), "]", ""))
+            If globalAllowed AndAlso Split(cachedCleaned, ".")(0).ToUpper = "GLOBAL" Then
+                If Mid(cachedCleaned, 8).Length > 0 Then
+                    IsGlobal = True
+                Else
+                    IsSpecialName = False
+                End If
             End If
         Else
             Dim identifierCleaned As String = ""
@@ -116,7 +125,7 @@ Public NotInheritable Class TermCollection
             Next i
 
             ' Add throws on a duplicate key. It is only reached when ContainsKey returned False.
-            TermArray.Add(identifier, allTerms)
+            TermArray.Add(cacheKey, allTerms)
         End If
 
         Dim k As Integer = 0
