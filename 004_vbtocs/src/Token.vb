@@ -935,7 +935,7 @@ Public MustInherit Class Token
     Public Function TypeToTargetType(Optional ByRef isGuess As Boolean = False) As String
         Try
             Dim stc As New StatementTokenCollection(Me.LogicalLine.Tokens, Me.LogicalLineIndex, Me.LogicalLineIndex)
-            Return stc.TypeToTargetType(False)
+            Return stc.TypeToTargetType(isGuess)
         Catch ex As Exception
             HandleException(ex)
             Return ""
