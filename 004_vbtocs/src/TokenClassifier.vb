@@ -524,13 +524,13 @@ Public NotInheritable Class TokenClassifier
             If ((Not CurrentProject Is Nothing) AndAlso CurrentProject.IsVS2008OrGreater) Then
               Dim prevLogicalToken As Token = u.PrevLogicalToken
               ' Function starts a lambda when it follows '(', ',' or '=', or when it follows an
-              ' Async that itself follows one of these. Examples: "xs.Select(Function(x) x * 2)"
+              ' Async or Iterator that itself follows one of these. Examples: "xs.Select(Function(x) x * 2)"
               ' and "f = Async Function() ...". Any other Function is a declaration.
               If (prevLogicalToken IsNot Nothing) AndAlso
                   ((prevLogicalToken.IsLeftParenToken) OrElse
                     (prevLogicalToken.IsCommaToken) OrElse
                     (prevLogicalToken.IsEqualsToken) OrElse
-                    ((prevLogicalToken.IsAsyncToken) AndAlso
+                    ((prevLogicalToken.IsAsyncToken OrElse (prevLogicalToken.Value.ToUpper = "ITERATOR")) AndAlso
                      (prevLogicalToken.PrevLogicalToken IsNot Nothing) AndAlso
                      ((prevLogicalToken.PrevLogicalToken.IsLeftParenToken) OrElse
                       (prevLogicalToken.PrevLogicalToken.IsCommaToken) OrElse
@@ -1564,15 +1564,15 @@ Public NotInheritable Class TokenClassifier
   End Function
 
   ''' <summary>
-  ''' The Shared prevToken is an UndefinedToken, so its raw "DIM" text is compared. The typed checks
-  ''' cover tokens that were already classified.
+  ''' The Shared prevToken is an UndefinedToken, so its raw "DIM", "PUBLIC", "PRIVATE" or "PROTECTED"
+  ''' text is compared. The typed checks cover tokens that were already classified.
   ''' </summary>
   Private Shared Function PrevTokenIsVariableDeclaration(prevToken As Token) As Boolean
     If (prevToken Is Nothing) Then
       Return False
     End If
     If ((prevToken.IsUndefinedToken) AndAlso
-        (prevToken.Value.ToUpper = "DIM")) Then
+        (Array.IndexOf(New String() {"DIM", "PUBLIC", "PRIVATE", "PROTECTED"}, prevToken.Value.ToUpper) >= 0)) Then
       Return True
     End If
     If ((prevToken.IsDimToken) OrElse (prevToken.IsPublicToken) OrElse (prevToken.IsPrivateToken) OrElse (prevToken.IsProtectedToken)) Then
