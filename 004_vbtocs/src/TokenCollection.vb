@@ -2126,7 +2126,7 @@ Handle_LinqExpression:
     ''' steps past it.
     ''' </summary>
     Private Function ProcessNotAndNothing(ByVal t As Token, ByVal s As System.Text.StringBuilder, ByRef i As Integer, ByVal manualStringsBefore As String(), ByVal manualStringsAfter As String(), ByVal nextLogicalToken As Token) As Boolean
-        If (Me.IsIsNotToken) Then
+        If (t.IsNotToken) Then
             If (ApplicationSettings.ConvertIsNothing AndAlso t.IsNotIsNothingFunctionPattern) Then
                 s.Append(manualStringsBefore(i))
                 s.Append(t.NextLogicalToken.NextLogicalToken.NextLogicalToken.ToTargetLanguage + " != null")
@@ -2368,7 +2368,7 @@ Handle_LinqExpression:
             Dim tempTokenCollection As TokenCollection = New TokenCollection(DirectCast(Me.LogicalLine().Tokens, TokenCollection), t.LogicalLineIndex, t2.LogicalLineIndex - 1)
             If (t2.IsEqualsToken) Then
                 s.Append(manualStringsBefore(i))
-                s.Append("string.IsNullOrEmpty(" + t.ToTargetLanguage() + ")")
+                s.Append("string.IsNullOrEmpty(" + tempTokenCollection.ToTargetLanguage() + ")")
                 If i + 2 <= Me.ContentsCount - 1 Then
                     s.Append(manualStringsAfter(i + 2))
                 End If
