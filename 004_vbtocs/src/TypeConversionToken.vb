@@ -14,6 +14,7 @@ Public MustInherit Class TypeConversionToken
             If m_Statement Is Nothing Then
                 Dim s As New TypeConversionStatement
                 s.Match(LogicalLine.Tokens, LogicalLineIndex)
+                m_Statement = s
             End If
             Return m_Statement
         End Get
