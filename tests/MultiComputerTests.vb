@@ -89,4 +89,19 @@ Public Class MultiComputerTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub EditingAComputerWhoseNameIsRetypedChangesThatComputerAndNoOther()
+        ListOfTwoProjectsOnTheServer()
+        ExecSql("insert into mccmachine (machine, nbrprocesses, password, username, enabled) select 'PC1', 2, '', '', 1")
+        ExecSql("insert into mccmachine (machine, nbrprocesses, password, username, enabled) select 'PC2', 3, '', '', 1")
+        Using frm As New frmAddEditComputer With {.ComputerName = "PC1"}
+            frm.Show()
+            frm.Controls.Find("txtComputer", True)(0).Text = "PC2"
+            CType(frm.Controls.Find("udProcesses", True)(0), NumericUpDown).Value = 5
+            CType(frm.Controls.Find("btnOk", True)(0), Button).PerformClick()
+        End Using
+        Assert.Equal(5, ExecSqlReturnFirstInt("select nbrprocesses from mccmachine where machine = 'PC1'"))
+        Assert.Equal(3, ExecSqlReturnFirstInt("select nbrprocesses from mccmachine where machine = 'PC2'"))
+    End Sub
+
 End Class
