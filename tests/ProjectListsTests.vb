@@ -288,6 +288,27 @@ Public Class ProjectListsTests
     End Sub
 
     <Fact>
+    Public Sub AnErrorTextOfAListShowsOnlyTheErrorsThatStartWithItUnderItsNumber()
+        StartupTests.UseTempSettings(registered:=False, expired:=False)
+        InitializeDllData()
+        Dim groupId As Integer = GetOrInsertProjectGroupNamed("C# errors")
+        Dim a As Integer = InsertProjectGroupProject(groupId, "c:\src\A\A.vbproj")
+        Dim b As Integer = InsertProjectGroupProject(groupId, "c:\src\B\B.vbproj")
+        ExecSql("UPDATE Project SET VSVersion = '2010', VBLinesOfCode = 10")
+        Dim text As String = "The name 'my_total' does not exist in the current context"
+        InsertCompilerError(a, 0, 0, 1, 5, "CS0103", text, "A.cs", False, 3, 3, "x = my_total", "", "", 0, 0, 0)
+        InsertCompilerError(b, 0, 0, 1, 5, "CS0103", Replace(text, "my_total", "myXtotal"), "B.cs", False, 3, 3, "x = myXtotal", "", "", 0, 0, 0)
+        InsertCompilerError(b, 0, 0, 1, 5, "CS1061", "In B: " & text, "B.cs", False, 4, 4, "y = my_total", "", "", 0, 0, 0)
+        Dim f As New frmCompilerErrorTextForGroup(groupId)
+        f.Show()
+        CType(Member(f, "lvErrorText"), ListView).Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = text).Selected = True
+        Dim rows As ListViewItem() = CType(Member(f, "lvErrors"), ListView).Items.Cast(Of ListViewItem).ToArray
+        Assert.Empty(Errors)
+        Assert.Equal({"x = my_total"}, rows.Select(Function(r) r.SubItems(3).Text))
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub TheCommandLineOpensTheListAndConvertsItWithoutAClick()
         Dim root As String = MakeProjects(StartupTests.UseTempSettings(registered:=False, expired:=False))
         modStartup.StartProgram({"OPEN:Nightly", "CONVERT_ALL"})
