@@ -19,4 +19,38 @@ Public Class UiChecksTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub CheckingScreen_KeepsConvertOffWhenACriticalProblemIsFound()
+        StartupTests.UseTempSettings(registered:=False, expired:=False)
+        ModOleDb.OpenDatabase()
+        ApplicationSettings.AfterCheckingForProblemsAction = AfterCheckingActionType.Prompt_For_Review
+        Dim projectId As Integer = InsertOrFindProject("c:\src\A\A.vbproj", VisualStudioVersionEnum.VS2010)
+        Dim frm As New frmCheckingStatus(projectId, "c:\src\A\A.vbproj")
+        Try
+            frm.Show()
+            frm.CheckCodeEventHandler(ConversionEventType.ConversionProblem, ProblemTypes.No_VB_Files_in_Project, Nothing, "")
+            frm.CheckCodeEventHandler(ConversionEventType.DoneChecking, Nothing, Nothing, "")
+            Assert.False(frm.Controls.Find("btnConvert", True)(0).Enabled)
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CheckingScreen_ItsFirstAfterCheckingChoiceSavesPromptForReview()
+        StartupTests.UseTempSettings(registered:=False, expired:=False)
+        ModOleDb.OpenDatabase()
+        ApplicationSettings.AfterCheckingForProblemsAction = AfterCheckingActionType.Automatically_Review_Problems
+        Dim projectId As Integer = InsertOrFindProject("c:\src\A\A.vbproj", VisualStudioVersionEnum.VS2010)
+        Dim frm As New frmCheckingStatus(projectId, "c:\src\A\A.vbproj")
+        Try
+            frm.Show()
+            CType(frm.Controls.Find("cboAfterChecking", True)(0), Windows.Forms.ComboBox).SelectedIndex = 0
+            Assert.Equal(AfterCheckingActionType.Prompt_For_Review, ApplicationSettings.AfterCheckingForProblemsAction)
+        Finally
+            frm.Close()
+            ApplicationSettings.AfterCheckingForProblemsAction = AfterCheckingActionType.Prompt_For_Review
+        End Try
+    End Sub
+
 End Class
