@@ -337,4 +337,84 @@ Public Class ProjectListsTests
         main.Close()
     End Sub
 
+    <Fact>
+    Public Sub ClosingTheStatusFilterWithTheCloseBoxAfterAVersionFilterLeavesTheListAsItWas()
+        Dim root As String = MakeProjects(StartupTests.UseTempSettings(registered:=False, expired:=False))
+        InitializeDllData()
+        Dim list As frmMultipleProjects = NewList("Close box")
+        CType(Member(list, "fbdProjects"), FolderBrowserDialog).SelectedPath = root
+        AnswerNextDialog("OK")
+        Run(list, "AddProjectsInFolderRecursively")
+        AnswerNextDialog("OK", Sub(f) CType(AllControls(f).OfType(Of CheckedListBox).First, CheckedListBox).SetItemChecked(0, True))
+        Run(list, "FilterByVSVersion")
+        Assert.Equal(3, Paths(list).Count)
+
+        Using closeBox As New Timer With {.Interval = 100}
+            AddHandler closeBox.Tick, Sub()
+                                          Dim f As frmFilterColumn = Application.OpenForms.OfType(Of frmFilterColumn).FirstOrDefault
+                                          If f Is Nothing Then Return
+                                          closeBox.Stop()
+                                          f.Close()
+                                      End Sub
+            closeBox.Start()
+            Run(list, "FilterByConversionStatus")
+        End Using
+        Assert.Equal(3, Paths(list).Count)
+        list.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RenamingOrSavingAListAsItsOwnNameKeepsItsProjects()
+        Dim list As frmMultipleProjects = ListWithProjectA("Kept")
+        Dim groupId As Integer = GetProjectGroupNamed("Kept")
+        ' The name box gets the list's own name; an overwrite question, if any, is answered Yes.
+        Using answer As New Timer With {.Interval = 100}
+            AddHandler answer.Tick, Sub()
+                                        Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso f.Text <> "LorneRex Error")
+                                        If box Is Nothing Then Return
+                                        For Each t As TextBox In AllControls(box).OfType(Of TextBox)
+                                            t.Text = "Kept"
+                                        Next
+                                        AllControls(box).OfType(Of Button).First(Function(b) b.Text = "OK" OrElse b.Text = "Yes").PerformClick()
+                                    End Sub
+            answer.Start()
+            Run(list, "RenameProjectList")
+            Assert.Equal(groupId, GetProjectGroupNamed("Kept"))
+            Assert.Equal(1, ExecSqlReturnFirstInt("SELECT count(*) FROM ProjectGroupProject WHERE ProjectGroupId=" & GetProjectGroupNamed("Kept")))
+            Run(list, "SaveProjectListAs")
+            Assert.Equal(1, ExecSqlReturnFirstInt("SELECT count(*) FROM ProjectGroupProject WHERE ProjectGroupId=" & GetProjectGroupNamed("Kept")))
+        End Using
+        Assert.Empty(Errors)
+        list.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FindAndReplaceInProjectPathsTakesAnUnderscoreLiterally()
+        Dim dir As String = StartupTests.UseTempSettings(registered:=False, expired:=False)
+        InitializeDllData()
+        Dim groupId As Integer = GetOrInsertProjectGroupNamed("Paths")
+        Dim matching As String = Path.Combine(dir, "my_app", "X.vbproj")
+        Dim other As String = Path.Combine(dir, "myxapp", "Y.vbproj")
+        InsertProjectGroupProject(groupId, matching)
+        InsertProjectGroupProject(groupId, other)
+        Dim f As New frmFindReplaceProjectPath
+        f.Show()
+        CType(AllControls(f).First(Function(c) c.Name = "txtSearchFor"), TextBox).Text = "my_app"
+        CType(AllControls(f).First(Function(c) c.Name = "txtReplaceWith"), TextBox).Text = "our_app"
+        ' The confirmation is answered Yes and the closing message OK.
+        Using answer As New Timer With {.Interval = 100}
+            AddHandler answer.Tick, Sub()
+                                        Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(b) b.Modal AndAlso b.Visible AndAlso b.Text <> "LorneRex Error")
+                                        If box Is Nothing Then Return
+                                        AllControls(box).OfType(Of Button).First(Function(b) b.Text = "Yes" OrElse b.Text = "OK").PerformClick()
+                                    End Sub
+            answer.Start()
+            CType(AllControls(f).First(Function(c) c.Name = "btnReplace"), Button).PerformClick()
+        End Using
+        Assert.Equal("1", CType(AllControls(f).First(Function(c) c.Name = "lblProjectsUpdated"), Label).Text)
+        Assert.NotEqual(0, ModDatabaseCommon.FindProject(Path.Combine(dir, "our_app", "X.vbproj")))
+        Assert.NotEqual(0, ModDatabaseCommon.FindProject(other))
+        f.Close()
+    End Sub
+
 End Class
