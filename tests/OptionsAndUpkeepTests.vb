@@ -154,6 +154,19 @@ Public Class OptionsAndUpkeepTests
     End Sub
 
     <Fact>
+    Public Sub ADatabaseMoveThatFailsToCopyKeepsTheDatabaseWhereItWas()
+        InsertOrFindProject(Path.Combine(m_Folder, "A.vbproj"), VisualStudioVersionEnum.VS2010)
+        Dim move As New frmMoveDatabaseFile
+        move.Show()
+        ' The target folder does not exist, so the copy fails.
+        Find(Of TextBox)(move, "txtTo").Text = Path.Combine(m_Folder, "missing", "vbtocs2.mdb")
+        ClosingWindows(Sub() Find(Of Button)(move, "btnCopy").PerformClick())
+        move.Close()
+        Assert.Equal(m_Folder, ApplicationSettings.DatabaseLocation)
+        Assert.Equal(1L, ExecSqlReturnFirstRow("SELECT count(*) FROM Project")(0))
+    End Sub
+
+    <Fact>
     Public Sub InvalidRegistrationCodeIsRefusedAndTheProgramStaysATrial()
         Dim frm As New frmEnterRegistrationCode
         frm.Show()
