@@ -53,4 +53,21 @@ Public Class UiChecksTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SnippetConverter_CodeLoadedFromTheClipboardStaysWhenThePaneIsClicked()
+        StartupTests.UseTempSettings(registered:=False, expired:=False)
+        Dim code As String = "Public Class A" & vbCrLf & "End Class"
+        System.Windows.Forms.Clipboard.SetText(code)
+        Dim frm As New frmSnippetConverter
+        Try
+            frm.Show()
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+            frm.GetType.GetMethod("ClipboardToolStripMenuItem_Click", flags).Invoke(frm, {frm, EventArgs.Empty})
+            frm.GetType.GetMethod("seVb_Click", flags).Invoke(frm, {frm, EventArgs.Empty})
+            Assert.Equal(code, frm.GetType.GetProperty("seVb", flags).GetValue(frm).Text)
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
 End Class
