@@ -78,4 +78,59 @@ Public Class Watcher
     End Sub
 End Class", "Watcher"))
     End Sub
+
+    <Fact>
+    Public Sub ADoubleQuoteCharLiteralStaysOneChar()
+        Assert.Equal("""", ConvertAndRun("Public Class Quote
+    Public Shared Function Run() As String
+        Dim q As Char = """"""""c
+        Return q.ToString()
+    End Function
+End Class", "Quote"))
+    End Sub
+
+    <Fact>
+    Public Sub MultiplyAndDivideAssignmentsToANumericStringKeepTheirOperator()
+        Assert.Equal("18,4", ConvertAndRun("Public Class Numbers
+    Public Shared Function Run() As String
+        Dim s As String = ""6""
+        s *= 3
+        Dim t As String = ""8""
+        t /= 2
+        Return s & "","" & t
+    End Function
+End Class", "Numbers"))
+    End Sub
+
+    <Fact>
+    Public Sub CTypeOfAStringToAnEnumParsesIt()
+        Assert.Equal("Blue", ConvertAndRun("Public Class Paint
+    Public Enum Color
+        Red
+        Green
+        Blue
+    End Enum
+
+    Public Shared Function Run() As String
+        Dim s As String = ""2""
+        Dim c As Color = CType(s, Color)
+        Return c.ToString()
+    End Function
+End Class", "Paint"))
+    End Sub
+
+    <Fact>
+    Public Sub AddressOfAssignedToAGenericDelegateVariableCallsTheMethod()
+        Assert.Equal("6", ConvertAndRun("Public Class Doubler
+    Public Shared Function Twice(ByVal x As Integer) As Integer
+        Return x * 2
+    End Function
+
+    Public Shared Function Run() As String
+        Dim f As Converter(Of Integer, Integer)
+        f = AddressOf Twice
+        Return f(3).ToString()
+    End Function
+End Class", "Doubler"))
+    End Sub
 End Class
