@@ -129,7 +129,7 @@ End Class", "Paint"))
     Public Shared Function Run() As String
         Dim f As Converter(Of Integer, Integer)
         f = AddressOf Twice
-        Return f(3).ToString()
+        Return f.Invoke(3).ToString()
     End Function
 End Class", "Doubler"))
     End Sub
