@@ -120,4 +120,79 @@ Public Class CompilerErrorsTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A converted file of the given C# lines in a project of its own, compiled once by mcs.
+    ''' </summary>
+    Private Function CompiledProject(lines As String()) As VBProjectFile
+        Dim vbPath As String = Path.Combine(m_Folder, "Form1.vb")
+        File.WriteAllText(vbPath, "Class A" & vbCrLf & "End Class" & vbCrLf)
+        Dim p As New VBProjectFile()
+        p.Directory = m_Folder & Path.DirectorySeparatorChar
+        p.TargetDirectory = Path.Combine(m_Folder, "CS") & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(p.TargetDirectory)
+        ModMain.CurrentProject = p
+        Dim f As New VBFile(vbPath, p)
+        p.VbFiles.Add("FORM1.VB", f)
+        f.TargetLines = New TargetLineCollection
+        For Each s As String In lines
+            f.TargetLines.Add(s)
+        Next
+        f.TargetLines.SetPrevNext()
+        f.RewriteTargetLines()
+        p.Compiler = New TargetLanguageCompiler(p)
+        p.Compiler.CompileProject()
+        Return p
+    End Function
+
+    <Fact>
+    Public Sub DuplicateCaseLabelHasItsWholeSectionCommentedOut()
+        ApplicationSettings.DatabaseLocation = m_Folder & Path.DirectorySeparatorChar
+        ApplicationSettings.IsSqlServer = False
+        Assert.True(OpenDatabase())
+        Try
+            Dim p As VBProjectFile = CompiledProject({"class A {", "    int F(int x) {", "        int s = 0;", "        switch (x) {",
+                "            case 1:", "                s = 1;", "                break;",
+                "            case 1:", "                s = 2;", "                break;",
+                "            case 2:", "                s = 3;", "                break;",
+                "        }", "        return s;", "    }", "}"})
+            Dim dup As CSharpCompilerError = p.CompilerErrors.Contents(0)
+            Assert.IsType(Of CompilerErrorCS0152)(dup)
+            Assert.True(dup.Fix())
+            Dim f As VBFile = dup.VBFile
+            Assert.Equal({"            case 1:", "                s = 1;", "                break;",
+                          "//            case 1:", "//                s = 2;", "//                break;",
+                          "            case 2:"},
+                         Enumerable.Range(4, 7).Select(Function(i) CType(f.TargetLines(i), TargetLine).Text).ToArray())
+        Finally
+            ModMain.CurrentProject = Nothing
+            CloseDatabase()
+            ApplicationSettings.DatabaseLocation = ""
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OverflowingCastWithNoSpaceIsWrappedInUnchecked()
+        ApplicationSettings.DatabaseLocation = m_Folder & Path.DirectorySeparatorChar
+        ApplicationSettings.IsSqlServer = False
+        Assert.True(OpenDatabase())
+        Try
+            Dim p As VBProjectFile = CompiledProject({"class A {", "    short F() {", "        short s = (short)70000;", "        return s;", "    }", "}"})
+            Dim mcsError As CSharpCompilerError = p.CompilerErrors.Contents(0)
+            Assert.IsType(Of CompilerErrorCS0221)(mcsError)
+            Dim line As TargetLine = mcsError.TargetLine
+            ' csc puts the column on the cast's "(" (19), older compilers just after it (20).
+            Dim onParen As New CompilerErrorCS0221(New CompilerError(mcsError.CompilerError.FileName, 3, 19, "CS0221", mcsError.ErrorText), p)
+            Assert.True(onParen.Fix())
+            Assert.Equal("        short s = unchecked((short)70000);", line.Text)
+            line.Text = "        short s = (short)70000;"
+            Dim afterParen As New CompilerErrorCS0221(New CompilerError(mcsError.CompilerError.FileName, 3, 20, "CS0221", mcsError.ErrorText), p)
+            Assert.True(afterParen.Fix())
+            Assert.Equal("        short s =  unchecked((short)70000);", line.Text)
+        Finally
+            ModMain.CurrentProject = Nothing
+            CloseDatabase()
+            ApplicationSettings.DatabaseLocation = ""
+        End Try
+    End Sub
+
 End Class
