@@ -133,4 +133,18 @@ End Class", "Paint"))
     End Function
 End Class", "Doubler"))
     End Sub
+
+    <Fact>
+    Public Sub EnumMemberWithAllBitsSetIsTheNegativeInt()
+        Assert.Equal("-1", ConvertAndRun("Public Enum Mask
+    None = 0
+    All = &HFFFFFFFF
+End Enum
+
+Public Class Masks
+    Public Shared Function Run() As String
+        Return CInt(Mask.All).ToString()
+    End Function
+End Class", "Masks"))
+    End Sub
 End Class
