@@ -147,4 +147,20 @@ Public Class Masks
     End Function
 End Class", "Masks"))
     End Sub
+
+    <Fact>
+    Public Sub DateLiteralKeepsItsMonthAndDayOnADayFirstMachine()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Assert.Equal("1/2", ConvertAndRun("Public Class Dates
+    Public Shared Function Run() As String
+        Dim d As Date = #1/2/2020#
+        Return d.Month & ""/"" & d.Day
+    End Function
+End Class", "Dates"))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
 End Class
