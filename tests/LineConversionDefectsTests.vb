@@ -163,4 +163,19 @@ End Class", "Dates"))
             Threading.Thread.CurrentThread.CurrentCulture = culture
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ConditionComparingTwoNamesKeepsTheComparison()
+        Assert.Equal("same", ConvertAndRun("#Const A = True
+#Const B = True
+Public Class Flags
+    Public Shared Function Run() As String
+#If A = B Then
+        Return ""same""
+#Else
+        Return ""other""
+#End If
+    End Function
+End Class", "Flags"))
+    End Sub
 End Class
