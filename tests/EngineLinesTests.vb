@@ -91,4 +91,21 @@ Public Class EngineLinesTests
         Assert.Contains(cs, Function(s) s.EndsWith(" b = 0b101;"))
     End Sub
 
+    <Fact>
+    Public Sub CustomAddHandlerWithoutByValKeepsItsParameterType()
+        Dim f = ParsedFile("Public Class Shop",
+                           "    Public Custom Event Sold As EventHandler",
+                           "        AddHandler(value As EventHandler)",
+                           "        End AddHandler",
+                           "        RemoveHandler(value As EventHandler)",
+                           "        End RemoveHandler",
+                           "        RaiseEvent(sender As Object, e As EventArgs)",
+                           "        End RaiseEvent",
+                           "    End Event",
+                           "End Class")
+        Dim add = CType(Line(f, "AddHandler(value As EventHandler)"), CustomAddRemoveHandlerLine)
+        Assert.False(add.IsInferredType)
+        Assert.Equal("EventHandler", add.TypeName.Value)
+    End Sub
+
 End Class
