@@ -178,4 +178,65 @@ Public Class Flags
     End Function
 End Class", "Flags"))
     End Sub
+
+    <Fact>
+    Public Sub InStrWithAShortStartAndAProductAfterItCountsAsTheVB()
+        Assert.Equal("3,5", ConvertAndRun("Public Class Finder
+    Public Shared Function Run() As String
+        Dim s As String = ""abcabc""
+        Dim start As Short = 3
+        Dim a As Integer = InStr(start, s, ""c"")
+        Dim b As Integer = InStr(s, ""c"") + 1 * 2
+        Return a & "","" & b
+    End Function
+End Class", "Finder"))
+    End Sub
+
+    <Fact>
+    Public Sub LeftWithACountPastTheEndGivesTheWholeString()
+        Assert.Equal("abc,ab", ConvertAndRun("Public Class Cutter
+    Public Shared Function Run() As String
+        Dim s As String = ""abc""
+        Return Left(s, 5) & "","" & Left(s, 2)
+    End Function
+End Class", "Cutter"))
+    End Sub
+
+    <Fact>
+    Public Sub VariantTypeParameterKeepsItsConstraint()
+        Assert.Equal("3", ConvertAndRun("Public Interface IRank(Of In T As IComparable)
+    Function Rank(ByVal x As T) As Integer
+End Interface
+
+Public Class Ranker
+    Implements IRank(Of String)
+
+    Public Function Rank(ByVal x As String) As Integer Implements IRank(Of String).Rank
+        Return x.Length
+    End Function
+
+    Public Shared Function Run() As String
+        Dim r As IRank(Of String) = New Ranker
+        Return r.Rank(""abc"").ToString()
+    End Function
+End Class", "Ranker"))
+    End Sub
+
+    <Fact>
+    Public Sub JoinOnTwoKeysAfterSkipMatchesBothKeys()
+        Assert.Equal("apple;avocado;", ConvertAndRun("Imports System.Linq
+
+Public Class Joiner
+    Public Shared Function Run() As String
+        Dim words As String() = {""apple"", ""avocado"", ""banana"", ""cherry""}
+        Dim lengths As Integer() = {5, 6, 7}
+        Dim q = From w In words Skip 0 Join n In lengths On w.Length Equals n And w.Substring(0, 1) Equals ""a"" Select w
+        Dim s As String = """"
+        For Each w In q
+            s = s & w & "";""
+        Next
+        Return s
+    End Function
+End Class", "Joiner"))
+    End Sub
 End Class
