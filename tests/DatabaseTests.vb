@@ -156,6 +156,20 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub ACompilerErrorCodeFirstMetInLowerCaseIsAddedOnce()
+        Dim typeId As Integer = 0
+        WithinAMinute(Sub() typeId = GetCompilerErrorTypeId("cs9998", False))
+        Assert.NotEqual(0, typeId)
+        Assert.Equal(1, CInt(ExecSqlReturnFirstRow("SELECT COUNT(*) FROM CompilerErrorType WHERE ErrorCode = 'cs9998'")(0)))
+    End Sub
+
+    <Fact>
+    Public Sub ARowValueOfOnlyAMinusSignIsWrittenAsText()
+        InsertRow(New Hashtable From {{"Name", "-"}}, "ProjectGroup")
+        Assert.NotEqual(0, GetProjectGroupNamed("-"))
+    End Sub
+
+    <Fact>
     Public Sub TheSqlServerStandInRunsTheTSqlAndStoredProceduresTheProgramSends()
         WithinAMinute(AddressOf RunTheConversionOfAProjectListOnTheServer)
     End Sub
