@@ -194,6 +194,12 @@ End Module"
     End Sub
 
     <Fact>
+    Public Sub CodeThatBeginsWithABlockIsIndented()
+        ModFormatCSharpLines.ClearFormatting()
+        Assert.Equal("{" & vbCrLf & "    int x = 1;" & vbCrLf & "}" & vbCrLf, ModFormatCSharpLines.FormatCSharpLines({"{", "int x = 1;", "}"}))
+    End Sub
+
+    <Fact>
     Public Sub EmptySnippetGivesNothingAndOneOverTheTrialLimitIsRefused()
         Assert.Equal("", Convert(""))
 
