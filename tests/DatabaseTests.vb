@@ -106,6 +106,18 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub ExecSqlRunsOnTheConnectionItIsGiven()
+        Using other As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Path.Combine(m_Folder, "other.db"))
+            other.Open()
+            ExecSql("CREATE TABLE OtherOnly (Id INTEGER)", other)
+            Using cmd As New Mono.Data.Sqlite.SqliteCommand("SELECT count(*) FROM sqlite_master WHERE name = 'OtherOnly'", other)
+                Assert.Equal(1L, cmd.ExecuteScalar())
+            End Using
+        End Using
+        Assert.Equal(0, ExecSqlReturnFirstInt("SELECT count(*) FROM sqlite_master WHERE name = 'OtherOnly'"))
+    End Sub
+
+    <Fact>
     Public Sub ProjectsAndProjectListsAreFoundCreatedAndDeleted()
         Dim projectId As Integer = InsertOrFindProject("c:\src\Lib\Lib.vbproj", VisualStudioVersionEnum.VS2008)
         Assert.Equal(projectId, InsertOrFindProject("c:\src\Lib\Lib.vbproj"))
