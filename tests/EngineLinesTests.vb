@@ -108,4 +108,38 @@ Public Class EngineLinesTests
         Assert.Equal("EventHandler", add.TypeName.Value)
     End Sub
 
+    Private Shared Function ConvertedLines(ParamArray vb As String()) As String()
+        Dim prj As New VBScriptProject(vb)
+        prj.VisualStudioVersion = VisualStudioVersionEnum.VS2019
+        ModMain.CurrentProject = prj
+        prj.DoConversion()
+        Return prj.ConvertedText.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(s) s.Trim).ToArray
+    End Function
+
+    <Fact>
+    Public Sub OctalLiteralKeepsItsValue()
+        Dim cs = ConvertedLines("Public Class C",
+                                "    Public Sub M()",
+                                "        Dim o = &O17",
+                                "    End Sub",
+                                "End Class")
+        Assert.Contains(cs, Function(s) s.EndsWith(" o = 15;"))
+    End Sub
+
+    <Fact>
+    Public Sub CompoundAssignmentOfASingleToAStringParsesAsFloat()
+        Dim cs = ConvertedLines("Public Class C",
+                                "    Public Sub M(s As String, f As Single)",
+                                "        s *= f",
+                                "    End Sub",
+                                "End Class")
+        Assert.Contains("s = System.Convert.ToString(float.Parse(s) * f);", cs)
+    End Sub
+
+    <Fact>
+    Public Sub TargetLineReplaceReplacesAdjacentHits()
+        Assert.Equal("a", ModMain.TargetLineReplace("a[,][,]", "[,]", ""))
+        Assert.Equal("x.y", ModMain.TargetLineReplace("x  .y", " .", "."))
+    End Sub
+
 End Class
