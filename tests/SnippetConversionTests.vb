@@ -175,6 +175,28 @@ End Module"
     End Sub
 
     <Fact>
+    Public Sub AJoinOnTwoKeysWithOtherNamesCompiles()
+        Dim cs As String = Convert("Public Class P
+    Public X As Integer
+    Public Y As Integer
+End Class
+Public Class Q
+    Public A As Integer
+    Public B As Integer
+End Class
+Public Class Finder
+    Public Function Matches(ByVal ps As System.Collections.Generic.List(Of P), ByVal qs As System.Collections.Generic.List(Of Q)) As Object
+        Dim r = From p In ps Join q In qs On p.X Equals q.A And p.Y Equals q.B Select p
+        Return r
+    End Function
+End Class")
+        Dim csc As New Microsoft.CSharp.CSharpCodeProvider()
+        Dim options As New CompilerParameters({"System.dll", "System.Core.dll"}) With {.GenerateInMemory = True}
+        Dim compiled = csc.CompileAssemblyFromSource(options, "using System.Linq;" & vbCrLf & cs)
+        Assert.Empty(compiled.Errors.Cast(Of CompilerError).Where(Function(e) Not e.IsWarning).Select(Function(e) e.ToString))
+    End Sub
+
+    <Fact>
     Public Sub AspNetScriptBlockIsConvertedInsideThePage()
         ApplicationSettings.ScriptIsAspNet = True
         Dim page As String = Convert("<%@ Page Language=""VB"" %>
