@@ -137,6 +137,19 @@ Public Class EngineLinesTests
     End Sub
 
     <Fact>
+    Public Sub NothingForATimeSpanInAVS2003ProjectIsItsDefault()
+        Dim prj As New VBScriptProject({"Public Class C",
+                                        "    Public Sub M()",
+                                        "        Dim u As System.TimeSpan = Nothing",
+                                        "    End Sub",
+                                        "End Class"})
+        prj.VisualStudioVersion = VisualStudioVersionEnum.VS2003
+        ModMain.CurrentProject = prj
+        prj.DoConversion()
+        Assert.Contains("System.TimeSpan u = new System.TimeSpan();", prj.ConvertedText)
+    End Sub
+
+    <Fact>
     Public Sub TargetLineReplaceReplacesAdjacentHits()
         Assert.Equal("a", ModMain.TargetLineReplace("a[,][,]", "[,]", ""))
         Assert.Equal("x.y", ModMain.TargetLineReplace("x  .y", " .", "."))
