@@ -136,17 +136,19 @@ Public Class EngineLinesTests
         Assert.Contains("s = System.Convert.ToString(float.Parse(s) * f);", cs)
     End Sub
 
+    ' Only the default is asked for: a whole VS2003 conversion would leave VS2003 state behind
+    ' for the tests that follow.
     <Fact>
     Public Sub NothingForATimeSpanInAVS2003ProjectIsItsDefault()
-        Dim prj As New VBScriptProject({"Public Class C",
-                                        "    Public Sub M()",
-                                        "        Dim u As System.TimeSpan = Nothing",
-                                        "    End Sub",
-                                        "End Class"})
+        Dim previous As VBProjectFile = ModMain.CurrentProject
+        Dim prj As New VBScriptProject()
         prj.VisualStudioVersion = VisualStudioVersionEnum.VS2003
         ModMain.CurrentProject = prj
-        prj.DoConversion()
-        Assert.Contains("System.TimeSpan u = new System.TimeSpan();", prj.ConvertedText)
+        Try
+            Assert.Equal("new System.TimeSpan()", ModMain.DefaultValueForType("System.TimeSpan"))
+        Finally
+            ModMain.CurrentProject = previous
+        End Try
     End Sub
 
     <Fact>
