@@ -239,4 +239,61 @@ Public Class Joiner
     End Function
 End Class", "Joiner"))
     End Sub
+
+    <Fact>
+    Public Sub AnInequalityRightAfterAnArgumentCommaStaysAnOperator()
+        Assert.Equal("True", ConvertAndRun("Public Class Checker
+    Public Shared Function Eq(ByVal a As Integer, ByVal b As Boolean) As Boolean
+        Return b
+    End Function
+
+    Public Shared Function Run() As String
+        Dim n As Integer = 3
+        Dim result As Boolean = Eq(1,n<>2)
+        Return result.ToString()
+    End Function
+End Class", "Checker"))
+    End Sub
+
+    <Fact>
+    Public Sub AMultiLineStringKeepsItsIndentBackslashAndQuotes()
+        Assert.Equal("a\b ""q""|   c", ConvertAndRun("Public Class Texts
+    Public Shared Function Run() As String
+        Dim s As String = ""a\b """"q""""
+   c""
+        Return s
+    End Function
+End Class", "Texts").Replace(vbCrLf, "|"))
+    End Sub
+
+    <Fact>
+    Public Sub SplitOnCrLfOrALongerDelimiterGivesTheVBPieces()
+        Assert.Equal("1:b", ConvertAndRun("Public Class Splitter
+    Public Shared Function Run() As String
+        Dim lines() As String = Split(""a"" & vbCrLf & ""b"", vbCrLf)
+        Dim words() As String = Split(""a, b"", "", "")
+        Return lines(0).Length & "":"" & words(1)
+    End Function
+End Class", "Splitter"))
+    End Sub
+
+    <Fact>
+    Public Sub NothingAndEmptyTestsOfAnElementsMemberRunLikeTheVB()
+        Assert.Equal("full set", ConvertAndRun("Public Class Item
+    Public Name As String
+End Class
+
+Public Class Finder
+    Public Shared Function Run() As String
+        Dim items(1) As Item
+        items(0) = New Item
+        items(0).Name = ""n""
+        Dim o As Object = items(0)
+        Dim r As String = """"
+        If items(0).Name = """" Then r = r & ""empty"" Else r = r & ""full""
+        If Not o Is Nothing Then r = r & "" set""
+        Return r
+    End Function
+End Class", "Finder"))
+    End Sub
 End Class
