@@ -149,6 +149,16 @@ End Class", "Masks"))
     End Sub
 
     <Fact>
+    Public Sub LowerCaseHexLiteralKeepsItsValue()
+        Assert.Equal("255", ConvertAndRun("Public Class Hex
+    Public Shared Function Run() As String
+        Dim n As Integer = &hff
+        Return n.ToString()
+    End Function
+End Class", "Hex"))
+    End Sub
+
+    <Fact>
     Public Sub DateLiteralKeepsItsMonthAndDayOnADayFirstMachine()
         Dim culture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
