@@ -267,9 +267,9 @@ End Class", "Checker"))
 
     <Fact>
     Public Sub AMultiLineStringKeepsItsIndentBackslashAndQuotes()
-        Assert.Equal("a\b ""q""|   c", ConvertAndRun("Public Class Texts
+        Assert.Equal("a\b ""q""  |   c", ConvertAndRun("Public Class Texts
     Public Shared Function Run() As String
-        Dim s As String = ""a\b """"q""""
+        Dim s As String = ""a\b """"q""""  
    c""
         Return s
     End Function
