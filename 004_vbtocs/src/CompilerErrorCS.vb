@@ -63,13 +63,9 @@ Public Class CompilerErrorCS0262
         Dim Prefix As String = ""
 
 
-        ' Each accessibility word is removed. Any other first word leaves
-        ' Prefix empty, and that word is dropped from the result.
+        ' Prefix stays empty, so the first word, the accessibility, is dropped from the result.
         Select Case FirstDTWord
             Case "internal" : Prefix = ""
-            Case "public" : Prefix = ""
-            Case "protected" : Prefix = ""
-            Case "private" : Prefix = ""
         End Select
 
         ' Trim removes the leading space left by an empty Prefix. For example, "internal partial

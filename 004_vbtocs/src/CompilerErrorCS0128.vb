@@ -27,8 +27,7 @@ Public NotInheritable Class CompilerErrorCS0128
 			' cast and goes to the Catch fallback.
 			Dim vdl As VariableDeclarationLine = DirectCast(LogicalLine(), VariableDeclarationLine)
 			Dim vd As VariableDefinition = CType(vdl.Definitions(0), VariableDefinition)
-			For Each d As Object In vdl.Definitions.Contents
-				Dim dv As VariableDefinition = CType(d, VariableDefinition)
+			For Each dv As VariableDefinition In vdl.Definitions.Contents
 				If String.Equals(dv.Name.Value, Name(), StringComparison.OrdinalIgnoreCase) Then
 					vd = dv
 					Exit For

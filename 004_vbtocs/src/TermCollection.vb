@@ -90,7 +90,7 @@ Public NotInheritable Class TermCollection
                 identifierCleaned = Trim(Replace(Replace(identifier, "[", ""), "]", ""))
             End If
             Dim identifierTerms() As String = Split(identifierCleaned, ".")
-            If identifierTerms(0).ToUpper = "GLOBAL" AndAlso Not token Is Nothing AndAlso Not token.Project Is Nothing AndAlso token.Project.IsNotVS2003 Then
+            If identifierTerms(0).ToUpper = "GLOBAL" AndAlso globalAllowed Then
                 ' Mid is 1-based, so position 8 drops the 7 characters "Global.".
                 ' "Global.System.IO" gives the terms {System, IO} and IsGlobal True. A bare
                 ' "Global" or "Global." leaves nothing after it and is not treated as global.
