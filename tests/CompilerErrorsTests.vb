@@ -78,24 +78,8 @@ Public Class CompilerErrorsTests
         ApplicationSettings.IsSqlServer = False
         Assert.True(OpenDatabase())
         Try
-            Dim vbPath As String = Path.Combine(m_Folder, "Form1.vb")
-            File.WriteAllText(vbPath, "Class A" & vbCrLf & "End Class" & vbCrLf)
-            Dim p As New VBProjectFile()
-            p.Directory = m_Folder & Path.DirectorySeparatorChar
-            p.TargetDirectory = Path.Combine(m_Folder, "CS") & Path.DirectorySeparatorChar
-            Directory.CreateDirectory(p.TargetDirectory)
-            ModMain.CurrentProject = p
-            Dim f As New VBFile(vbPath, p)
-            p.VbFiles.Add("FORM1.VB", f)
-            f.TargetLines = New TargetLineCollection
-            For Each s As String In {"class A {", "    void F() {", "        long l = 5;", "        int i = l;", "        return 1;", "    }", "}"}
-                f.TargetLines.Add(s)
-            Next
-            f.TargetLines.SetPrevNext()
-            f.RewriteTargetLines()
-            p.Compiler = New TargetLanguageCompiler(p)
-
-            p.Compiler.CompileProject()
+            Dim p As VBProjectFile = CompiledProject({"class A {", "    void F() {", "        long l = 5;", "        int i = l;", "        return 1;", "    }", "}"})
+            Dim f As VBFile = CType(p.VbFiles("FORM1.VB"), VBFile)
             Dim cast As CSharpCompilerError = p.CompilerErrors.Contents(0)
             Assert.IsType(Of CompilerErrorCS0266)(cast)
             Assert.Same(f.TargetLines(3), cast.TargetLine)

@@ -69,22 +69,18 @@ Public Class EngineLinesTests
 
     <Fact>
     Public Sub SnippetLinesConvertToCSharp()
-        Dim prj As New VBScriptProject({"Public Class C",
-                                        "    Public Sub M(n As Integer)",
-                                        "        Select Case n",
-                                        "            Case 1",
-                                        "                n = 2",
-                                        "            Case Else",
-                                        "                n = 3",
-                                        "        End Select",
-                                        "        AddHandler Me.Disposed, AddressOf M2",
-                                        "        Dim b = &B101",
-                                        "    End Sub",
-                                        "End Class"})
-        prj.VisualStudioVersion = VisualStudioVersionEnum.VS2019
-        ModMain.CurrentProject = prj
-        prj.DoConversion()
-        Dim cs = prj.ConvertedText.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(s) s.Trim).ToArray
+        Dim cs = ConvertedLines("Public Class C",
+                                "    Public Sub M(n As Integer)",
+                                "        Select Case n",
+                                "            Case 1",
+                                "                n = 2",
+                                "            Case Else",
+                                "                n = 3",
+                                "        End Select",
+                                "        AddHandler Me.Disposed, AddressOf M2",
+                                "        Dim b = &B101",
+                                "    End Sub",
+                                "End Class")
         Dim i = Array.IndexOf(cs, "switch (n)")
         Assert.Equal({"{", "case 1:", "n = 2;", "break;", "default:", "n = 3;", "break;", "}"}, cs.Skip(i + 1).Take(8).ToArray)
         Assert.Contains("this.Disposed += M2;", cs)
