@@ -38,7 +38,7 @@ Public NotInheritable Class TypeLibImporter
         Dim tlbc As New System.Runtime.InteropServices.TypeLibConverter
 
         Try
-            ' The first attempt is unsigned with no flags, and its conversion errors are ignored.
+            ' The first attempt is unsigned with no flags, and its conversion errors go to the retry handlers below.
             LoadTypeLibEx(typeLibFileName, REGKIND.REGKIND_NONE, tlb)
             Dim eventHandler As New TypeLibConversionEventHandler()
 
@@ -47,6 +47,7 @@ Public NotInheritable Class TypeLibImporter
                 Try
                     tlbc.ConvertTypeLibToAssembly(tlb, fileName, 0, eventHandler, Nothing, Nothing, False).Save(asmName)
                 Catch ex As Exception
+                    Throw
                 End Try
             End If
 
