@@ -1,7 +1,7 @@
 Public NotInheritable Class UsingToken
     Inherits KeywordToken
 
-    Public Overrides Function IsTypeOfToken() As Boolean
+    Public Overrides Function IsUsingToken() As Boolean
         Return True
     End Function
 

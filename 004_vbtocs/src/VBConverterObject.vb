@@ -1243,6 +1243,9 @@ Public MustInherit Class VBConverterObject
     Public Overridable Function IsUsingLine() As Boolean
         Return False
     End Function
+    Public Overridable Function IsUsingToken() As Boolean
+        Return False
+    End Function
     Public Overridable Function IsValueToken() As Boolean
         Return False
     End Function
