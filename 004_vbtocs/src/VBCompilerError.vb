@@ -238,7 +238,7 @@ Public MustInherit Class VBCompilerError
                 Me.LogicalLine.VBCompilerErrors = New ArrayList
             End If
 
-            Me.LogicalLine.VBCompilerErrors.Add(Me.LogicalLine)
+            Me.LogicalLine.VBCompilerErrors.Add(Me)
 
         End If
 
