@@ -98,20 +98,23 @@ Partial Public Class VBProjectFile
         XamlFileIds = New ArrayList
         For Each fileInfo In ModCommon.ExtractFileInfo(doc, VisualStudioVersion)
             Dim fileName As String = fileInfo.FileName
-            If fileName.ToUpper Like "*.VB" OrElse fileName.ToUpper Like "*.CLS" Then
-                Dim v As VBFile
-                ' Linked files keep their path as written. Other files are taken relative to the
-                ' project directory.
-                If fileInfo.IsLinkedFile Then
-                    v = New VBFile(fileName, Me)
-                    v.IsLinkedFile = True
-                Else
-                    v = New VBFile(Directory & "\" & fileName, Me)
-                    v.IsLinkedFile = False
+            If fileName.ToUpper Like "*.VB" OrElse fileName.ToUpper Like "*.CLS" OrElse
+                    (fileName.ToUpper Like "*.XAML" AndAlso Not (CurrentProject IsNot Nothing AndAlso CurrentProject.IsVS2005OrGreater)) Then
+                If Not (fileName.ToUpper Like "*.XAML") Then
+                    Dim v As VBFile
+                    ' Linked files keep their path as written. Other files are taken relative to the
+                    ' project directory.
+                    If fileInfo.IsLinkedFile Then
+                        v = New VBFile(fileName, Me)
+                        v.IsLinkedFile = True
+                    Else
+                        v = New VBFile(Directory & "\" & fileName, Me)
+                        v.IsLinkedFile = False
+                    End If
+                    ' Keys are the upper-cased project-relative name, so a file listed twice, even in
+                    ' a different case, is kept only once.
+                    AddToVBFiles(fileName.ToUpper, v)
                 End If
-                ' Keys are the upper-cased project-relative name, so a file listed twice, even in
-                ' a different case, is kept only once.
-                AddToVBFiles(fileName.ToUpper, v)
 
                 If CurrentProject IsNot Nothing AndAlso CurrentProject.IsVS2005OrGreater Then
                     '.g.vb files from xaml files
