@@ -154,6 +154,7 @@ Partial Public Class VBProjectFile
                                 End If
                                 If modifiers.IsPrivate Then
                                     modifiers.ForceProtected()
+                                    Exit Sub
                                 End If
                             End If
                             ' Every other non-public handler that is assigned from another class
