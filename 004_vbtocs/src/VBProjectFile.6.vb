@@ -7,10 +7,12 @@ Partial Public Class VBProjectFile
     Inherits VBFileObject
 
     ''' <summary>
-    ''' Any exception silently ends all remaining copy steps.
+    ''' Any exception ends all remaining copy steps and is reported.
     ''' </summary>
     Private Sub CopyNonVBFiles()
         Dim dirName As String
+        ' A snippet has no project folder to copy from.
+        If IsVBScriptProject() Then Exit Sub
         Try
             For Each nonVbFile As String In NonVbFiles.Values
                 ' Skips files already inside the target folder, for example output from an earlier
@@ -139,7 +141,7 @@ Partial Public Class VBProjectFile
                 End If
             Next
         Catch ex As Exception
-            ' do nothing
+            HandleException(ex)
         End Try
     End Sub
 
