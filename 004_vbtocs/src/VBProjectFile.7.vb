@@ -93,8 +93,7 @@ Partial Public Class VBProjectFile
                                 i = i + 1
                                 Continue For
                             End If
-                        End If
-                        If (l IsNot Nothing) AndAlso (l.Trim().ToUpper() Like "<NOWARN>*") Then
+                        ElseIf (l IsNot Nothing) AndAlso (l.Trim().ToUpper() Like "<NOWARN>*") Then
                             l = "<NOWARN>660,661</NOWARN>"
                             If nextLine.Trim.ToUpper = "</NOWARN>" Then
                                 sw.WriteLine(l)
@@ -253,10 +252,12 @@ Partial Public Class VBProjectFile
                             If ReferencesToExclude.Count > 0 AndAlso IsExcludedRefernce(l) Then
                                 'skip all lines until a closing reference tag is found
                                 Dim cm As String = Me(i).Trim.ToUpper() 'make sure you start on the reference line
-                                Do While (i <= LinesCount() - 1 AndAlso Not ((cm Like "</REFERENCE>*") OrElse (cm Like "</COMREFERENCE>*")))
-                                    i += 1
-                                    cm = Me(i).Trim.ToUpper
-                                Loop
+                                If Not cm.EndsWith("/>") Then
+                                    Do While (i <= LinesCount() - 1 AndAlso Not ((cm Like "</REFERENCE>*") OrElse (cm Like "</COMREFERENCE>*")))
+                                        i += 1
+                                        cm = Me(i).Trim.ToUpper
+                                    Loop
+                                End If
                             ElseIf (l.Trim() Like "Project = *") AndAlso (Me(i + 1).Trim() Like "Package = *") Then
                                 Dim prString As String = ConvertProjectAndPackageReference(l)
                                 If prString <> "" Then
@@ -414,7 +415,7 @@ Partial Public Class VBProjectFile
                         Exit Sub
                     End If
                     j += 1
-                    If j > i + 5 Then
+                    If j > i + 5 AndAlso System.Diagnostics.Debugger.IsAttached Then
                         System.Diagnostics.Debugger.Break()
                     End If
                 Loop
