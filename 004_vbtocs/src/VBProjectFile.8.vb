@@ -108,7 +108,7 @@ Partial Public Class VBProjectFile
                 Case "ASSEMBLYORIGINATORKEYFILE" : Return False
                 Case "ASSEMBLYORIGINATORKEYMODE" : Return False
                 Case "DEFINEDEBUG" : Return False
-                Case "DEFINETRACT" : Return False
+                Case "DEFINETRACE" : Return False
                 Case "OPTIONCOMPARE" : Return False
                 Case "OPTIONEXPLICIT" : Return False
                 Case "OPTIONSTRICT" : Return False
