@@ -104,7 +104,7 @@ Partial Public Class VBProjectFile
         SetVisualStudioVersion()
         ' Set before ReadFile so that reading and syncing follow the caller's keyword cache
         ' choice.
-        LoadKeywordCache = loadKeywordCache
+        Me.LoadKeywordCache = loadKeywordCache
         ReadFile()
         SyncFiles()
     End Sub
