@@ -117,6 +117,8 @@ Public MustInherit Class VariableConstantDeclarationLine
             End If
         Next
 
+        If Me.Modifiers Is Nothing Then Return False
+
         '  Object must be explicitly be declare as public to be accessible by other class (e.g. resources...)
         If Not Me.Modifiers.IsVisibilitySpecified Then
             ' A class-level declaration in a structure with no visibility of its own takes the
@@ -132,8 +134,6 @@ Public MustInherit Class VariableConstantDeclarationLine
         If Me.Modifiers.IsStatic AndAlso Me.ContainingRoutineLine IsNot Nothing Then
             Me.ContainingRoutineLine.HasStaticVariables = True
         End If
-
-        If Me.Modifiers Is Nothing Then Return False
 
         ' Definitions begin after the modifiers. The subclass's DefiningToken, such as Dim or
         ' Const, is skipped only when present, since a line like "Private X As Integer" has none.
