@@ -229,10 +229,10 @@ Public Class VariableDefinition
             Return False
         End If
 
-        typeString = Me.Type.ToTargetLanguage()
+        If Not Me.Type Is Nothing Then typeString = Me.Type.ToTargetLanguage()
         If Not ArrayDefinition Is Nothing Then
             Return False
-        ElseIf Line.IsForEachLine() Then
+        ElseIf Not Line Is Nothing AndAlso Line.IsForEachLine() Then
             Return False 'initialized by the loop
         End If
 
