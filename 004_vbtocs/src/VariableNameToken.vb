@@ -65,7 +65,7 @@ Public Class VariableNameToken
     End Function
 
     Public Overrides Function IsProperty() As Boolean
-        Return Type.IsProperty
+        Return Not Type Is Nothing AndAlso Type.IsProperty
     End Function
 
 End Class
