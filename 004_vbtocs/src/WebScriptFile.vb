@@ -20,7 +20,7 @@ Public NotInheritable Class WebScriptFile
             VBText += x + vbNewLine
         Next
         ' Trim removes the newline added after the last line, along with any outer whitespace.
-        VBText = Trim(VBText)
+        VBText = VBText.Trim()
         ' Interpolated strings are rewritten only when a project is loaded and targets VS2015 or
         ' later.
         If CurrentProject IsNot Nothing AndAlso CurrentProject.IsVS2015OrGreater Then
