@@ -369,7 +369,7 @@ Partial Public Module ModMain
             ' The names are compared upper-cased because Visual Basic names are case-insensitive.
             Dim callerNamespace As String = CType(callerNamespaces(nsDef), NamespaceLine).Name.ToTargetLanguage().ToUpper()
             Dim defNamespace As String = ""
-            If defNamespaces.ContentsCount <= firstToUse Then
+            If firstToUse < 0 OrElse defNamespaces.ContentsCount <= firstToUse Then
                 Exit For
             Else
                 defNamespace = CType(defNamespaces(firstToUse), NamespaceLine).Name.ToTargetLanguage().ToUpper()
