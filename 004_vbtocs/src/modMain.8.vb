@@ -43,12 +43,15 @@ Partial Public Module ModMain
                     Case Else
                         Return 4
                 End Select
-            ' A DOUBLE argument scores 3 against every parameter type, DOUBLE included.
+            ' A DOUBLE argument scores 5 against DOUBLE and 3 against every other parameter type.
             Case "DOUBLE"
+                If defTypeStr = "DOUBLE" Then Return 5
                 Return 3
             Case "FLOAT", "SINGLE"
                 Select Case defTypeStr
-                    Case "INT", "INT32", "INTEGER", "UINT16", "USHORT", "LONG", "FLOAT", "DECIMAL", "UINT32", "UINT64", "ULONG", "INT64"
+                    Case "FLOAT", "SINGLE"
+                        Return 5
+                    Case "INT", "INT32", "INTEGER", "UINT16", "USHORT", "LONG", "DECIMAL", "UINT32", "UINT64", "ULONG", "INT64"
                         Return 3
                     Case "DOUBLE"
                         Return 4
@@ -67,6 +70,8 @@ Partial Public Module ModMain
                 End Select
             Case "DECIMAL"
                 Select Case defTypeStr
+                    Case "DECIMAL"
+                        Return 5
                     Case "FLOAT", "DOUBLE", "SINGLE"
                         Return 4
                     Case Else
@@ -74,6 +79,8 @@ Partial Public Module ModMain
                 End Select
             Case "UINT", "UINT32"
                 Select Case defTypeStr
+                    Case "UINT", "UINT32"
+                        Return 5
                     Case "FLOAT", "DOUBLE", "SINGLE", "DECIMAL", "UINT64", "LONG"
                         Return 4
                     Case Else
