@@ -87,7 +87,7 @@ Public NotInheritable Class CompilerErrorCS0030
                                 ' For "(Color) s;" the ")" is at index 6, so the result is
                                 ' beforeColumn & "(Color) int.Parse(s);". The trailing ";" is cut
                                 ' off and added back after the call.
-                                newLine = beforeColumn & Left(l, otherParenPos + 1) & " int.Parse(" & Trim(Mid(l, otherParenPos + 2, l.Length - otherParenPos - 2)) & ");"
+                                newLine = beforeColumn & Left(l, otherParenPos + 1) & " int.Parse(" & Trim(Mid(l, otherParenPos + 2, l.TrimEnd.Length - otherParenPos - 2)) & ");"
 
                                 Fixed = True
 
@@ -148,7 +148,7 @@ Public NotInheritable Class CompilerErrorCS0030
         ' A method name used without "(" is a method group, so adding "()" turns it into a call.
         ' No conversion note is written for this case.
         If Mid(l, pos + 1, 1) <> "(" AndAlso TypeFrom() = "method" Then
-            newLine = beforeColumn & keyword & "()" & Mid(l, pos + 1)
+            newLine = newLine & keyword & "()" & Mid(l, pos + 1)
             Fixed = True
             FixLine = newLine
             Return FixLine
