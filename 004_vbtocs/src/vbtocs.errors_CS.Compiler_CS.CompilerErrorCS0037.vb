@@ -25,7 +25,7 @@ Public NotInheritable Class CompilerErrorCS0037
                 beforeColumn &= Left(l, index + 1)
                 l = Mid(l, index + 2).Trim
             End If
-        ElseIf beforeColumn.Length > 0 AndAlso Right(beforeColumn, 1) = "(" Then
+        ElseIf beforeColumn.Length > 0 AndAlso Right(beforeColumn, 1) = "(" AndAlso Left(l, 4) <> "null" Then
             Dim i2 As Integer = ModMain.SearchTargetLineFor(l, ")", 1)
             If i2 > 0 Then
                 beforeColumn &= Left(l, i2 + 1)
