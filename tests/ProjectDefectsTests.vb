@@ -65,6 +65,22 @@ End Class
     End Sub
 
     <Fact>
+    Public Sub TheCSharpProjectKeepsWarning1591AndTheReferencesAfterAnExcludedOne()
+        Dim fileName As String = m_Conversion.WriteProject("A.vb", "Public Class A" & vbCrLf & "End Class" & vbCrLf)
+        File.WriteAllText(fileName, File.ReadAllText(fileName).Replace("<MyType>", "<NoWarn>42016,41999</NoWarn><MyType>").Replace(
+            "<Reference Include=""System"" />", "<Reference Include=""Extra"" />" & vbCrLf & "<Reference Include=""System"" />"))
+        Dim p As VBProjectFile = Convert(fileName)
+        ' As the CS1758 fix does it: the clashing assembly is left out and the project written again.
+        p.ReferencesToExclude.Add("EXTRA")
+        p.ConvertProjectFile()
+        Dim csproj As String = File.ReadAllText(Path.Combine(p.TargetDirectory, "App.csproj"))
+        Assert.Contains("<NOWARN>1591,660,661</NOWARN>", csproj)
+        Assert.DoesNotContain("Extra", csproj)
+        Assert.Contains("<Reference Include=""System.Xml"" />", csproj)
+        Assert.Contains("<Compile Include=""A.cs"" />", csproj)
+    End Sub
+
+    <Fact>
     Public Sub AboutListsTheVisualStudioVersionsWithoutAnEmptyOne()
         ' The devenv stand-in beside the tests stands for every version.
         Using form As New frmAbout
