@@ -53,6 +53,22 @@ Public Class EngineLinesTests
     End Sub
 
     <Fact>
+    Public Sub ANamespacePrefixLeavesOutTheNamespacesTheCallerIsIn()
+        Dim f = ParsedFile("Namespace N",
+                           "    Public Class A",
+                           "    End Class",
+                           "    Namespace Inner",
+                           "        Public Class B",
+                           "        End Class",
+                           "    End Namespace",
+                           "End Namespace")
+        Dim a = Line(f, "Public Class A").ContainingNamespaceLines
+        Dim b = Line(f, "Public Class B").ContainingNamespaceLines
+        Assert.Equal("", ModMain.NamespacePrefix(b, a))
+        Assert.Equal("Inner", ModMain.NamespacePrefix(a, b))
+    End Sub
+
+    <Fact>
     Public Sub QueryWordsContinueALineOnlyInsideAQuery()
         Dim f = ParsedFile("Public Sub M()",
                            "    Dim q = From a In b",
