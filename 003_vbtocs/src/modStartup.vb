@@ -4,12 +4,14 @@
 Public Module modStartup
 
     ''' <summary>
-    ''' Loads the settings and opens the database (InitializeDllData), sets the licence state from
-    ''' the settings and queues the command line: each argument is one command, e.g.
-    ''' "OPEN:My List" then "CONVERT_ALL".
+    ''' Loads the settings and opens the database (InitializeDllData), reads the problem types,
+    ''' sets the licence state from the settings and queues the command line: each argument is one
+    ''' command, e.g. "OPEN:My List" then "CONVERT_ALL".
     ''' </summary>
     Public Sub StartProgram(ByVal commandLineArgs As IEnumerable(Of String))
         InitializeDllData()
+        ' The converting screens look up each reported problem's severity here.
+        ProblemTypeRows = GetProblemTypes()
         ' The converter processes send their messages to the forms through this listener.
         WindowMessages.StartMessageListener()
 
