@@ -12,6 +12,7 @@ Public Class CompilerErrorsTests
     Private ReadOnly m_Folder As String = Path.Combine(Path.GetTempPath(), "CompilerErrorsTests" & Guid.NewGuid.ToString("N"))
     Private ReadOnly m_Project As New VBProjectFile()
     Private ReadOnly m_File As New VBFile()
+    Private m_DatabaseOpened As Boolean
 
     Public Sub New()
         Directory.CreateDirectory(m_Folder)
@@ -21,9 +22,24 @@ Public Class CompilerErrorsTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        If m_DatabaseOpened Then
+            ModMain.CurrentProject = Nothing
+            CloseDatabase()
+            ApplicationSettings.DatabaseLocation = ""
+        End If
         ' The conversion makes the project folder the current directory.
         Environment.CurrentDirectory = Path.GetTempPath()
         Directory.Delete(m_Folder, True)
+    End Sub
+
+    ''' <summary>
+    ''' A database of its own in the test's folder, closed again by Dispose.
+    ''' </summary>
+    Private Sub OpenDatabaseInFolder()
+        ApplicationSettings.DatabaseLocation = m_Folder & Path.DirectorySeparatorChar
+        ApplicationSettings.IsSqlServer = False
+        Assert.True(OpenDatabase())
+        m_DatabaseOpened = True
     End Sub
 
     <Fact>
@@ -74,34 +90,26 @@ Public Class CompilerErrorsTests
 
     <Fact>
     Public Sub CompileFixAndRecompileAConvertedFile()
-        ApplicationSettings.DatabaseLocation = m_Folder & Path.DirectorySeparatorChar
-        ApplicationSettings.IsSqlServer = False
-        Assert.True(OpenDatabase())
-        Try
-            Dim p As VBProjectFile = CompiledProject({"class A {", "    void F() {", "        long l = 5;", "        int i = l;", "        return 1;", "    }", "}"})
-            Dim f As VBFile = CType(p.VbFiles("FORM1.VB"), VBFile)
-            Dim cast As CSharpCompilerError = p.CompilerErrors.Contents(0)
-            Assert.IsType(Of CompilerErrorCS0266)(cast)
-            Assert.Same(f.TargetLines(3), cast.TargetLine)
-            Assert.True(p.Compiler.FixProject(False))
-            Assert.Contains(vbCrLf & "int i = (int) l;" & vbCrLf, File.ReadAllText(f.CompleteTargetFileName()))
-            Assert.Equal(ModFixMethod.FixMethod.CS0266_Cast, cast.FixMethod)
+        OpenDatabaseInFolder()
+        Dim p As VBProjectFile = CompiledProject({"class A {", "    void F() {", "        long l = 5;", "        int i = l;", "        return 1;", "    }", "}"})
+        Dim f As VBFile = CType(p.VbFiles("FORM1.VB"), VBFile)
+        Dim cast As CSharpCompilerError = p.CompilerErrors.Contents(0)
+        Assert.IsType(Of CompilerErrorCS0266)(cast)
+        Assert.Same(f.TargetLines(3), cast.TargetLine)
+        Assert.True(p.Compiler.FixProject(False))
+        Assert.Contains(vbCrLf & "int i = (int) l;" & vbCrLf, File.ReadAllText(f.CompleteTargetFileName()))
+        Assert.Equal(ModFixMethod.FixMethod.CS0266_Cast, cast.FixMethod)
 
-            ' The same error again on the fixed text: the cast is there, so nothing more is tried.
-            Dim again As New CompilerErrorCS0266(New CompilerError(cast.CompilerError.FileName, 4, 15, "CS0266", cast.ErrorText), p)
-            Assert.False(again.Fix())
-            Assert.True(again.Refix)
+        ' The same error again on the fixed text: the cast is there, so nothing more is tried.
+        Dim again As New CompilerErrorCS0266(New CompilerError(cast.CompilerError.FileName, 4, 15, "CS0266", cast.ErrorText), p)
+        Assert.False(again.Fix())
+        Assert.True(again.Refix)
 
-            ' The error left has no fix; it is stored with the pass it came from.
-            p.Compiler.CompileProject()
-            Assert.Equal("CS0127", CType(p.CompilerErrors.Contents(0), CompilerErrorAbstract).CompilerError.ErrorNumber)
-            Assert.False(p.Compiler.FixProject(False))
-            Assert.Equal("CS0127|2|5|        return 1;", ExecSqlReturnFirstString("select ErrorNumber || '|' || PassNbr || '|' || LineNbr || '|' || BeforeLineText from CompilerError"))
-        Finally
-            ModMain.CurrentProject = Nothing
-            CloseDatabase()
-            ApplicationSettings.DatabaseLocation = ""
-        End Try
+        ' The error left has no fix; it is stored with the pass it came from.
+        p.Compiler.CompileProject()
+        Assert.Equal("CS0127", CType(p.CompilerErrors.Contents(0), CompilerErrorAbstract).CompilerError.ErrorNumber)
+        Assert.False(p.Compiler.FixProject(False))
+        Assert.Equal("CS0127|2|5|        return 1;", ExecSqlReturnFirstString("select ErrorNumber || '|' || PassNbr || '|' || LineNbr || '|' || BeforeLineText from CompilerError"))
     End Sub
 
     ''' <summary>
@@ -130,53 +138,37 @@ Public Class CompilerErrorsTests
 
     <Fact>
     Public Sub DuplicateCaseLabelHasItsWholeSectionCommentedOut()
-        ApplicationSettings.DatabaseLocation = m_Folder & Path.DirectorySeparatorChar
-        ApplicationSettings.IsSqlServer = False
-        Assert.True(OpenDatabase())
-        Try
-            Dim p As VBProjectFile = CompiledProject({"class A {", "    int F(int x) {", "        int s = 0;", "        switch (x) {",
-                "            case 1:", "                s = 1;", "                break;",
-                "            case 1:", "                s = 2;", "                break;",
-                "            case 2:", "                s = 3;", "                break;",
-                "        }", "        return s;", "    }", "}"})
-            Dim dup As CSharpCompilerError = p.CompilerErrors.Contents(0)
-            Assert.IsType(Of CompilerErrorCS0152)(dup)
-            Assert.True(dup.Fix())
-            Dim f As VBFile = dup.VBFile
-            Assert.Equal({"            case 1:", "                s = 1;", "                break;",
-                          "//            case 1:", "//                s = 2;", "//                break;",
-                          "            case 2:"},
-                         Enumerable.Range(4, 7).Select(Function(i) CType(f.TargetLines(i), TargetLine).Text).ToArray())
-        Finally
-            ModMain.CurrentProject = Nothing
-            CloseDatabase()
-            ApplicationSettings.DatabaseLocation = ""
-        End Try
+        OpenDatabaseInFolder()
+        Dim p As VBProjectFile = CompiledProject({"class A {", "    int F(int x) {", "        int s = 0;", "        switch (x) {",
+            "            case 1:", "                s = 1;", "                break;",
+            "            case 1:", "                s = 2;", "                break;",
+            "            case 2:", "                s = 3;", "                break;",
+            "        }", "        return s;", "    }", "}"})
+        Dim dup As CSharpCompilerError = p.CompilerErrors.Contents(0)
+        Assert.IsType(Of CompilerErrorCS0152)(dup)
+        Assert.True(dup.Fix())
+        Dim f As VBFile = dup.VBFile
+        Assert.Equal({"            case 1:", "                s = 1;", "                break;",
+                      "//            case 1:", "//                s = 2;", "//                break;",
+                      "            case 2:"},
+                     Enumerable.Range(4, 7).Select(Function(i) CType(f.TargetLines(i), TargetLine).Text).ToArray())
     End Sub
 
     <Fact>
     Public Sub OverflowingCastWithNoSpaceIsWrappedInUnchecked()
-        ApplicationSettings.DatabaseLocation = m_Folder & Path.DirectorySeparatorChar
-        ApplicationSettings.IsSqlServer = False
-        Assert.True(OpenDatabase())
-        Try
-            Dim p As VBProjectFile = CompiledProject({"class A {", "    short F() {", "        short s = (short)70000;", "        return s;", "    }", "}"})
-            Dim mcsError As CSharpCompilerError = p.CompilerErrors.Contents(0)
-            Assert.IsType(Of CompilerErrorCS0221)(mcsError)
-            Dim line As TargetLine = mcsError.TargetLine
-            ' csc puts the column on the cast's "(" (19), older compilers just after it (20).
-            Dim onParen As New CompilerErrorCS0221(New CompilerError(mcsError.CompilerError.FileName, 3, 19, "CS0221", mcsError.ErrorText), p)
-            Assert.True(onParen.Fix())
-            Assert.Equal("        short s = unchecked((short)70000);", line.Text)
-            line.Text = "        short s = (short)70000;"
-            Dim afterParen As New CompilerErrorCS0221(New CompilerError(mcsError.CompilerError.FileName, 3, 20, "CS0221", mcsError.ErrorText), p)
-            Assert.True(afterParen.Fix())
-            Assert.Equal("        short s =  unchecked((short)70000);", line.Text)
-        Finally
-            ModMain.CurrentProject = Nothing
-            CloseDatabase()
-            ApplicationSettings.DatabaseLocation = ""
-        End Try
+        OpenDatabaseInFolder()
+        Dim p As VBProjectFile = CompiledProject({"class A {", "    short F() {", "        short s = (short)70000;", "        return s;", "    }", "}"})
+        Dim mcsError As CSharpCompilerError = p.CompilerErrors.Contents(0)
+        Assert.IsType(Of CompilerErrorCS0221)(mcsError)
+        Dim line As TargetLine = mcsError.TargetLine
+        ' csc puts the column on the cast's "(" (19), older compilers just after it (20).
+        Dim onParen As New CompilerErrorCS0221(New CompilerError(mcsError.CompilerError.FileName, 3, 19, "CS0221", mcsError.ErrorText), p)
+        Assert.True(onParen.Fix())
+        Assert.Equal("        short s = unchecked((short)70000);", line.Text)
+        line.Text = "        short s = (short)70000;"
+        Dim afterParen As New CompilerErrorCS0221(New CompilerError(mcsError.CompilerError.FileName, 3, 20, "CS0221", mcsError.ErrorText), p)
+        Assert.True(afterParen.Fix())
+        Assert.Equal("        short s =  unchecked((short)70000);", line.Text)
     End Sub
 
 End Class

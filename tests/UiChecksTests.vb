@@ -19,13 +19,20 @@ Public Class UiChecksTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub CheckingScreen_KeepsConvertOffWhenACriticalProblemIsFound()
+    ''' <summary>
+    ''' The checking screen of a new project, in a database of its own, with the given after-checking
+    ''' choice.
+    ''' </summary>
+    Private Shared Function NewCheckingScreen(afterChecking As AfterCheckingActionType) As frmCheckingStatus
         StartupTests.UseTempSettings(registered:=False, expired:=False)
         ModOleDb.OpenDatabase()
-        ApplicationSettings.AfterCheckingForProblemsAction = AfterCheckingActionType.Prompt_For_Review
-        Dim projectId As Integer = InsertOrFindProject("c:\src\A\A.vbproj", VisualStudioVersionEnum.VS2010)
-        Dim frm As New frmCheckingStatus(projectId, "c:\src\A\A.vbproj")
+        ApplicationSettings.AfterCheckingForProblemsAction = afterChecking
+        Return New frmCheckingStatus(InsertOrFindProject("c:\src\A\A.vbproj", VisualStudioVersionEnum.VS2010), "c:\src\A\A.vbproj")
+    End Function
+
+    <Fact>
+    Public Sub CheckingScreen_KeepsConvertOffWhenACriticalProblemIsFound()
+        Dim frm As frmCheckingStatus = NewCheckingScreen(AfterCheckingActionType.Prompt_For_Review)
         Try
             frm.Show()
             frm.CheckCodeEventHandler(ConversionEventType.ConversionProblem, ProblemTypes.No_VB_Files_in_Project, Nothing, "")
@@ -38,11 +45,7 @@ Public Class UiChecksTests
 
     <Fact>
     Public Sub CheckingScreen_ItsFirstAfterCheckingChoiceSavesPromptForReview()
-        StartupTests.UseTempSettings(registered:=False, expired:=False)
-        ModOleDb.OpenDatabase()
-        ApplicationSettings.AfterCheckingForProblemsAction = AfterCheckingActionType.Automatically_Review_Problems
-        Dim projectId As Integer = InsertOrFindProject("c:\src\A\A.vbproj", VisualStudioVersionEnum.VS2010)
-        Dim frm As New frmCheckingStatus(projectId, "c:\src\A\A.vbproj")
+        Dim frm As frmCheckingStatus = NewCheckingScreen(AfterCheckingActionType.Automatically_Review_Problems)
         Try
             frm.Show()
             CType(frm.Controls.Find("cboAfterChecking", True)(0), Windows.Forms.ComboBox).SelectedIndex = 0
