@@ -234,12 +234,6 @@ Public Class ProjectListsTests
         Dim root As String = MakeProjects(StartupTests.UseTempSettings(registered:=False, expired:=False))
         InitializeDllData()
         ApplicationSettings.NbrParallelProcesses = 2
-        ' The converters use the machine's database, which the program has made when it started;
-        ' it is made here, so two converters don't both make it at once on a new machine.
-        Dim location As String = ApplicationSettings.DatabaseLocation
-        ApplicationSettings.DatabaseLocation = ""
-        ModOleDb.NewOpenConnection().Close()
-        ApplicationSettings.DatabaseLocation = location
         WindowMessages.StartMessageListener()
         Dim list As frmMultipleProjects = NewList("Converted")
         Run(list, "AddProjects", CObj(New Object() {Path.Combine(root, "A", "A.vbproj"), Path.Combine(root, "B", "B.vbproj")}))

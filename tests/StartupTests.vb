@@ -7,11 +7,15 @@ Public Class StartupTests
 
     ''' <summary>
     ''' A settings file and database folder of its own; returns the folder, ending in a separator.
+    ''' The converter processes use the machine's database, which the program has made when it
+    ''' first started; it is made here, so no converter makes it, or is stopped making it, in a test.
     ''' </summary>
     Friend Shared Function UseTempSettings(registered As Boolean, expired As Boolean) As String
         Dim dir As String = Path.Combine(Path.GetTempPath(), "vbtocs" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(dir)
         ApplicationSettings.SettingsFileName = dir & "Settings.xml"
+        ApplicationSettings.DatabaseLocation = ""
+        If Not File.Exists(ModOleDb.DatabaseFileName()) Then ModOleDb.NewOpenConnection().Close()
         ApplicationSettings.DatabaseLocation = dir
         ApplicationSettings.Registered = registered
         ApplicationSettings.IsExpiredSubscription = expired
