@@ -9,12 +9,16 @@ Public Class StartupTests
     ''' A settings file and database folder of its own; returns the folder, ending in a separator.
     ''' The converter processes use the machine's database, which the program has made when it
     ''' first started; it is made here, so no converter makes it, or is stopped making it, in a test.
+    ''' One left on this machine without tables, by a converter stopped making it, is made again.
     ''' </summary>
     Friend Shared Function UseTempSettings(registered As Boolean, expired As Boolean) As String
         Dim dir As String = Path.Combine(Path.GetTempPath(), "vbtocs" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(dir)
         ApplicationSettings.SettingsFileName = dir & "Settings.xml"
         ApplicationSettings.DatabaseLocation = ""
+        Using con = ModOleDb.NewOpenConnection(), cmd As New Mono.Data.Sqlite.SqliteCommand("SELECT count(*) FROM sqlite_master WHERE name = 'Project'", con)
+            If CInt(cmd.ExecuteScalar()) = 0 Then File.Delete(ModOleDb.DatabaseFileName())
+        End Using
         If Not File.Exists(ModOleDb.DatabaseFileName()) Then ModOleDb.NewOpenConnection().Close()
         ApplicationSettings.DatabaseLocation = dir
         ApplicationSettings.Registered = registered
