@@ -1,5 +1,5 @@
 #!/usr/bin/env bash
-# Builds every project (stubs, 001, 002, 004, 003, tests) and runs all tests under Mono and Xvfb.
+# Builds every project (stubs, ReportListView, tr, vbtocsdll, vbtocsexe, vbtocs, tests) and runs all tests under Mono and Xvfb.
 set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build vbtocs.slnx -nologo -v q -clp:ErrorsOnly

@@ -1,5 +1,5 @@
 ' Stand-in for the ListViewSortManager library (namespace ListViewSortManager), which can't be had
-' here. Written from its caller, 001's ReportListView: a manager is made for a ListView with one
+' here. Written from its caller, the ReportListView control: a manager is made for a ListView with one
 ' comparer type per column; a click on a column header sorts the rows by that column with its
 ' comparer, and a second click on the same column reverses the order.
 Namespace ListViewSortManager
