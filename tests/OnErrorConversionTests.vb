@@ -1,7 +1,7 @@
 Imports vbtocs
 
 ''' <summary>
-''' On Error GoTo in a converted project (issue 21, point 5): the handler's lines, Return among
+''' On Error GoTo in a converted project: the handler's lines, Return among
 ''' them, go in the catch block, and the function returns the try block's value.
 ''' </summary>
 Public Class OnErrorConversionTests

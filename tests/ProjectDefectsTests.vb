@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports vbtocs
 
 ''' <summary>
-''' Defects seen converting small projects (issue 21, points 1, 2, 6 and 7): checking every file
+''' Defects seen converting small projects: checking every file
 ''' of a project whose files repeat a project import, the notes count the converting form gets, a
 ''' Windows Forms project with a startup module, the About box's Visual Studio versions.
 ''' </summary>
