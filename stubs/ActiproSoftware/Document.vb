@@ -100,9 +100,7 @@ Namespace ActiproSoftware.SyntaxEditor
         Private ReadOnly m_Lines As New List(Of DocumentLine)
 
         Friend Sub New(document As Document, text As String)
-            Dim offset = 0
             Dim start = 0
-            Dim i = 0
             Do
                 Dim lineEnd = text.IndexOfAny(New Char() {ControlChars.Cr, ControlChars.Lf}, start)
                 If lineEnd < 0 Then

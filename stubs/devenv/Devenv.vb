@@ -42,9 +42,7 @@ Module Devenv
         Dim output As New List(Of String)
         Dim succeeded As Integer = 0
         Dim failed As Integer = 0
-        Dim projectNumber As Integer = 0
         For Each project As String In ProjectsToBuild(fileName)
-            projectNumber += 1
             output.Add(String.Format("------ {0} started: Project: {1}, Configuration: {2} ------", title, Path.GetFileNameWithoutExtension(project), configuration))
             If BuildProject(project, configuration, output) Then
                 succeeded += 1
