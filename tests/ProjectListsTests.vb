@@ -147,7 +147,7 @@ Public Class ProjectListsTests
         AnswerNextDialog("OK")
         Run(list, "AddProjectsInFolderRecursively")
 
-        AnswerNextDialog("OK", Sub(f) CType(AllControls(f).OfType(Of CheckedListBox).First, CheckedListBox).SetItemChecked(0, True))
+        AnswerNextDialog("OK", Sub(f) AllControls(f).OfType(Of CheckedListBox).First.SetItemChecked(0, True))
         Run(list, "FilterByVSVersion")
         Assert.Equal({"A", "B"}.Select(Function(n) Path.Combine(root, n, n & ".vbproj")), Paths(list))
 
@@ -345,7 +345,7 @@ Public Class ProjectListsTests
         CType(Member(list, "fbdProjects"), FolderBrowserDialog).SelectedPath = root
         AnswerNextDialog("OK")
         Run(list, "AddProjectsInFolderRecursively")
-        AnswerNextDialog("OK", Sub(f) CType(AllControls(f).OfType(Of CheckedListBox).First, CheckedListBox).SetItemChecked(0, True))
+        AnswerNextDialog("OK", Sub(f) AllControls(f).OfType(Of CheckedListBox).First.SetItemChecked(0, True))
         Run(list, "FilterByVSVersion")
         Assert.Equal(3, Paths(list).Count)
 
