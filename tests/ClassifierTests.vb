@@ -13,7 +13,7 @@ Public Class ClassifierTests
         Dim symbols = {TokenTypes.ADDITION, TokenTypes.BACKSLASH, TokenTypes.COMMA, TokenTypes.CONCATENATION,
                        TokenTypes.DIVISION, TokenTypes.EQUALS, TokenTypes.EXPONENT, TokenTypes.MULTIPLICATION, TokenTypes.SUBTRACT}
         For Each t As TokenTypes In [Enum].GetValues(GetType(TokenTypes))
-            If CInt(t) < 301 AndAlso Regex.IsMatch(t.ToString, "^[A-Z]+$") AndAlso Not symbols.Contains(t) Then
+            If t < TokenTypes.DECIMAL_TOKEN AndAlso Regex.IsMatch(t.ToString, "^[A-Z]+$") AndAlso Not symbols.Contains(t) Then
                 Assert.Equal(CInt(t), ModCDll.ClassifyToken(t.ToString.ToLower))
             End If
         Next

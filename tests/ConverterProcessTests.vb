@@ -22,18 +22,18 @@ Public Class ConverterProcessTests
             If lParam = 0 Then lParam = m.WParam.ToInt32
             Dim key, charCode As Integer
             ExtractMessageData(lParam, key, charCode)
-            If m.Msg >= 23478 AndAlso m.Msg <= 23494 Then Messages.Add(m.Msg)
+            If m.Msg >= VBTOCS_MSG AndAlso m.Msg <= VBTOCS_MSG_GET_ASSEMBLY_ID Then Messages.Add(m.Msg)
             Select Case m.Msg
-                Case 23478 : Events.Add(CType(m_EventType, ConversionEventType).ToString & "|" & object1 & "|" & object2 & "|" & m_Message)
-                Case 23479 : object1 = ""
-                Case 23480 : object1 &= Chr(charCode)
-                Case 23482 : object2 = ""
-                Case 23483 : object2 &= Chr(charCode)
-                Case 23485 : m_Message = ""
-                Case 23486 : m_Message &= Chr(charCode)
-                Case 23488 : m_EventType = charCode
-                Case 23492 : RemoteExecuteSql(lParam)
-                Case 23493 : RemoteExecuteSqlReturnDataTable(lParam)
+                Case VBTOCS_MSG : Events.Add(CType(m_EventType, ConversionEventType).ToString & "|" & object1 & "|" & object2 & "|" & m_Message)
+                Case VBTOCS_MSG_START_OBJ1 : object1 = ""
+                Case VBTOCS_MSG_OBJ1 : object1 &= Chr(charCode)
+                Case VBTOCS_MSG_START_OBJ2 : object2 = ""
+                Case VBTOCS_MSG_OBJ2 : object2 &= Chr(charCode)
+                Case VBTOCS_MSG_START_MSG : m_Message = ""
+                Case VBTOCS_MSG_MSG : m_Message &= Chr(charCode)
+                Case VBTOCS_MSG_EVENT : m_EventType = charCode
+                Case VBTOCS_MSG_EXECSQL : RemoteExecuteSql(lParam)
+                Case VBTOCS_MSG_EXECSQL_RETURN_DATATABLE : RemoteExecuteSqlReturnDataTable(lParam)
             End Select
             MyBase.WndProc(m)
         End Sub
@@ -66,7 +66,7 @@ Public Class ConverterProcessTests
             If Not converter.HasExited Then converter.Kill()
             Application.DoEvents()
 
-            Assert.Contains(23493, form.Messages)
+            Assert.Contains(CInt(VBTOCS_MSG_EXECSQL_RETURN_DATATABLE), form.Messages)
             Assert.Contains("FileParsed|Größe.vb|5|", form.Events)
             Assert.Equal("DoneChecking|||", form.Events.Last)
         End Using

@@ -54,7 +54,7 @@ Public Class DatabaseTests
         Assert.Empty(GetProjectFileRelations(projectId))
 
         UpdateProjectStatus(projectId, ProjectStatus.Converted_With_Errors)
-        Assert.Equal(4, GetProjectStatusId(projectId))
+        Assert.Equal(CInt(ProjectStatus.Converted_With_Errors), GetProjectStatusId(projectId))
         UpdateProjectVisualStudioVersion(projectId, VisualStudioVersionEnum.VS2015)
         Dim name As String = "", version As String = ""
         GetProjectNameVersion(projectId, name, version)

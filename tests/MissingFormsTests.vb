@@ -87,7 +87,7 @@ Public Class MissingFormsTests
 
         Dim row As Hashtable = GetRow("ConversionNoteType", id)
         Assert.Equal("Edited note", row("ShortDescription"))
-        Assert.Equal(1, CInt(row("ConversionNoteSeverityId")))
+        Assert.Equal(CInt(ConversionNoteSeverity.Critical), CInt(row("ConversionNoteSeverityId")))
     End Sub
 
 End Class

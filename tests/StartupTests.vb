@@ -39,7 +39,7 @@ Public Class StartupTests
         Assert.Equal(dir, ApplicationSettings.DatabaseLocation)
         Assert.Equal(ConnectionState.Open, ModOleDb.Con.State)
         Assert.True(File.Exists(dir & "vbtocs2.mdb"))
-        Assert.Equal(2, CInt(CType(modVbtocs.ProblemTypeRows(CInt(ProblemTypes.On_Error_Resume_Next)), DataRow)("ProblemSeverityId")))
+        Assert.Equal(CInt(ProblemSeverity.High), CInt(CType(modVbtocs.ProblemTypeRows(CInt(ProblemTypes.On_Error_Resume_Next)), DataRow)("ProblemSeverityId")))
         Assert.True(ModCommon.IsTrialVersion)
         Assert.True(modVbtocs.HasCommandLineArguments)
         Dim first = modVbtocs.Commands.Dequeue()
