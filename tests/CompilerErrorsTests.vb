@@ -72,9 +72,9 @@ Public Class CompilerErrorsTests
         Assert.Equal("int.", e0.ErrorTextWord(6))
         Assert.Equal("y", CType(cs.CompilerErrors.Contents(1), CSharpCompilerError).ErrorTextWord(2))
         Assert.StartsWith("'B' does not contain a definition for 'Foo' and no accessible extension method", CType(cs.CompilerErrors.Contents(2), CompilerErrorCS1061).ErrorText)
-        Dim e2 As CompilerErrorAbstract = cs.CompilerErrors.Contents(3)
-        Assert.Equal("CS2001", e2.CompilerError.ErrorNumber)
-        Assert.Equal("Source file 'x.cs' could not be found", e2.ErrorText)
+        Dim e3 As CompilerErrorAbstract = cs.CompilerErrors.Contents(3)
+        Assert.Equal("CS2001", e3.CompilerError.ErrorNumber)
+        Assert.Equal("Source file 'x.cs' could not be found", e3.ErrorText)
 
         File.WriteAllLines(resultsFile, {
             "c:\src\App\Form1.vb(3) : error BC30451: 'y' is not declared. It may be inaccessible due to its protection level.",
