@@ -3,10 +3,10 @@ Imports vbtocs
 ''' <summary>
 ''' The settings store (ApplicationSettings) and the Visual Studio version helpers of ModCommon.
 ''' </summary>
-Public Class SharedLayerTests
+Public Class SettingsAndVisualStudioVersionsTests
     Implements IDisposable
 
-    Private ReadOnly m_Folder As String = Path.Combine(Path.GetTempPath(), "SharedLayerTests" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly m_Folder As String = Path.Combine(Path.GetTempPath(), "SettingsAndVisualStudioVersionsTests" & Guid.NewGuid.ToString("N"))
 
     Public Sub New()
         Directory.CreateDirectory(m_Folder)

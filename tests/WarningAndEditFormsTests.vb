@@ -5,7 +5,7 @@ Imports vbtocs
 ''' The forms that hand a value back to their caller: the Shared answers of the two warnings and
 ''' the type rows the two edit dialogs write.
 ''' </summary>
-Public Class MissingFormsTests
+Public Class WarningAndEditFormsTests
 
     Private Shared Sub Click(frm As Form, buttonName As String)
         CType(frm.Controls.Find(buttonName, True)(0), Button).PerformClick()
