@@ -115,8 +115,8 @@ Public Module ModDatabase
 		
     End Sub
 
-    ' This overload and the String overload of InsertOrFindProject came from ModDatabaseCommon: a
-    ' name declared in two modules is ambiguous to unqualified callers, so each pair lives here.
+    ' This overload and the String overload of InsertOrFindProject stand here beside their other
+    ' overloads: a name declared in two modules is ambiguous to unqualified callers.
     Public Sub InsertProjectProblem(ByVal projectId As Integer, ByVal problemTypeId As ProblemTypes, Optional ByVal longDescription As String = "")
         longDescription = GetLongDescription(longDescription, problemTypeId)
         InsertProblem(projectId, problemTypeId, longDescription)
