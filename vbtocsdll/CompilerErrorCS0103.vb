@@ -370,7 +370,7 @@ Public NotInheritable Class CompilerErrorCS0103
     Private Function MakeNewLineReplaceFirstTerm(newIdent As String) As String
         Dim after = LineAfterColumn()
         Dim n = SearchTargetLineFor(after, ".", 1)
-        Dim newLine = LineBeforeColumn() & newIdent & CStr(If(n > 0, Mid(after, n), ""))
+        Dim newLine = LineBeforeColumn() & newIdent & If(n > 0, Mid(after, n), "")
         Return newLine
     End Function
     Public Overrides Function FixLine() As String
