@@ -76,10 +76,6 @@ Public Class StatementTokenCollection
 		Return Me
 	End Function
 	''' <summary>
-	''' Returns a C# type name, using "object" for empty or unresolved expressions. If an exception
-	''' is caught, the partial result is returned, which may be "".
-	''' </summary>
-	''' <summary>
 	''' The expression in C#, converted from its own type to the given type: a type name, or a
 	''' definition (variable, property, ...) whose declared type is used.
 	''' </summary>
@@ -91,6 +87,10 @@ Public Class StatementTokenCollection
 		Return ModMain.ConvertToType(s, CType(toType, IVBConverterObject).ToTargetLanguage(), TypeToTargetType())
 	End Function
 
+	''' <summary>
+	''' Returns a C# type name, using "object" for empty or unresolved expressions. If an exception
+	''' is caught, the partial result is returned, which may be "".
+	''' </summary>
 	Public Overridable Function TypeToTargetType(Optional ByRef isGuess As Boolean = False) As String
 
 		Dim returnValue = ""
