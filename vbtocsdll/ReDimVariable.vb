@@ -167,7 +167,7 @@ Public NotInheritable Class ReDimVariable
 #End Region
 
 #Region "Properties"
-    ' to force of the codefix for bug #5173
+    ' Set by the CS0206 fix: the target is converted as a property, whatever it resolves to.
     Public ForceProperty As Boolean = False
 
     Public ReDimObject As TokenCollection
