@@ -633,8 +633,7 @@ Public Module modVbtocs
         ExecSql("delete from project where id=" & CStr(projectId))
 
         If removeTargetDirectory Then
-            Dim r As Hashtable = projectRow
-            Dim targetDirectory As String = CStr(r("TargetDirectory"))
+            Dim targetDirectory As String = CStr(projectRow("TargetDirectory"))
             Try
                 If Directory.Exists(targetDirectory) Then
                     Directory.Delete(targetDirectory, True)
