@@ -263,7 +263,7 @@ Public Class frmCheckingStatus
                     lblMessage.Height = FindLabelHeight(lblMessage) + 20
 
                     btnConvert.Top = btnViewProblems.Top + btnViewProblems.Height + 10
-                    btnConvert.Enabled = (highestSeverityId <> 1)
+                    btnConvert.Enabled = (highestSeverityId <> ProblemSeverity.Critical)
                     btnViewProblems.Enabled = True
                     cboAfterChecking.Enabled = True
                     cboAfterChecking.Visible = True
