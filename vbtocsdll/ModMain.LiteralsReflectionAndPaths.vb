@@ -627,9 +627,6 @@ LoopPoint:
         End Select
     End Function
 
-    '''<summary>
-    ''' Look to see if strGet is the name of a well-known method of String.
-    '''</summary>
     ''' <summary>
     ''' Whether System.String has a public instance method or property named memberName (in any
     ''' case), so a call on a value typed object can be made on it as a string.
@@ -640,6 +637,9 @@ LoopPoint:
             System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.IgnoreCase).Length > 0
     End Function
 
+    '''<summary>
+    ''' Look to see if methodName is the name of a well-known method of String.
+    '''</summary>
     Public Function IsWellKnownStringMethod(ByVal methodName As String) As Boolean
         Select Case methodName.ToUpper
             Case "TOUPPER", "TOLOWER", "TRIM", "SUBSTRING", "TOCHARARRAY", "SPLIT"
