@@ -61,14 +61,14 @@ Partial Public Class VBProjectFile
     'added 6/24/20
     Private m_AllModuleLines As LogicalLineCollection = Nothing
     Public ProjectTypeGuids As New List(Of ProjectTypeGuid)
-    Public UsesInternalXmlHelper As Boolean 'c14.2b
+    Public UsesInternalXmlHelper As Boolean
     Public ExtensionMethods As New IdentifierIndexedCollection 'added 3/19/22
     Public ExternalExtensionMethods As New Dictionary(Of String, Dictionary(Of String, List(Of MethodInfo)))  'added 5/9/22
     Public ExternalExtensionAssemblies As New Dictionary(Of String, Integer)  'added 5/9/22
-    Private ThreadSafeObjectProviderUsed As Boolean 'c14.5
-    Private ToolsVersion As String 'c14.12
-    Public TargetDirectory As String 'c14.14
-    Public OverrideTargetFolder As Boolean 'c14.14
+    Private ThreadSafeObjectProviderUsed As Boolean
+    Private ToolsVersion As String
+    Public TargetDirectory As String
+    Public OverrideTargetFolder As Boolean
     Private FileContents As String = ""
     Public CrossReferenceFileThread As System.Threading.Thread
     Public MyType As String
@@ -521,7 +521,7 @@ Partial Public Class VBProjectFile
             TargetFrameworkVersion = XmlNodeInnerText(docmt, "TargetFrameworkVersion")
             TargetFramework = XmlNodeInnerText(docmt, "TargetFramework")
             OutputPath = ReplaceBuildMacros(XmlNodeInnerText(docmt, "OutputPath"))
-            ToolsVersion = XmlNodeAttributeValue(docmt, "Project", "ToolsVersion") 'c14.12
+            ToolsVersion = XmlNodeAttributeValue(docmt, "Project", "ToolsVersion")
             MyType = XmlNodeInnerText(docmt, "MyType")
             Dim xn1 As XmlNode, xn2 As XmlNode
             ' When a VisualBasic element is present, the GUID and version are attributes of it.
@@ -593,18 +593,18 @@ Partial Public Class VBProjectFile
                 ' COM and project references go into the same list and are read with the same
                 ' child element names.
                 an = XmlNodesNamed(docmt, "Reference")  'VS2005 web.xml
-                For Each a As XmlNode In XmlNodesNamed(docmt, "COMReference") 'ir84
+                For Each a As XmlNode In XmlNodesNamed(docmt, "COMReference")
                     an.Add(a)
                 Next
-                For Each a As XmlNode In XmlNodesNamed(docmt, "ProjectReference") '#1180
+                For Each a As XmlNode In XmlNodesNamed(docmt, "ProjectReference")
                     an.Add(a)
                 Next
             Else  'VS2003
                 an = XmlNodesNamed(rn, "Reference")
             End If
-            Dim n As New System.Reflection.AssemblyName 'IR38
+            Dim n As New System.Reflection.AssemblyName
             For Each a As XmlNode In an
-                Dim r As New AssemblyReference 'ir38
+                Dim r As New AssemblyReference
                 If IsVS2003() Then
                     r.Name = XmlNodeAttributeValue(a, "Name")
                     r.AssemblyName = XmlNodeAttributeValue(a, "AssemblyName")
@@ -637,13 +637,13 @@ Partial Public Class VBProjectFile
                             If .Name = "" Then
                                 .Name = ar(0)
                             Else
-                                .Include = ar(0) 'iR118
+                                .Include = ar(0)
                             End If
                             If ar.Length >= 4 Then .FullyQualifiedName = s
                         End If
                         ' For Silverlight projects the HintPath is replaced only when a DLL path
                         ' is found for the name.
-                        If IsSilverlightProject() Then 'ir203
+                        If IsSilverlightProject() Then
                             Dim ssh As String
                             ssh = SilverlightDllFileName(.Name, ToolsVersion)
                             If ssh <> "" Then .HintPath = ssh
@@ -659,8 +659,8 @@ Partial Public Class VBProjectFile
                 ' References are unique by name and the first one wins. A later duplicate only
                 ' supplies its HintPath when the existing one has none.
                 If Not References.ContainsAssemblyNamed(r.Name) Then
-                    References.Add(r) 'ir38 ri79
-                Else 'ir38
+                    References.Add(r)
+                Else
                     Dim r2 = References.GetAssemblyNamed(r.Name)
                     If r2.HintPath = "" Then r2.HintPath = r.HintPath
                 End If
