@@ -544,8 +544,7 @@ Partial Public Module ModMain
             Try
                 keepTrying = False
                 Dim d As New DelCopyFile(AddressOf _CopyFile)
-                Dim h As Threading.WaitHandle = d.BeginInvoke(fromFile, toFile, projectFile, Nothing, Nothing).AsyncWaitHandle
-                Return h
+                Return d.BeginInvoke(fromFile, toFile, projectFile, Nothing, Nothing).AsyncWaitHandle
             Catch ex As Exception
                 Dim errorAction As FileErrorActionType = ApplicationSettings.FileErrorAction
 
