@@ -8,7 +8,7 @@ Partial Public Module ModMain
 
     ''' <summary>
     ''' Scores how well an argument of numeric type argTypeStr fits a parameter of type defTypeStr,
-    ''' from 3 to 5, higher being better. 5 means the same type under any alias. 4 and 3 rank the
+    ''' from 3 to 5, higher being better. 5 (EXACT_MATCH) means the same type under any alias. 4 and 3 rank the
     ''' other pairings: INTEGER to LONG scores 4 and INTEGER to SHORT scores 3. Matching is exact,
     ''' so both names must be upper-case and carry no "SYSTEM." prefix.
     ''' </summary>
@@ -17,7 +17,7 @@ Partial Public Module ModMain
             Case "INT", "INT32", "INTEGER"
                 Select Case defTypeStr
                     Case "INT", "INT32", "INTEGER"
-                        Return 5
+                        Return EXACT_MATCH
                     Case "INT16", "UINT16", "SHORT", "USHORT"
                         Return 3
                     Case "INT64", "UINT64", "UINT32", "LONG", "ULONG", "SINGLE", "FLOAT", "DOUBLE", "DECIMAL"
@@ -30,14 +30,14 @@ Partial Public Module ModMain
                 End Select
             Case "INT16", "SHORT"
                 If defTypeStr = "INT16" OrElse defTypeStr = "SHORT" Then
-                    Return 5
+                    Return EXACT_MATCH
                 Else
                     Return 4
                 End If
             Case "UINT16", "USHORT"
                 Select Case defTypeStr
                     Case "UINT16", "USHORT"
-                        Return 5
+                        Return EXACT_MATCH
                     Case "INT16", "SHORT"
                         Return 3
                     Case Else
@@ -45,12 +45,12 @@ Partial Public Module ModMain
                 End Select
             ' A DOUBLE argument scores 5 against DOUBLE and 3 against every other parameter type.
             Case "DOUBLE"
-                If defTypeStr = "DOUBLE" Then Return 5
+                If defTypeStr = "DOUBLE" Then Return EXACT_MATCH
                 Return 3
             Case "FLOAT", "SINGLE"
                 Select Case defTypeStr
                     Case "FLOAT", "SINGLE"
-                        Return 5
+                        Return EXACT_MATCH
                     Case "INT", "INT32", "INTEGER", "UINT16", "USHORT", "LONG", "DECIMAL", "UINT32", "UINT64", "ULONG", "INT64"
                         Return 3
                     Case "DOUBLE"
@@ -62,7 +62,7 @@ Partial Public Module ModMain
             Case "LONG", "INT64"
                 Select Case defTypeStr
                     Case "LONG", "INT64"
-                        Return 5
+                        Return EXACT_MATCH
                     Case "FLOAT", "DOUBLE", "SINGLE", "DECIMAL"
                         Return 4
                     Case Else
@@ -71,7 +71,7 @@ Partial Public Module ModMain
             Case "DECIMAL"
                 Select Case defTypeStr
                     Case "DECIMAL"
-                        Return 5
+                        Return EXACT_MATCH
                     Case "FLOAT", "DOUBLE", "SINGLE"
                         Return 4
                     Case Else
@@ -80,7 +80,7 @@ Partial Public Module ModMain
             Case "UINT", "UINT32"
                 Select Case defTypeStr
                     Case "UINT", "UINT32"
-                        Return 5
+                        Return EXACT_MATCH
                     Case "FLOAT", "DOUBLE", "SINGLE", "DECIMAL", "UINT64", "LONG"
                         Return 4
                     Case Else
@@ -89,7 +89,7 @@ Partial Public Module ModMain
             Case "UINT64", "ULONG"
                 Select Case defTypeStr
                     Case "UINT64", "ULONG"
-                        Return 5
+                        Return EXACT_MATCH
                     Case "FLOAT", "DOUBLE", "SINGLE", "DECIMAL"
                         Return 4
                     Case Else

@@ -158,7 +158,7 @@ Partial Public Class VBProjectFile
                             End If
                         End If
 
-                        l = Replace(l, "F184B08F-C81C-45F6-A57F-5ABD9991F28F", TARGET_PROJECT_TYPE_GUID)
+                        l = Replace(l, VB_PROJECT_TYPE_GUID, TARGET_PROJECT_TYPE_GUID)
 
                         If l Is Nothing Then l = ""
                         If CurrentProject Is Nothing OrElse Not CurrentProject.IsVS2003() Then
