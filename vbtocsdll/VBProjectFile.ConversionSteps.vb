@@ -132,7 +132,6 @@ Partial Public Class VBProjectFile
                 ExportDuration = ExportDuration.Add(m_ParseTime)
                 UpdateProjectConversionStats(ExportDuration.TotalSeconds)
                 Me.ElapsedTime = ExportDuration.TotalSeconds
-                Dim Value1 As Long = ApplicationSettings.CumulativeVBLines
                 ApplicationSettings.CumulativeVBLines = ApplicationSettings.CumulativeVBLines + NbrPhysicalLines()
                 ApplicationSettings.CumulativeCSLines = ApplicationSettings.CumulativeCSLines + NbrTargetLines()
 
