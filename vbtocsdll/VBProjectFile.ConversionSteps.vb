@@ -60,8 +60,8 @@ Partial Public Class VBProjectFile
             If ApplicationSettings.LogDiagnostics Then WriteDiagnosticLine("Project", "CopyNonVBFiles")
             ' Non-VB files are copied on a separate thread while the pre-conversion steps run. The
             ' thread starts only after the target and properties directories exist.
-            Dim t2 As New Thread(AddressOf Me.CopyNonVBFiles)
-            t2.Start()
+            Dim copyThread As New Thread(AddressOf Me.CopyNonVBFiles)
+            copyThread.Start()
             If CurrentProject IsNot Nothing AndAlso CurrentProject.IsVS2008OrGreater() Then ParseLinqQueryExpressions()
             ResolveIdentifiers()
 
@@ -102,7 +102,7 @@ Partial Public Class VBProjectFile
             DoneWithPreConversionSteps = True
 
             ' ConvertToTargetLanguage must not start until the non-VB file copy has finished.
-            t2.Join()
+            copyThread.Join()
 
             ConvertToTargetLanguage()
 
