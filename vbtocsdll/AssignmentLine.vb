@@ -268,7 +268,7 @@ Public NotInheritable Class AssignmentLine
 					rightParen.SetForArrayTrue()
 					leftParen.SetForArrayTrue()
 					For Each t As Token In RightSideTokens.Contents
-						If t.IsIdentifierReferenceToken AndAlso t.AsIdentifierReferenceToken.LastTerm.au.ToUpper = id.LastTerm.au.ToUpper AndAlso t.AsIdentifierReferenceToken.Definition Is Nothing AndAlso t.NextLogicalToken IsNot Nothing AndAlso t.NextLogicalToken.IsLeftParenToken Then
+						If t.IsIdentifierReferenceToken AndAlso t.AsIdentifierReferenceToken.LastTerm.Term.ToUpper = id.LastTerm.Term.ToUpper AndAlso t.AsIdentifierReferenceToken.Definition Is Nothing AndAlso t.NextLogicalToken IsNot Nothing AndAlso t.NextLogicalToken.IsLeftParenToken Then
 							leftParen = CType(t.NextLogicalToken, LeftParenToken)
 							rightParen = leftParen.MatchingRightParenToken
 							rightParen.SetForArrayTrue()

@@ -582,7 +582,7 @@ Public Class ClassLine
                         ' ShutDownStyle is renamed to ShutdownStyle, because C# matches the member
                         ' name case-sensitively.
                         For Each t As Term In l.TermsNamed("ShutDownStyle")
-                            t.au = "ShutdownStyle"
+                            t.Term = "ShutdownStyle"
                         Next
                     Next
                     Exit For

@@ -77,7 +77,7 @@ Public NotInheritable Class ExternalAssembly
   End Property
 
   ''' <summary>
-  ''' Per-instance miss caches, keyed by term.au, the token value and the lookup key, so a failed
+  ''' Per-instance miss caches, keyed by term.Term, the token value and the lookup key, so a failed
   ''' lookup is not repeated.
   ''' </summary>
   Private _ResolveProjectImportRejects As New Dictionary(Of String, Integer)
@@ -102,7 +102,7 @@ Public NotInheritable Class ExternalAssembly
         Dim sIdentifier As String
 
         If identifier = "" Then
-          sIdentifier = term.au
+          sIdentifier = term.Term
         Else
           sIdentifier = identifier
         End If
@@ -149,7 +149,7 @@ Public NotInheritable Class ExternalAssembly
           ' A Static local in an instance member, so each ExternalAssembly has its own table, and
           ' it keeps module misses for the object's lifetime.
           Static moduleRejects As New Hashtable
-          Dim referenceKey As String = term.au & " " & term.Token.Value
+          Dim referenceKey As String = term.Term & " " & term.Token.Value
           If Not moduleRejects.Contains(referenceKey) Then
             If ResolveInModules(term, identifier) Then Return True
             moduleRejects.Add(referenceKey, 1)
@@ -180,7 +180,7 @@ Public NotInheritable Class ExternalAssembly
 
   Private Function ResolveToProjectImports(ByVal term As Term, ByVal key As String) As Boolean
 
-    Dim referenceKey As String = term.au + "+" + term.Token.Value + "+" + key
+    Dim referenceKey As String = term.Term + "+" + term.Token.Value + "+" + key
 
     If _ResolveProjectImportRejects.ContainsKey(referenceKey) Then Return False
 
@@ -237,7 +237,7 @@ Public NotInheritable Class ExternalAssembly
 
     Dim type As Type = Nothing
 
-    Dim referenceKey As String = term.au + "+" + term.Token.Value + "+" + key
+    Dim referenceKey As String = term.Term + "+" + term.Token.Value + "+" + key
 
     If _ResolveFileImportRejects.Contains(referenceKey) Then Return False
 
@@ -465,13 +465,13 @@ FINISH_NAMESPACE_MATCHING:
       term.IsNamespace = True
 
       ' Values keep the original casing. The first segment that ShouldCorrectSpelling accepts is
-      ' copied into term.au.
+      ' copied into term.Term.
       Dim fn As String = CStr(Namespaces.Item(s))
 
       If fn IsNot Nothing Then
         For Each si As String In fn.Split("."c)
-          If ShouldCorrectSpelling(si, term.au) Then
-            term.au = si
+          If ShouldCorrectSpelling(si, term.Term) Then
+            term.Term = si
             Exit For
           End If
         Next

@@ -261,11 +261,11 @@ Public Class ExternalType
                 ' calling arguments come into play. However, the index is mostly
                 ' not going to change functionality.
                 If identifier = "" Then
-                    eo = Me(term.au, includeProtected, ac)
+                    eo = Me(term.Term, includeProtected, ac)
                 Else
                     eo = Me(identifier, includeProtected, ac)
                     If IsNothing(eo) Then
-                        eo = Me(term.au, includeProtected, ac)
+                        eo = Me(term.Term, includeProtected, ac)
                     End If
                 End If
 
@@ -284,12 +284,12 @@ Public Class ExternalType
 
                 ' for left calls with no arguments, try indexing instead
                 If termArgumentCount = 2 AndAlso objectArgumentCount = 0 AndAlso _
-                    term.au.ToUpper = "LEFT" Then
+                    term.Term.ToUpper = "LEFT" Then
                     Return False
                 End If
 
                 If termArgumentCount = 0 AndAlso objectArgumentCount = 2 AndAlso _
-                    term.au.ToUpper = "LEFT" Then
+                    term.Term.ToUpper = "LEFT" Then
                     Return False
                 End If
 

@@ -17,11 +17,11 @@ Public NotInheritable Class HandlesClauseToken
     End Sub
     Public Function EventName() As String
         ' The event is the last term of the clause.
-        Return LastTerm().au
+        Return LastTerm().Term
     End Function
     Public Function VarName() As String
         ' The object is the first term of the clause.
-        Return FirstTerm().au
+        Return FirstTerm().Term
     End Function
     ''' <summary>
     ''' Builds a C# "target += handler;" statement for one Handles clause. If anything throws, it
@@ -107,7 +107,7 @@ Public NotInheritable Class HandlesClauseToken
                     ' The qualifier becomes the terms before the first one whose name matches this
                     ' segment, ignoring case. Only the first term gets True passed to Value.
                     For k As Integer = 0 To t.ContentsCount - 1
-                        If t(k).au.ToUpper = m.ToUpper Then
+                        If t(k).Term.ToUpper = m.ToUpper Then
                             For j As Integer = 0 To k - 1 Step 1
                                 qualifier = qualifier & "." & t(j).Value(IIf(j = 0, True, False))
                             Next

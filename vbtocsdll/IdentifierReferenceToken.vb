@@ -279,8 +279,8 @@ Public Class IdentifierReferenceToken
 				For j = 0 To Me.Definition.Terms.Length - 1
 					Dim thisTerm As Term = Me.Terms(i)
 					Dim definitionTerm As Term = Me.Definition.Terms(j)
-					If ModMain.ShouldCorrectSpelling(definitionTerm.au, thisTerm.au) Then
-						thisTerm.au = definitionTerm.au
+					If ModMain.ShouldCorrectSpelling(definitionTerm.Term, thisTerm.Term) Then
+						thisTerm.Term = definitionTerm.Term
 					End If
 				Next
 			Next
@@ -307,7 +307,7 @@ Public Class IdentifierReferenceToken
 			If IsNothing(Me.Project) OrElse IsNothing(Me.FirstTerm) Then
 				Return
 			End If
-			If IsNothing(Me.FirstTerm.au) OrElse IsNothing(Me.Project.RootNamespace) Then
+			If IsNothing(Me.FirstTerm.Term) OrElse IsNothing(Me.Project.RootNamespace) Then
 				Return
 			End If
 			If Me.FirstTerm.TermUpper <> Me.Project.RootNamespace.ToUpper Then
@@ -436,7 +436,7 @@ Public Class IdentifierReferenceToken
 					End If
 				End If
 			End If
-			Dim prefix As String = leadingTerm.au
+			Dim prefix As String = leadingTerm.Term
 			For i As Integer = 1 To Me.Terms.Ubound
 				' The For bound is read only once, but resolving a term can replace this token's
 				' Terms (ResolveTermFromNamespace rebuilds them without manually added namespace
@@ -455,12 +455,12 @@ Public Class IdentifierReferenceToken
 				If Not thisTerm Is Nothing Then
 					' Each term's Identifier is the dotted path up to it: for A.B.C, term 1 gets
 					' A.B and term 2 gets A.B.C.
-					prefix = prefix & "." & thisTerm.au
+					prefix = prefix & "." & thisTerm.Term
 					thisTerm.Identifier = prefix
 					If Not thisTerm.IsResolved Then
 
 						' A blank previous term means the name started with ".".
-						If prevTerm.au = "" AndAlso prevTerm.Definition Is Nothing Then
+						If prevTerm.Term = "" AndAlso prevTerm.Definition Is Nothing Then
 							Me.ResolveBlankFirstTermSpecialCase(thisTerm, prefix, tryQualifyingWithImports)
 						End If
 
@@ -550,23 +550,23 @@ Public Class IdentifierReferenceToken
 	''' looked up as full names.
 	''' </summary>
 	Private Sub PrefixWithSystemNamespace()
-		Select Case Me.FirstTerm.au.ToUpper
+		Select Case Me.FirstTerm.Term.ToUpper
 			Case "RUNTIME"
 				If Not Me.FirstTerm.NextTerm Is Nothing _
-					AndAlso Not Me.FirstTerm.NextTerm.au Is Nothing _
-					AndAlso (Me.FirstTerm.NextTerm.au.ToUpper = "INTEROPSERVICES" _
-					OrElse Me.FirstTerm.NextTerm.au.ToUpper = "COMPILERSERVICES" _
-					OrElse Me.FirstTerm.NextTerm.au.ToUpper = "HOSTING" _
-					OrElse Me.FirstTerm.NextTerm.au.ToUpper = "REMOTING" _
-					OrElse Me.FirstTerm.NextTerm.au.ToUpper = "SERIALIZATION") Then
+					AndAlso Not Me.FirstTerm.NextTerm.Term Is Nothing _
+					AndAlso (Me.FirstTerm.NextTerm.Term.ToUpper = "INTEROPSERVICES" _
+					OrElse Me.FirstTerm.NextTerm.Term.ToUpper = "COMPILERSERVICES" _
+					OrElse Me.FirstTerm.NextTerm.Term.ToUpper = "HOSTING" _
+					OrElse Me.FirstTerm.NextTerm.Term.ToUpper = "REMOTING" _
+					OrElse Me.FirstTerm.NextTerm.Term.ToUpper = "SERIALIZATION") Then
 
 					Me.Value = "System." & Me.Value
 				End If
 			Case "WINDOWS"
 				If Not Me.FirstTerm.NextTerm Is Nothing _
-					AndAlso Not Me.FirstTerm.NextTerm.au Is Nothing Then
+					AndAlso Not Me.FirstTerm.NextTerm.Term Is Nothing Then
 
-					Select Case Me.FirstTerm.NextTerm.au.ToUpper
+					Select Case Me.FirstTerm.NextTerm.Term.ToUpper
 						Case "FORMS", "INPUT", "MARKUP"
 							Me.Value = "System." & Me.Value
 					End Select
@@ -609,7 +609,7 @@ Public Class IdentifierReferenceToken
 	''' Only the first class name token matching the next term is used.
 	''' </summary>
 	Private Sub ResolveMyForms(term As Term)
-		For Each nameToken As ClassNameToken In Me.Project.ClassNameTokensMatching(term.NextTerm.au).Contents
+		For Each nameToken As ClassNameToken In Me.Project.ClassNameTokensMatching(term.NextTerm.Term).Contents
 			term.NextTerm.Definition = nameToken
 			term.NextTerm.ResolutionType = ModResolutionTypes.ResolutionType.CONTAINING_NAME
 			Exit For
@@ -710,7 +710,7 @@ Public Class IdentifierReferenceToken
 					End If
 				End If
 			End If
-			Dim t As String = leadingTerm.au
+			Dim t As String = leadingTerm.Term
 			For i As Integer = 1 To Me.Terms.Ubound
 				' Resolving a term can replace Terms, so the bound read by the For statement can
 				' be stale.
@@ -722,10 +722,10 @@ Public Class IdentifierReferenceToken
 					Me.ResolveMy(tt)
 				End If
 				If Not tt Is Nothing Then
-					t = t & "." & tt.au
+					t = t & "." & tt.Term
 					tt.Identifier = t
 					If Not tt.IsResolved Then
-						If pt.au = "" AndAlso pt.Definition Is Nothing Then
+						If pt.Term = "" AndAlso pt.Definition Is Nothing Then
 							Me.ResolveBlankFirstTermSpecialCase(tt, t, tryQualifyingWithImports)
 						End If
 						If pt.IsNamespace Then
@@ -847,7 +847,7 @@ Public Class IdentifierReferenceToken
 				' The last segment of the cached namespace replaces the term text: a cached
 				' System.Windows.Forms gives Forms.
 				Dim nsParts() As String = Split(ModNamespaceCache.NamespaceCacheValue(identifier), ".")
-				term.au = nsParts(UBound(nsParts))
+				term.Term = nsParts(UBound(nsParts))
 				Return
 			End If
 
@@ -910,7 +910,7 @@ Public Class IdentifierReferenceToken
 				Return False
 			End If
 
-			Select Case term.au
+			Select Case term.Term
 				Case "Me", "", "MyBase", "MyClass"
 					Return False
 			End Select
@@ -919,7 +919,7 @@ Public Class IdentifierReferenceToken
 			If Not term Is Nothing AndAlso Not term.Token Is Nothing AndAlso Not term.Token.Project Is Nothing Then
 				allIdentifiers = term.Token.Project.AllIdentifiers
 			End If
-			If Not allIdentifiers Is Nothing AndAlso Not term.au Is Nothing AndAlso allIdentifiers(term.TermUpper) Then
+			If Not allIdentifiers Is Nothing AndAlso Not term.Term Is Nothing AndAlso allIdentifiers(term.TermUpper) Then
 				Dim sameNamedIdentifiers As New SameNamedIdentifierTokenCollection
 				Dim sameNamed As SameNamedIdentifierTokenCollection = allIdentifiers.Item(term.TermUpper)
 				For Each sni As Token In sameNamed.Contents
@@ -1015,7 +1015,7 @@ Public Class IdentifierReferenceToken
 							' Extension methods are matched on name first. They are kept only
 							' where the C# text of their first parameter type equals the C# text
 							' of the preceding term's type.
-							If Not term.au Is Nothing AndAlso Me.Project.ExtensionMethods.ContainsIdentifier(term.au) Then
+							If Not term.Term Is Nothing AndAlso Me.Project.ExtensionMethods.ContainsIdentifier(term.Term) Then
 								If Not prevTerm.Definition.Type Is Nothing Then
 									Dim preceedingType As String = prevTerm.Definition.Type.ToTargetLanguage
 									Dim extensions As SameNamedIdentifierTokenCollection = Project.ExtensionMethods.Item(term.TermUpper)
@@ -1134,7 +1134,7 @@ Public Class IdentifierReferenceToken
 						Return
 					End If
 
-				ElseIf leadingTerm.au.Length = 0 Then
+				ElseIf leadingTerm.Term.Length = 0 Then
 					' .MyType.MyVariable
 					If Me.ResolveBlankFirstTerm(leadingTerm) Then Return
 				Else
@@ -1222,7 +1222,7 @@ Public Class IdentifierReferenceToken
 							' becomes DateTime.Now.
 							If ResolveFirstTermContainingLines(leadingTerm) Then Return
 							leadingTerm.Definition = ExternalType.InstanceFor(GetType(DateTime))
-							leadingTerm.au = "DateTime.Now"
+							leadingTerm.Term = "DateTime.Now"
 							Return
 					End Select
 
@@ -1267,7 +1267,7 @@ Public Class IdentifierReferenceToken
 			If splitTerm = "VB" Then
 				leadingTerm.ResolutionType = ModResolutionTypes.ResolutionType.EXTERNAL_ASSEMBLY_NAMESPACE
 				leadingTerm.IsNamespace = True
-				leadingTerm.au = "Microsoft.VisualBasic"
+				leadingTerm.Term = "Microsoft.VisualBasic"
 				Return
 			End If
 		Catch ex As Exception
@@ -1474,7 +1474,7 @@ Public Class IdentifierReferenceToken
 			' The first hit prefixes the name with that namespace and is added to the namespace
 			' cache.
 			For Each importStatement As String In Me.File.AllImportDefinitions
-				identifier = importStatement & "." & term.au
+				identifier = importStatement & "." & term.Term
 				Dim key As String = identifier.ToUpper
 				If aic.Namespaces.Contains(key) Then
 					Dim namespaceString As String = aic.Namespaces(key).ToString
@@ -1483,7 +1483,7 @@ Public Class IdentifierReferenceToken
 					' appended.
 					If Not ModMain.CurrentProject Is Nothing _
 						AndAlso ModMain.CurrentProject.IsVS2010OrGreater AndAlso namespaceString = "Microsoft.VisualBasic.Compatibility.VB6" _
-						AndAlso Me.IsVB6SupportMember(Me.LastTerm().au) Then
+						AndAlso Me.IsVB6SupportMember(Me.LastTerm().Term) Then
 
 						namespaceString &= ".Support"
 					End If
@@ -1541,7 +1541,7 @@ Public Class IdentifierReferenceToken
 							term.Definition = nameToken
 							term.ResolutionType = ModResolutionTypes.ResolutionType.CONTAINING_NAMESPACE_CLASS
 							If ModMain.ShouldCorrectSpelling(nameToken.Value, term.TermUpper) Then
-								term.au = nameToken.Value
+								term.Term = nameToken.Value
 							End If
 							Return True
 						End If
@@ -1996,7 +1996,7 @@ Public Class IdentifierReferenceToken
 	''' </summary>
 	Private Function FindCollectionInitializerClass() As IdentifierReferenceToken
 		Dim first As Token
-		If Me.FirstTerm.au <> "" Then
+		If Me.FirstTerm.Term <> "" Then
 			Return Nothing
 		End If
 		If PrevLogicalToken IsNot Nothing Then
@@ -2283,7 +2283,7 @@ Public Class IdentifierReferenceToken
 									' Me.ClickEvent refers to event Click. For events converted as
 									' C# events the Event suffix (5 characters) is removed so the
 									' event itself is named.
-									If identif.EndsWith("Event") AndAlso Terms.ContentsCount = 2 AndAlso Terms(0).au.ToUpper = "ME" Then
+									If identif.EndsWith("Event") AndAlso Terms.ContentsCount = 2 AndAlso Terms(0).Term.ToUpper = "ME" Then
 										Dim testEi As String = Left(identif, identif.Length - 5)
 										testEi = Replace(testEi, "this.", "")
 										Dim containingClass As ClassLine = Me.LogicalLine.ContainingClassLine(Nothing)

@@ -71,7 +71,7 @@ Public NotInheritable Class LambdaArgumentDefinitionCollection
             ' left alone.
             If endDefToken.IsIdentifierReferenceToken Then
                 Dim term As Term = endDefToken.AsIdentifierReferenceToken.FirstTerm
-                Dim termUpper As String = term.au.ToUpper
+                Dim termUpper As String = term.Term.ToUpper
                 ' Names compare case-insensitively, and the first matching parameter wins.
                 For Each arg As ArgumentDefinition In Contents
                     Dim varName As String = arg.Name.Value.ToUpper

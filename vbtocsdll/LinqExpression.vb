@@ -65,9 +65,9 @@ Public Class LinqExpression
             Else
                 If Expression IsNot Nothing AndAlso Expression.ContentsCount > 0 AndAlso Expression.Token(0).IsIdentifierReferenceToken Then
                     If Expression.ContentsCount = 1 Then
-                        Return CType(Expression.Token(0), IdentifierReferenceToken).LastTerm.au
+                        Return CType(Expression.Token(0), IdentifierReferenceToken).LastTerm.Term
                     ElseIf Expression.ContentsCount > 2 AndAlso Expression.Token(1).IsLeftParenToken AndAlso CType(Expression.Token(1), LeftParenToken).MatchingRightParenToken Is Expression.Token(Expression.ContentsCount() - 1) Then
-                        Return CType(Expression.Token(0), IdentifierReferenceToken).LastTerm.au
+                        Return CType(Expression.Token(0), IdentifierReferenceToken).LastTerm.Term
                     End If
                 End If
             End If

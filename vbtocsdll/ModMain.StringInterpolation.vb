@@ -461,8 +461,8 @@ Partial Public Module ModMain
                 Dim vd As VariableDefinition = CType(def, VariableNameToken).Definition
                 If vd.Type IsNot Nothing AndAlso vd.Type.IsEnum = True Then
                     ' Compared case-insensitively, using the target-language form of the name,
-                    ' against ft.au.
-                    If vd.Name.ToTargetLanguage("").ToUpper = ft.au.ToUpper Then
+                    ' against ft.Term.
+                    If vd.Name.ToTargetLanguage("").ToUpper = ft.Term.ToUpper Then
                         ' Only two-part references of the form v.Member qualify. Longer chains are
                         ' left alone.
                         If CType(ft.Token, IdentifierReferenceToken).Terms.ContentsCount = 2 Then

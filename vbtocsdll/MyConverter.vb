@@ -16,7 +16,7 @@ Public Class MyConverter
     Shared Function Convert(ByVal tc As TermCollection) As String
         Try
             ' A bare My is returned as written.
-            If tc.ContentsCount = 1 Then Return tc.Term(0).au
+            If tc.ContentsCount = 1 Then Return tc.Term(0).Term
             Select Case tc.Term(1).TermUpper
                 Case "APPLICATION"
                     ' Windows projects get the Windows Forms application base. All other projects
@@ -41,7 +41,7 @@ Public Class MyConverter
                     Select Case tc.Term(2).TermUpper
                         Case "FORMS"
                             ' Forms are reached through their Default instance.
-                            Return tc.Term(3).au & ".Default" & tc.ConcatenateTerms(4)
+                            Return tc.Term(3).Term & ".Default" & tc.ConcatenateTerms(4)
                     End Select
 
                 ' "My.Forms.Form1" becomes just "Form1".
@@ -108,11 +108,11 @@ Public Class MyConverter
     ''' </summary>
     Private Shared Function FullyQualifiedFormName(ByVal formName As Term) As String
         For Each c As ClassLine In formName.Project.ClassLines.Contents
-            If String.Compare(c.Name.Value, formName.au, True) = 0 Then
+            If String.Compare(c.Name.Value, formName.Term, True) = 0 Then
                 Return c.Name.FullyQualifiedName
             End If
         Next
-        Return formName.au
+        Return formName.Term
     End Function
 
 End Class

@@ -88,9 +88,9 @@ Public NotInheritable Class SameNamedIdentifierTokenCollection
                     ' so the match is rejected.
                     If term.LogicalLine.IsInDifferentCaseBlockThan(vnt.LogicalLine) Then Return False
                 End If
-                ' Terms whose au text ends in "EventHandler" take the definition without the
+                ' Terms whose text ends in "EventHandler" take the definition without the
                 ' CanAssignDefinition check.
-                If term.au Like "*EventHandler" Then
+                If term.Term Like "*EventHandler" Then
                     term.Definition = definition
                     term.ResolutionType = ModResolutionTypes.ResolutionType.CONTAINING_IDENTIFIER
                     Return True

@@ -34,17 +34,8 @@ Public NotInheritable Class Term
 	End Property
 
 	''' <summary>
-	''' The term text; au and Name are other names for Term.
+	''' The term text; Name is another name for Term.
 	''' </summary>
-	Public Property au() As String
-		Get
-			Return Term
-		End Get
-		Set(ByVal value As String)
-			Term = value
-		End Set
-	End Property
-
 	Public Property Name() As String
 		Get
 			Return Term

@@ -230,7 +230,7 @@ Public NotInheritable Class TermCollection
     Public Function FirstTermString() As String
         If Length() = 0 Then Return ""
 
-        Return Contents(0).au
+        Return Contents(0).Term
     End Function
 
     Public Function FirstTermStringUpperCase() As String
@@ -308,7 +308,7 @@ almost:
         Dim dotOrSpecialChar As String = "."
 
         ' The special-character prefix is left off inside attributes and for global:: names.
-        If IsSpecialName AndAlso Not t.IsInAttribute AndAlso Not IsGlobal AndAlso Me.Term(0).au <> "" Then
+        If IsSpecialName AndAlso Not t.IsInAttribute AndAlso Not IsGlobal AndAlso Me.Term(0).Term <> "" Then
             outputCS &= TargetSpecialChar
         End If
         If IsGlobal Then
@@ -316,7 +316,7 @@ almost:
         End If
         'handle first term first, specially
         With Contents(0)
-            If .au <> "" Then      'if term hasn't been redefined, such as "returnValue"
+            If .Term <> "" Then      'if term hasn't been redefined, such as "returnValue"
                 If CurrentProject IsNot Nothing AndAlso CurrentProject.IsVS2005OrGreater AndAlso .TermUpper = "MY" Then
                     outputCS = MyConverter.Convert(Me)
                     Return outputCS
@@ -324,8 +324,8 @@ almost:
 
                 d = .Definition
                 'handle globals conflict
-                If .au = "Globals" AndAlso Not d Is Nothing AndAlso d.FullName = "DotNetNuke.Common.Globals" Then
-                    .au = "DotNetNuke.Common.Globals"
+                If .Term = "Globals" AndAlso Not d Is Nothing AndAlso d.FullName = "DotNetNuke.Common.Globals" Then
+                    .Term = "DotNetNuke.Common.Globals"
                 End If
                 InsertName = False
                 If Not .ReferencesDefaultProperty Then     'don't change default properties.  They don't go through the resolution system
@@ -344,7 +344,7 @@ almost:
                                     ' unqualified. InsertName then keeps later terms from getting
                                     ' a qualifier.
                                     If .LogicalLine IsNot Nothing AndAlso .LogicalLine.ContainingRoutineLine IsNot Nothing AndAlso _
-                                     .LogicalLine.ContainingRoutineLine.Identifiers.ContainsIdentifier(.au) Then
+                                     .LogicalLine.ContainingRoutineLine.Identifiers.ContainsIdentifier(.Term) Then
                                         outputCS &= Contents(0)(True)
                                         InsertName = True
                                     Else

@@ -572,10 +572,10 @@ Public Class VariableDefinition
         staticName = MakeStaticVariableName()
         Me.Name.Value = staticName
 
-        ' Only references that already carry a non-empty au are pointed to the new name.
+        ' Only references that already carry a non-empty term text are pointed to the new name.
         For Each t As Term In Me.Name.References.Contents
-            If t.au.Length > 0 Then
-                t.au = staticName
+            If t.Term.Length > 0 Then
+                t.Term = staticName
             End If
         Next
     End Sub
