@@ -222,6 +222,13 @@ End Class")
     End Sub
 
     <Fact>
+    Public Sub SnippetEndingInsideAnInterpolatedStringFinishes()
+        Dim worker As New Threading.Thread(Sub() Convert("Module M" & vbCrLf & "    Sub S()" & vbCrLf & "        Dim t As String = $""abc")) With {.IsBackground = True}
+        worker.Start()
+        Assert.True(worker.Join(30000))
+    End Sub
+
+    <Fact>
     Public Sub EmptySnippetGivesNothingAndOneOverTheTrialLimitIsRefused()
         Assert.Equal("", Convert(""))
 

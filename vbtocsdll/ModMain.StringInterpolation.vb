@@ -135,8 +135,8 @@ Partial Public Module ModMain
                         ' Expand it.
                         Dim ss As String = ""
                         ' ni receives the index of the closing quote of the interpolated string.
-                        ' The Next then moves past it.
-                        Dim ni As Integer = 0
+                        ' The Next then moves past it. An unterminated one runs to the end.
+                        Dim ni As Integer = contents.Length - 1
                         ConvertOneVBStringInterpolation(contents, i, ss, endPos:=ni)
                         s = s & ss
                         i = ni
