@@ -306,4 +306,14 @@ Public Class Finder
     End Function
 End Class", "Finder"))
     End Sub
+
+    <Fact>
+    Public Sub AnEscapedBraceInAnInterpolatedStringStaysText()
+        Assert.Equal("a {b} 3", ConvertAndRun("Public Class Braces
+    Public Shared Function Run() As String
+        Dim x As Integer = 3
+        Return $""a {{b}} {x}""
+    End Function
+End Class", "Braces"))
+    End Sub
 End Class

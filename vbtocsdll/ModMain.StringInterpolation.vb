@@ -265,7 +265,11 @@ Partial Public Module ModMain
                 Select Case cch
 
                     Case "{"c
-                        If inString AndAlso Not inExpr AndAlso Not ignoreUntilEOL AndAlso Not inExprString Then
+                        If inString AndAlso Not inExpr AndAlso nextCh = "{"c Then
+                            ' An escaped {{ is literal brace text, kept doubled as String.Format needs.
+                            stringFormat = stringFormat & cch & nextCh
+                            i = i + 1
+                        ElseIf inString AndAlso Not inExpr AndAlso Not ignoreUntilEOL AndAlso Not inExprString Then
                             currentExpr = ""
                             inExpr = True
                             inExprString = False
