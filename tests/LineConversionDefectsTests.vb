@@ -316,4 +316,26 @@ End Class", "Finder"))
     End Function
 End Class", "Braces"))
     End Sub
+
+    <Fact>
+    Public Sub AConstantThroughAVariableKeepsTheTypesQualifierFromTheFirstDifferingName()
+        Assert.Equal("7", ConvertAndRun("Namespace Shop
+    Namespace Data
+        Namespace Tax
+            Public Class Rates
+                Public Const Tax As Integer = 7
+            End Class
+        End Namespace
+    End Namespace
+    Namespace Web
+        Public Class Page
+            Public Shared Function Run() As String
+                Dim r As New Data.Tax.Rates
+                Dim n As Integer = r.Tax
+                Return n.ToString()
+            End Function
+        End Class
+    End Namespace
+End Namespace", "Shop.Web.Page"))
+    End Sub
 End Class

@@ -578,9 +578,9 @@ Partial Public Module ModMain
     End Function
 
     ''' <summary>
-    ''' Segments are compared case-insensitively by position. Each matching segment removes its text
-    ''' and dot from the front of targetName. In the example "ClassX" matches, so i becomes 7 and
-    ''' Mid starts at 8. Identical names give "".
+    ''' Segments are compared case-insensitively by position, up to the first that differs. Each
+    ''' matching segment removes its text and dot from the front of targetName. In the example
+    ''' "ClassX" matches, so i becomes 7 and Mid starts at 8. Identical names give "".
     ''' </summary>
     Public Function MinimallyQualifiedName(referencingName As String, targetName As String) As String
 
@@ -598,6 +598,8 @@ Partial Public Module ModMain
         For j As Integer = 0 To referenceParts.Length - 1
             If j <= targetParts.Length - 1 AndAlso referenceParts(j).ToUpper = targetParts(j).ToUpper Then
                 i = i + referenceParts(j).Length + 1
+            Else
+                Exit For
             End If
         Next j
 
