@@ -338,4 +338,15 @@ End Class", "Braces"))
     End Namespace
 End Namespace", "Shop.Web.Page"))
     End Sub
+
+    <Fact>
+    Public Sub ADeclaredFunctionWithTypedParametersAndNoAsReturnsObject()
+        Assert.Equal("Object", ConvertAndRun("Public Class Api
+    Declare Function Beep Lib ""kernel32"" (ByVal f As Integer, ByVal d As Integer)
+
+    Public Shared Function Run() As String
+        Return GetType(Api).GetMethod(""Beep"").ReturnType.Name
+    End Function
+End Class", "Api"))
+    End Sub
 End Class

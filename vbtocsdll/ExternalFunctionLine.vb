@@ -67,8 +67,8 @@ Public NotInheritable Class ExternalFunctionLine
       ' The last As is used so that As clauses inside the parameter list are passed over.
       i = IndexOfLastTokenType(GetType(AsToken))
 
-      ' With no As clause the line still parses, with no return type.
-      If i = -1 Then Return True
+      ' With no As clause after the parameter list the line still parses, with no return type.
+      If i = -1 OrElse i < IndexOfClosingParen(Me, IndexOfFirstTokenType(GetType(LeftParenToken), 0)) Then Return True
 
       ' A trailing As with nothing after it fails the parse.
       If i = Tokens.ContentsCount - 1 Then Return False
@@ -87,6 +87,9 @@ Public NotInheritable Class ExternalFunctionLine
   Protected Overrides Function TargetLanguageReturnType(ByRef marshal As String) As String
 
     Try
+
+      ' With no return type the function returns Object, as a Function without As does.
+      If ReturnType Is Nothing Then Return "object"
 
       TargetLanguageReturnType = ReturnType.ToTargetLanguage("")
 
