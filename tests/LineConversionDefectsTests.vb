@@ -349,4 +349,30 @@ End Namespace", "Shop.Web.Page"))
     End Function
 End Class", "Api"))
     End Sub
+
+    <Fact>
+    Public Sub PostDataCallsAskForTheirOwnQueryOnly()
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+        Using listener As New Net.HttpListener
+            listener.Prefixes.Add($"http://127.0.0.1:{port}/")
+            listener.Start()
+            Dim urls As New List(Of String)
+            Dim serve = Threading.Tasks.Task.Run(Sub()
+                                                     For k As Integer = 1 To 3
+                                                         Dim c = listener.GetContext()
+                                                         urls.Add(c.Request.RawUrl)
+                                                         c.Response.Close()
+                                                     Next
+                                                 End Sub)
+            Dim p As New PostData With {.postCgi = $"http://127.0.0.1:{port}/t"}
+            Assert.True(p.GetMethod("a=1"))
+            Assert.True(p.PostMethod("b=2"))
+            Assert.True(p.GetMethod("c=3"))
+            Assert.True(serve.Wait(10000))
+            Assert.Equal({"/t?a=1", "/t?XX=a&b=2", "/t?c=3"}, urls)
+        End Using
+    End Sub
 End Class

@@ -7,13 +7,12 @@ Public Class PostData
     Public postCgi As String = "http://tracker.example/cgi-bin/tracker.pl"
     Public al() As Object
     ''' <summary>
-    ''' Appends "?" and parString to postCgi, which keeps the result, so a later call on the same
-    ''' instance builds on the URL left by this one.
+    ''' Requests postCgi with "?" and parString appended. postCgi itself is left as it is, so each
+    ''' call on the same instance starts from the same address.
     ''' </summary>
     Public Function GetMethod(parString As String) As Boolean
         Try
-            postCgi &= "?" & parString
-            Dim req As WebRequest = WebRequest.Create(New Uri(postCgi))
+            Dim req As WebRequest = WebRequest.Create(New Uri(postCgi & "?" & parString))
             req.Credentials = CredentialCache.DefaultCredentials
             req.Proxy = WebRequest.GetSystemWebProxy()
 
@@ -37,13 +36,13 @@ Public Class PostData
         End Try
     End Function
     ''' <summary>
-    ''' Same result rules as GetMethod. The query, prefixed with XX=a, is appended to postCgi and
-    ''' stays there for later calls.
+    ''' Same result rules as GetMethod. The query, prefixed with XX=a, is appended to postCgi for
+    ''' this call only.
     ''' </summary>
     Public Function PostMethod(parString As String) As Boolean
         Try
-            postCgi &= "?XX=a&" & parString
-            Dim req As WebRequest = WebRequest.Create(New Uri(postCgi))
+            Dim url As String = postCgi & "?XX=a&" & parString
+            Dim req As WebRequest = WebRequest.Create(New Uri(url))
             req.Credentials = CredentialCache.DefaultCredentials
             Try
                 ' A failure setting the proxy is swallowed and the request carries on.
@@ -57,8 +56,8 @@ Public Class PostData
 
             req.ContentType = "application/x-www-form-urlencoded"
 
-            ' The request body is the ASCII bytes of the whole postCgi string, query included.
-            Dim byteArray() As Byte = System.Text.Encoding.ASCII.GetBytes(postCgi)
+            ' The request body is the ASCII bytes of the whole url, query included.
+            Dim byteArray() As Byte = System.Text.Encoding.ASCII.GetBytes(url)
 
             ' ContentLength must equal the bytes written and be set before the request stream is
             ' opened.
