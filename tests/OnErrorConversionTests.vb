@@ -43,4 +43,28 @@ End Class
         Assert.Contains("try { returnValue = a / b; } catch { return -1; } return returnValue; }", cs)
         Assert.Equal(0, p.NbrCompilerErrors())
     End Sub
+
+    ' The try starts at the If, before the On Error line, so that line sets the handler variable.
+    <Fact>
+    Public Sub AnOnErrorGotoAfterTheTryStartSetsTheHandlerVariable()
+        Dim prj As New VBScriptProject({"Public Class C",
+                                        "    Public Function F(x As Integer) As Integer",
+                                        "        If x > 0 Then",
+                                        "            GoTo Work",
+                                        "Handler:",
+                                        "            F = -1",
+                                        "            Exit Function",
+                                        "Work:",
+                                        "            On Error GoTo Handler",
+                                        "            F = 10 \ x",
+                                        "        End If",
+                                        "    End Function",
+                                        "End Class"})
+        prj.VisualStudioVersion = VisualStudioVersionEnum.VS2019
+        ModMain.CurrentProject = prj
+        prj.DoConversion()
+        Dim cs As String = Text.RegularExpressions.Regex.Replace(prj.ConvertedText, "\s+", " ")
+        Assert.Contains("string errorHandler = null; try { if (x > 0) {", cs)
+        Assert.Contains("Work: errorHandler = ""Handler"";", cs)
+    End Sub
 End Class

@@ -148,8 +148,9 @@ Public NotInheritable Class OnErrorGotoLabelLine
 			If OnErrorLineRange.IsUnconvertable Then Return True
 			If OnErrorLineRange.RequiresVariableToConvert Then
 				' When the range needs a handler variable, every On Error GoTo in it emits an
-				' assignment except the line that opens the range.
-				If OnErrorLineRange.OnErrorGotoLine Is Me Then Return False
+				' assignment except the range's own line when the try starts at it: the variable's
+				' declaration already holds its label.
+				If OnErrorLineRange.OnErrorGotoLine Is Me AndAlso OnErrorLineRange.BeginningLine Is Me Then Return False
 				Return True
 			End If
 			' In a plain try/catch conversion this line emits no text.
