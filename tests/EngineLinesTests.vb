@@ -169,4 +169,22 @@ Public Class EngineLinesTests
         Assert.Equal("x.y", ModMain.TargetLineReplace("x  .y", " .", "."))
     End Sub
 
+    <Fact>
+    Public Sub AProtectedNestedClassRaisesAPrivateBaseAndLeavesAPublicOne()
+        Dim cs = ConvertedLines("Public Class Base",
+                                "End Class",
+                                "Public Class Outer",
+                                "    Private Class Hidden",
+                                "    End Class",
+                                "    Protected Class A",
+                                "        Inherits Base",
+                                "    End Class",
+                                "    Protected Class B",
+                                "        Inherits Hidden",
+                                "    End Class",
+                                "End Class")
+        Assert.Contains("public class Base", cs)
+        Assert.Contains("protected class Hidden", cs)
+    End Sub
+
 End Class

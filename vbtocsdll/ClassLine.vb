@@ -486,9 +486,9 @@ Public Class ClassLine
 
         ' C# rejects a base class that is less accessible than the class deriving from it. This
         ' walk raises each in-project base class to match: public for a public class, and
-        ' protected for a protected one unless the base is private. Only ClassLine bases reach the
-        ' cast, because the walk stops at the first external type. prevCs stops the walk if the
-        ' chain loops back on itself.
+        ' protected for a protected one unless the base is public or protected already. Only
+        ' ClassLine bases reach the cast, because the walk stops at the first external type.
+        ' prevCs stops the walk if the chain loops back on itself.
         If Not Modifiers.IsPrivate Then
             Dim c As IClassDefinition = Superclass
             Dim prevCs As New List(Of IClassDefinition)
@@ -509,7 +509,7 @@ Public Class ClassLine
                     If cm Is Nothing Then
                         cm = New ModifierTokenCollection
                         cm.ForceProtected()
-                    ElseIf Not cm.IsPrivate Then
+                    ElseIf Not cm.IsPublic AndAlso Not cm.IsProtected Then
                         cm.ForceProtected()
                         CType(c, ClassLine).ReconvertLogicalLine()
                     End If
