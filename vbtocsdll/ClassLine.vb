@@ -498,6 +498,7 @@ Public Class ClassLine
                 If Me.Modifiers.IsPublic Then
                     If cm Is Nothing Then
                         cm = New ModifierTokenCollection
+                        CType(c, ClassLine).Modifiers = cm
                         cm.ForcePublic()
                     ElseIf Not cm.IsPublic Then
                         cm.ForcePublic()
@@ -508,6 +509,7 @@ Public Class ClassLine
                 ElseIf Me.Modifiers.IsProtected Then
                     If cm Is Nothing Then
                         cm = New ModifierTokenCollection
+                        CType(c, ClassLine).Modifiers = cm
                         cm.ForceProtected()
                     ElseIf Not cm.IsPublic AndAlso Not cm.IsProtected Then
                         cm.ForceProtected()
