@@ -170,6 +170,16 @@ Public Class EngineLinesTests
     End Sub
 
     <Fact>
+    Public Sub AsNewPropertyWithParenthesesKeepsItsConstructorArguments()
+        Dim cs = ConvertedLines("Public Class C",
+                                "    Public Property Buffer() As New System.Text.StringBuilder(""abc"")",
+                                "    Public Property Names() As New List(Of String)",
+                                "End Class")
+        Assert.Contains("private System.Text.StringBuilder _Buffer = new System.Text.StringBuilder(""abc"");", cs)
+        Assert.Contains("private List<string> _Names = new List<string>();", cs)
+    End Sub
+
+    <Fact>
     Public Sub AProtectedNestedClassRaisesAPrivateBaseAndLeavesAPublicOne()
         Dim cs = ConvertedLines("Public Class Base",
                                 "End Class",

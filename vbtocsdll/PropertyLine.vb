@@ -719,11 +719,11 @@ j3:
             Dim s As New System.Text.StringBuilder
 
             If HasNewBeforeType Then
-                s.Append("new ")
-                s.Append(Type.ToTargetLanguage(""))
-                s.Append("(")
-                s.Append(Arguments.ToTargetLanguage(""))
-                s.Append(")")
+                ' The tokens from New to the end of the line or to an Implements clause: the type
+                ' with its constructor's arguments, not the property's own parameters.
+                Dim lastIndex As Integer = IndexOfLastTokenType(GetType(ImplementsToken)) - 1
+                If lastIndex < 0 Then lastIndex = Tokens.LastLogicalToken.LogicalLineIndex
+                s.Append(New VariableInitializerTokenCollection(CType(Tokens, TokenCollection), CType(Type, Token).LogicalLineIndex - 1, lastIndex, Nothing).ToTargetLanguage(""))
             End If
 
             If DefaultValue IsNot Nothing Then
