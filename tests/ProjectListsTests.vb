@@ -181,6 +181,18 @@ Public Class ProjectListsTests
     End Sub
 
     <Fact>
+    Public Sub AnUpdateOfAProjectNotInTheListLeavesTheListLaidOut()
+        Dim list As frmMultipleProjects = ListWithProjectA("Not in the list")
+        Dim lv As ListView = CType(Member(list, "lvProjects"), ListView)
+        list.UpdateProject(CInt(lv.Items(0).Tag) + 1, "Converted", 1, 1, 0, 0, 0, 1, 0)
+        ' A column widened afterwards widens the row.
+        Dim width As Integer = lv.Items(0).Bounds.Width
+        lv.Columns(1).Width += 40
+        Assert.Equal(width + 40, lv.Items(0).Bounds.Width)
+        list.Close()
+    End Sub
+
+    <Fact>
     Public Sub OpeningAVBProjectWithoutVisualStudioSaysItIsNotFound()
         Dim list As frmMultipleProjects = ListWithProjectA("Opened")
         Dim shown As String = ""

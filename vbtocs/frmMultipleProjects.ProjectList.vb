@@ -59,11 +59,11 @@ Partial Public Class frmMultipleProjects
 
 		Try
 
-			lvProjects.BeginUpdate()
 			i = ListViewItemForProjectId(id)
 			' Ids that are not in the list, for example ones hidden by a filter, are ignored.
 			If i Is Nothing Then Exit Sub
 
+			lvProjects.BeginUpdate()
 			i.Text = status
 			i.SubItems(3).Text = CStr(vbLines)
 			i.SubItems(4).Text = CStr(csLines)
