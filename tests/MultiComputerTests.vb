@@ -45,6 +45,8 @@ Public Class MultiComputerTests
         Using form As New frmMultiComputerConversion(groupId, "Two")
             Dim openedRun As Integer = CInt(Run(form, "RunId"))
             Run(form, "LoadComputers")
+            ' A checked Total row is no computer: the run goes to PC1 alone.
+            form.TotalListViewItem.Checked = True
             Run(form, "Convert")
             Dim runId As Integer = CInt(Run(form, "RunId"))
 

@@ -385,9 +385,8 @@ for ($i = 1; $i -le $nbrProcesses; $i++) {
     Private Function ParticipatingComputers() As List(Of ComputerStruct)
         Dim computersToConvert As New List(Of ComputerStruct)
         For Each item As ListViewItem In lvComputers.Items
-            If item.Checked Then
-                ' The Total row has no entry in Computers, so it must stay unchecked or this
-                ' lookup throws. A machine named "Total" would also clash with that row.
+            ' The Total row has no entry in Computers, so it is passed over even when checked.
+            If item.Checked AndAlso item IsNot TotalListViewItem Then
                 Dim comp As ComputerStruct = Computers(item.Text)
                 If comp.Enabled Then computersToConvert.Add(comp)
             End If
