@@ -38,31 +38,23 @@ Module modAutosizeComboBox
         
         On Error GoTo CleanUp
         If TypeOf Combo Is ComboBox Then
-            lDC = Combo.Parent.hdc
+            Dim gParent As Graphics = Combo.Parent.CreateGraphics()
+            lDC = gParent.GetHdc().ToInt64()
             
             ' Returns without touching the parent's font.
             If lDC = 0 Then Exit Function
         
             Dim lngCount As Long
-            lngCount = Combo.ListCount
+            lngCount = Combo.Items.Count
         
-            If lngCount = 0 Then Exit Function
+            If lngCount = 0 Then GoTo CleanUp
         
-            Dim strFontName As String, lngFontSize As Single, blnFontBold As Boolean, blnFontItalic As Boolean, blnFontUnderline As Boolean
-            ' The parent's font is saved and replaced by the combo's so that DrawText measures
-            ' entries in the list's font.
+            Dim fntParent As Font
+            ' The parent's font is saved and replaced by the combo's while the entries are
+            ' measured.
             With Combo.Parent
-                strFontName = .FontName
-                lngFontSize = .FontSize
-                blnFontBold = .FontBold
-                blnFontItalic = .FontItalic
-                blnFontUnderline = .FontUnderline
-            
-                .FontName = Combo.FontName
-                .FontSize = Combo.FontSize
-                .FontBold = Combo.FontBold
-                .FontItalic = Combo.FontItalic
-                .FontUnderline = Combo.FontUnderline
+                fntParent = .Font
+                .Font = Combo.Font
             End With
         
             Dim blnResetFont As Boolean
@@ -70,7 +62,7 @@ Module modAutosizeComboBox
             For iItemIndex = 0 To lngCount - 1
                 ' A count of -1 means the string is null-terminated. DT_CALCRECT measures without
                 ' drawing.
-                DrawText(lDC, Combo.List(iItemIndex), -1, rcText, DT_CALCRECT)
+                DrawText(lDC, Combo.GetItemText(Combo.Items(iItemIndex)), -1, rcText, DT_CALCRECT)
                 ' Adds 20 of padding, e.g. Left 0 and Right 130 give 150.
                 lWidth = rcText.Right - rcText.Left + 20
             
@@ -78,28 +70,26 @@ Module modAutosizeComboBox
             Next iItemIndex
         
             'Get the current drop-down width
-            lDrpWidth = SendMessageLong(Combo.hwnd, CB_GETDROPPEDWIDTH, 0, 0)
+            lDrpWidth = SendMessageLong(Combo.Handle.ToInt32(), CB_GETDROPPEDWIDTH, 0, 0)
             ' An equal width is still sent again.
             If lDrpWidth > lMaxWidth Then
                 'If the current width is larger than the max string width, don't change it
                 AutoSizeDropDownWidth = True
             Else
                 'Otherwise set it to the maximum width
-                lRet = SendMessageLong(Combo.hwnd, CB_SETDROPPEDWIDTH, lMaxWidth, 0)
+                lRet = SendMessageLong(Combo.Handle.ToInt32(), CB_SETDROPPEDWIDTH, lMaxWidth, 0)
                 ' CB_SETDROPPEDWIDTH returns the new width on success and CB_ERR (-1) on failure.
                 AutoSizeDropDownWidth = (lRet > 0)
             End If
         
 CleanUp:
-            ' Errors are ignored so that one failing property still lets the others be restored.
+            ' Errors are ignored so that the DC is released and the font restored even if one fails.
             On Error Resume Next
+            If lDC <> 0 Then gParent.ReleaseHdc()
+            If gParent IsNot Nothing Then gParent.Dispose()
             If blnResetFont Then
                 With Combo.Parent
-                    .FontName = strFontName
-                    .FontSize = lngFontSize
-                    .FontUnderline = blnFontUnderline
-                    .FontBold = blnFontBold
-                    .FontItalic = blnFontItalic
+                    .Font = fntParent
                 End With
             End If
         End If
