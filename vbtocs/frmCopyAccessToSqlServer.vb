@@ -288,7 +288,7 @@ Public Class frmCopyAccessToSqlServer
                         Continue For
                     End If
                 End If
-                If i > 0 Then
+                If columnList <> "" Then
                     columnList &= ","
                 End If
                 columnList &= pristine
@@ -309,7 +309,7 @@ Public Class frmCopyAccessToSqlServer
                 Dim t As Type = reader.GetFieldType(i)
                 Dim n As String = reader.GetName(i)
 
-                If i > 0 Then s &= ","
+                If Not s.EndsWith(") SELECT ") Then s &= ","
 
                 If IsNumeric(s) Then
                     s += v
