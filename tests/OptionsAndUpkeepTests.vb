@@ -167,6 +167,24 @@ Public Class OptionsAndUpkeepTests
     End Sub
 
     <Fact>
+    Public Sub CopyToAccessTakesARowWithANullFirstColumnAndSkipsATableItCannotClear()
+        Dim frm As New frmCopyAccessToSqlServer
+        frm.Show()
+        Using con As New Mono.Data.Sqlite.SqliteConnection(SqlServerConnectionString()), cmd As New Mono.Data.Sqlite.SqliteCommand("INSERT INTO MccResults (Machine, Total) VALUES (NULL, 1); INSERT INTO MccMachine (Machine, NbrProcesses) VALUES ('PC2', 4)", con)
+            con.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+        ' The local MccMachine can't be cleared, as when a foreign key refers to it.
+        ExecSql("INSERT INTO MccMachine (Machine, NbrProcesses) VALUES ('PC1', 2)")
+        ExecSql("CREATE TRIGGER KeepMachines BEFORE DELETE ON MccMachine BEGIN SELECT RAISE(ABORT, 'referenced'); END")
+        Find(Of RadioButton)(frm, "rbCopySqlServerToAccess").Checked = True
+        ClosingWindows(Sub() Find(Of Button)(frm, "btnCopy").PerformClick())
+        frm.Close()
+        Assert.Equal(1L, ExecSqlReturnFirstRow("SELECT count(*) FROM MccResults WHERE Machine IS NULL AND Total = 1")(0))
+        Assert.Equal("PC1", ExecSqlReturnFirstString("SELECT group_concat(Machine) FROM MccMachine"))
+    End Sub
+
+    <Fact>
     Public Sub InvalidRegistrationCodeIsRefusedAndTheProgramStaysATrial()
         Dim frm As New frmEnterRegistrationCode
         frm.Show()

@@ -155,11 +155,11 @@ Public Class frmCopyAccessToSqlServer
         End If
     End Function
 
-    Private Sub DeleteExistingTargetTableRows(ByVal tableName As String)
+    Private Function DeleteExistingTargetTableRows(ByVal tableName As String) As Boolean
         Dim sql As String
         If CopyToSqlServer() Then
             ' Truncate is rejected on a table referenced by a foreign key; the error is shown and
-            ' the copy goes on over the remaining rows.
+            ' False returned, so the table is not copied over its remaining rows.
             sql = "truncate table [" & tableName & "]"
         Else
             sql = DELETE_COMMAND & " from [" & tableName & "]"
@@ -167,10 +167,12 @@ Public Class frmCopyAccessToSqlServer
         Dim cmd As New SqliteCommand(SqlServer.SqlServerStandIn.Sql(TargetConnection(), sql), TargetConnection())
         Try
             cmd.ExecuteNonQuery()
+            Return True
         Catch ex As Exception
             MsgBox(ex.ToString)
+            Return False
         End Try
-    End Sub
+    End Function
 
     Private Function TargetConnection() As SqliteConnection
         If CopyToSqlServer() Then Return sqlCon
@@ -201,7 +203,11 @@ Public Class frmCopyAccessToSqlServer
             item.SubItems(2).Text = "Deleting existing rows"
             ' Target rows are deleted before the ignore check, so an ignored table ends up empty
             ' in the target.
-            DeleteExistingTargetTableRows(tableName)
+            If Not DeleteExistingTargetTableRows(tableName) Then
+                item.SubItems(2).Text = "Existing rows not deleted"
+                item.BackColor = Color.Salmon
+                Continue For
+            End If
 
             If IgnoreTable(tableName) Then
                 item.SubItems(2).Text = "Ignored"
