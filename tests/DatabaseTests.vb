@@ -75,6 +75,7 @@ Public Class DatabaseTests
         Assert.Equal({10, 12, 1}, {vbLines, csLines, csErrorLines})
         Dim project As Hashtable = GetRow("Project", projectId)
         Assert.Equal(3.5, project("ElapsedTime"))
+        Assert.Equal(3.5, GetDouble(ExecSqlReturnFirstRow("SELECT ElapsedTime FROM Project WHERE Id = " & projectId), 0))
         Assert.IsType(Of Date)(project("LastConvertedDate"))
         UpdateFileStats(7, 8, 0, 1, 1, 0, 1.0, fileId)
         Assert.Equal(8, GetRow("File", fileId)("CSLinesOfCode"))

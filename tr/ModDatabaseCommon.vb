@@ -264,7 +264,7 @@ Public Module ModDatabaseCommon
         End Try
     End Function
 
-    Function GetDouble(row As DataRow, columnIndex As Integer) As Integer
+    Function GetDouble(row As DataRow, columnIndex As Integer) As Double
         Try
             If row Is Nothing Then Return 0
             If row.IsNull(columnIndex) Then Return 0

@@ -262,7 +262,7 @@ Public Module ModDatabaseCommon
         End Try
     End Function
 
-    Public Function GetDouble(ByVal row As DataRow, ByVal columnIndex As Integer) As Integer
+    Public Function GetDouble(ByVal row As DataRow, ByVal columnIndex As Integer) As Double
         Try
             If row Is Nothing Then Return 0
             If row.IsNull(columnIndex) Then Return 0
