@@ -171,12 +171,17 @@ Public Class EngineLinesTests
 
     <Fact>
     Public Sub AsNewPropertyWithParenthesesKeepsItsConstructorArguments()
-        Dim cs = ConvertedLines("Public Class C",
+        Dim cs = ConvertedLines("Public Interface IQ", "Property Q As List(Of String)", "End Interface",
+                                "Public Class C", "Implements IQ",
                                 "    Public Property Buffer() As New System.Text.StringBuilder(""abc"")",
                                 "    Public Property Names() As New List(Of String)",
+                                "    Public Property Items As New List(Of String)(10)",
+                                "    Public Property Q As New List(Of String) Implements IQ.Q",
                                 "End Class")
         Assert.Contains("private System.Text.StringBuilder _Buffer = new System.Text.StringBuilder(""abc"");", cs)
         Assert.Contains("private List<string> _Names = new List<string>();", cs)
+        Assert.Contains("public List<string> Items {get; set;}", cs)
+        Assert.Contains("Q =  new List<string>();", cs)
     End Sub
 
     <Fact>

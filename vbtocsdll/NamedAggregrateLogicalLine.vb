@@ -382,8 +382,10 @@ startArguments:
                         ReturnGenericDefinition = New GenericTypeDefinitionCollection(Me, typeIndex + 2, rightParenIndex - 1)
 
                         ' Look for array definition after "(Of...)"
-                        If rightParenIndex + 1 < TokenCount() - 1 AndAlso Token(rightParenIndex + 1).IsLeftParenToken() Then
-                            ' The array part runs to the last right paren of the line.
+                        If rightParenIndex + 1 < TokenCount() - 1 AndAlso Token(rightParenIndex + 1).IsLeftParenToken() AndAlso
+                                Not typeToken.PrevLogicalToken.IsNewToken Then
+                            ' The array part runs to the last right paren of the line. After New
+                            ' the parens are constructor arguments.
                             ArrayDefinition = New ArrayDefinitionTokenCollection(CType(Tokens, TokenCollection), rightParenIndex + 1, IndexOfLastTokenType(GetType(RightParenToken)))
                         End If
                     End If
@@ -467,11 +469,11 @@ parseImplements:
                 eqOrNewToken = eqOrNewToken.NextLogicalToken
             End While
 
-            ' With no "=" default, "Property P As New Foo" takes everything from New to the end as
-            ' the default.
+            ' With no "=" default, "Property P As New Foo" takes everything from New to the end, or
+            ' to an Implements clause, as the default.
             If CType(Me, PropertyLine).DefaultValue Is Nothing AndAlso firstArgumentToken IsNot Nothing Then
                 If firstArgumentToken.NextLogicalToken IsNot Nothing AndAlso firstArgumentToken.NextLogicalToken.IsNewToken Then
-                    CType(Me, PropertyLine).DefaultValue = New VariableInitializerTokenCollection(CType(Tokens, TokenCollection), firstArgumentToken.LogicalLineIndex + 1, Tokens.LastLogicalToken.LogicalLineIndex, Nothing)
+                    CType(Me, PropertyLine).DefaultValue = New VariableInitializerTokenCollection(CType(Tokens, TokenCollection), firstArgumentToken.LogicalLineIndex + 1, If(implementsIndex > firstArgumentToken.LogicalLineIndex, implementsIndex - 1, Tokens.LastLogicalToken.LogicalLineIndex), Nothing)
                 End If
             End If
             Return True
