@@ -1,7 +1,8 @@
 Imports vbtocs
 
 ''' <summary>
-''' Resolving names in a project conversion: a For Each over a variable declared before the loop.
+''' Resolving names in a project conversion: a For Each over a variable declared before the loop, a
+''' namespace of a reference whose types partly fail to load.
 ''' </summary>
 Public Class TermResolutionTests
     <Fact>
@@ -32,6 +33,31 @@ End Class
             p.DoConversion()
             Assert.Contains("t += p.Age();", File.ReadAllText(Path.Combine(p.TargetDirectory, "Roster.cs")))
             Assert.Equal(0, exceptions)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AReferenceWhoseTypesPartlyFailToLoadStillGivesTheNamespacesOfTheOthers()
+        Using conversion As New ProjectConversionTests
+            Dim fileName As String = conversion.WriteProject("U.vb", "Public Class U" & vbCrLf & "    Public Function F() As Object" & vbCrLf &
+                "        Return New zzzns.plain" & vbCrLf & "    End Function" & vbCrLf & "End Class" & vbCrLf)
+            ' Lib's first type derives from one in Dep, and Dep is gone, so that type fails to load.
+            Dim dep As String = Path.Combine(Path.GetDirectoryName(fileName), "Dep.dll"), libDll As String = Path.Combine(Path.GetDirectoryName(fileName), "Lib.dll")
+            Dim cs As New Microsoft.CSharp.CSharpCodeProvider
+            cs.CompileAssemblyFromSource(New CodeDom.Compiler.CompilerParameters With {.OutputAssembly = dep}, "namespace DepNs { public class Base {} }")
+            cs.CompileAssemblyFromSource(New CodeDom.Compiler.CompilerParameters({dep}) With {.OutputAssembly = libDll}, "namespace AaaNs { public class Derived : DepNs.Base {} } namespace ZzzNs { public class Plain {} }")
+            File.Delete(dep)
+            File.WriteAllText(fileName, File.ReadAllText(fileName).Replace("<Reference Include=""System"" />", "<Reference Include=""System"" /><Reference Include=""Lib""><HintPath>" & libDll & "</HintPath></Reference>"))
+            Dim p As New VBProjectFile(InsertOrFindProject(fileName, VisualStudioVersionEnum.Undetermined), True)
+            ' An id no other test's assembly has, so the cache files are Lib's own.
+            p.References.GetAssemblyNamed("Lib").Id = 999999
+            For Each extension As String In {"key", "mod", "nam"}
+                File.Delete(CacheFileName(999999, extension))
+            Next
+            p.PopulateKeywordCache()
+            p.FindVBCodeProblems()
+            p.DoConversion()
+            Assert.Contains("return new ZzzNs.Plain();", File.ReadAllText(Path.Combine(p.TargetDirectory, "U.cs")))
         End Using
     End Sub
 End Class

@@ -491,8 +491,9 @@ FINISH_NAMESPACE_MATCHING:
     Get
       ' Keys are upper-case namespace names and values keep the original case, so names differing
       ' only in case collapse to the first one. A readable cache file is used as is. Otherwise the
-      ' namespaces come from the assembly's types and the file is rewritten. When loading types
-      ' fails, the loader errors are printed and the partial table is returned.
+      ' namespaces come from the assembly's types and the file is rewritten. Types that fail to
+      ' load (GetTypes leaves Nothing in their slots) are skipped, so the namespaces of all the
+      ' others are kept.
       Try
         If IsNothing(m_Namespaces) Then
           m_Namespaces = New Hashtable
@@ -521,7 +522,7 @@ FINISH_NAMESPACE_MATCHING:
             Try
               Dim t As Type
               For Each t In GetTypes(Assembly)
-                If Not IsNothing(t.Namespace) AndAlso Not m_Namespaces.ContainsKey(t.Namespace.ToUpper) Then
+                If Not IsNothing(t) AndAlso Not IsNothing(t.Namespace) AndAlso Not m_Namespaces.ContainsKey(t.Namespace.ToUpper) Then
                   m_Namespaces.Add(t.Namespace.ToUpper, t.Namespace)
                 End If
               Next
