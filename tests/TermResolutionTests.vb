@@ -2,7 +2,7 @@ Imports vbtocs
 
 ''' <summary>
 ''' Resolving names in a project conversion: a For Each over a variable declared before the loop, a
-''' namespace of a reference whose types partly fail to load.
+''' namespace of a reference whose types partly fail to load, names reached through nested namespaces.
 ''' </summary>
 Public Class TermResolutionTests
     <Fact>
@@ -58,6 +58,30 @@ End Class
             p.FindVBCodeProblems()
             p.DoConversion()
             Assert.Contains("return new ZzzNs.Plain();", File.ReadAllText(Path.Combine(p.TargetDirectory, "U.cs")))
+        End Using
+    End Sub
+
+    ' Code in a project without a root namespace, so its Namespace blocks are the namespaces a name
+    ' is looked up in.
+    <Theory>
+    <InlineData("Namespace System.Text
+    Public Class Bag
+        Public Function F() As Boolean
+            Dim r As New regularexpressions.regex(""a"")
+            Return r.ismatch(""a"")
+        End Function
+    End Class
+End Namespace
+", "RegularExpressions.Regex r = new RegularExpressions.Regex(""a"");")>
+    Public Sub ANameReachedThroughANestedNamespaceResolves(code As String, expected As String)
+        Using conversion As New ProjectConversionTests
+            Dim fileName As String = conversion.WriteProject("N.vb", code)
+            File.WriteAllText(fileName, File.ReadAllText(fileName).Replace("<RootNamespace>App</RootNamespace>", "<RootNamespace></RootNamespace>"))
+            Dim p As New VBProjectFile(InsertOrFindProject(fileName, VisualStudioVersionEnum.Undetermined), True)
+            p.PopulateKeywordCache()
+            p.FindVBCodeProblems()
+            p.DoConversion()
+            Assert.Contains(expected, File.ReadAllText(Path.Combine(p.TargetDirectory, "N.cs")))
         End Using
     End Sub
 End Class

@@ -419,10 +419,10 @@ Public NotInheritable Class ExternalAssembly
       Dim n2 As Integer = namespaceString.Length
       Dim n4 As String = namespaceString & "."
 
-      Dim cn As String = ""
+      Dim currentNamespace As String = ""
 
       If Not term.LogicalLine Is Nothing Then
-        cn = term.LogicalLine.CurrentNamespace
+        currentNamespace = term.LogicalLine.CurrentNamespace
       End If
 
       For Each key As String In Namespaces.Keys
@@ -433,6 +433,7 @@ Public NotInheritable Class ExternalAssembly
           End If
 
           Dim n As Int32
+          Dim cn As String = currentNamespace
 
           If Not cn = "" Then
             Do
