@@ -73,6 +73,22 @@ End Class
     End Class
 End Namespace
 ", "RegularExpressions.Regex r = new RegularExpressions.Regex(""a"");")>
+    <InlineData("Imports Tl = Outer.Inner
+Namespace Outer
+    Namespace Inner
+        Public Module Tools
+            Public Function Twice(ByVal i As Integer) As Integer
+                Return 2 * i
+            End Function
+        End Module
+    End Namespace
+End Namespace
+Public Class User
+    Public Function F() As Integer
+        Return Tl.twice(1)
+    End Function
+End Class
+", "return Tl.Tools.Twice(1);")>
     Public Sub ANameReachedThroughANestedNamespaceResolves(code As String, expected As String)
         Using conversion As New ProjectConversionTests
             Dim fileName As String = conversion.WriteProject("N.vb", code)

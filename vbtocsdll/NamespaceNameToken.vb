@@ -30,9 +30,10 @@ Public NotInheritable Class NamespaceNameToken
 
 				If MyBase.ResolveTerm(term, identifier, includeProtected) Then Return True
 
-				' Looks up the collection by this token's full name. An unknown name resolves
-				' nothing.
-				Dim n As NamespaceLineCollection = Project.Namespaces.Item(Value)
+				' Looks up the collection by the full dotted name NamespaceLine registered, so "B"
+				' declared inside "A" is found as "A.B". An unknown name resolves nothing.
+				Dim s As String = LogicalLine.CurrentNamespace()
+				Dim n As NamespaceLineCollection = Project.Namespaces.Item(If(s = "", Value, s & "." & Value))
 				If n Is Nothing Then Return False
 
 				For Each nl As NamespaceLine In n.Contents
