@@ -2,7 +2,8 @@ Imports vbtocs
 
 ''' <summary>
 ''' Resolving names in a project conversion: a For Each over a variable declared before the loop, a
-''' namespace of a reference whose types partly fail to load, names reached through nested namespaces.
+''' namespace of a reference whose types partly fail to load, names reached through nested namespaces,
+''' a type that one file's or project's imports find after another missed it.
 ''' </summary>
 Public Class TermResolutionTests
     <Fact>
@@ -99,5 +100,24 @@ End Class
             p.DoConversion()
             Assert.Contains(expected, File.ReadAllText(Path.Combine(p.TargetDirectory, "N.cs")))
         End Using
+    End Sub
+
+    ' A.vb lacks the import of System.Text; B.vb has it, and so has the second project.
+    <Fact>
+    Public Sub AMissInOneFileOrProjectLeavesTheImportsOfTheNextToFindTheType()
+        Dim code As String = "Public Class {0}" & vbCrLf & "    Public Function F() As String" & vbCrLf & "        Dim b As New StringBuilder" & vbCrLf &
+            "        Return b.ToString" & vbCrLf & "    End Function" & vbCrLf & "End Class" & vbCrLf
+        For Each projectImport As Boolean In {False, True}
+            Using conversion As New ProjectConversionTests
+                Dim fileName As String = If(projectImport, conversion.WriteProject("B.vb", String.Format(code, "B")),
+                    conversion.WriteProject("A.vb", String.Format(code, "A"), "B.vb", "Imports System.Text" & vbCrLf & String.Format(code, "B")))
+                If projectImport Then File.WriteAllText(fileName, File.ReadAllText(fileName).Replace("<Import Include=""System"" />", "<Import Include=""System"" /><Import Include=""System.Text"" />"))
+                Dim p As New VBProjectFile(InsertOrFindProject(fileName, VisualStudioVersionEnum.Undetermined), True)
+                p.PopulateKeywordCache()
+                p.FindVBCodeProblems()
+                p.DoConversion()
+                Assert.Contains("StringBuilder b = new StringBuilder();", File.ReadAllText(Path.Combine(p.TargetDirectory, "B.cs")))
+            End Using
+        Next
     End Sub
 End Class

@@ -18,8 +18,9 @@ Public NotInheritable Class ExternalAssembly
   Private AssemblyReference As AssemblyReference
 
   ''' <summary>
-  ''' Shared by every instance, with keys of the form FullName + "." + identifier. It is only read
-  ''' when caching is on, the term has no calling arguments and protected members are excluded.
+  ''' Shared by every instance, with keys of the form FullName + "." + identifier, then the project
+  ''' and the file the term is in, whose imports decide the answer. It is only read when caching is
+  ''' on, the term has no calling arguments and protected members are excluded.
   ''' </summary>
   Private Shared Rejects As New Dictionary(Of String, Object)
 
@@ -78,7 +79,7 @@ Public NotInheritable Class ExternalAssembly
 
   ''' <summary>
   ''' Per-instance miss caches, keyed by term.Term, the token value and the lookup key, so a failed
-  ''' lookup is not repeated.
+  ''' lookup is not repeated. The import caches add the project or file whose imports were searched.
   ''' </summary>
   Private _ResolveProjectImportRejects As New Dictionary(Of String, Integer)
 
@@ -106,6 +107,7 @@ Public NotInheritable Class ExternalAssembly
         Else
           sIdentifier = identifier
         End If
+        Dim rejectKey As String = FullName() + "." + sIdentifier + "+" + term.Token.Project?.FileName + "+" + term.Token.File?.FileName
 
         ' If Namespace or Overload etc. don't resolve a Term
         ' and exit with false
@@ -113,7 +115,7 @@ Public NotInheritable Class ExternalAssembly
           If CacheExternalAssemblyRejects AndAlso
                Not hasCallingArguments AndAlso
                Not includeProtected AndAlso
-               Rejects.ContainsKey(FullName() + "." + sIdentifier) Then Return False
+               Rejects.ContainsKey(rejectKey) Then Return False
 
           ' Doch resolve Identifier:
 
@@ -166,7 +168,7 @@ Public NotInheritable Class ExternalAssembly
         If CacheExternalAssemblyRejects AndAlso
             Not hasCallingArguments AndAlso
             Not includeProtected AndAlso
-            Not Rejects.ContainsKey(FullName() + "." + sIdentifier) Then Rejects.Add(FullName() + "." + sIdentifier, Nothing)
+            Not Rejects.ContainsKey(rejectKey) Then Rejects.Add(rejectKey, Nothing)
 
         Return False
 
@@ -180,7 +182,7 @@ Public NotInheritable Class ExternalAssembly
 
   Private Function ResolveToProjectImports(ByVal term As Term, ByVal key As String) As Boolean
 
-    Dim referenceKey As String = term.Term + "+" + term.Token.Value + "+" + key
+    Dim referenceKey As String = term.Term + "+" + term.Token.Value + "+" + key + "+" + term.Token.Project?.FileName
 
     If _ResolveProjectImportRejects.ContainsKey(referenceKey) Then Return False
 
@@ -237,7 +239,7 @@ Public NotInheritable Class ExternalAssembly
 
     Dim type As Type = Nothing
 
-    Dim referenceKey As String = term.Term + "+" + term.Token.Value + "+" + key
+    Dim referenceKey As String = term.Term + "+" + term.Token.Value + "+" + key + "+" + term.Token.File?.FileName
 
     If _ResolveFileImportRejects.Contains(referenceKey) Then Return False
 
