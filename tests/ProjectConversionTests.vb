@@ -18,6 +18,12 @@ Public Class ProjectConversionTests
         ApplicationSettings.DatabaseLocation = m_Folder & Path.DirectorySeparatorChar
         ApplicationSettings.IsSqlServer = False
         Assert.True(OpenDatabase())
+        ' Each test database numbers its assemblies anew, so the ids kept from another test's database
+        ' and the cache files named by them are dropped.
+        GetType(ModOleDb).GetField("_assemblyIds", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, New Hashtable)
+        For Each cacheFile As String In Directory.GetFiles(CommonApplicationDataPath()).Where(Function(f) {".key", ".mod", ".nam"}.Contains(Path.GetExtension(f)))
+            File.Delete(cacheFile)
+        Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
