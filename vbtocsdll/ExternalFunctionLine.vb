@@ -68,7 +68,8 @@ Public NotInheritable Class ExternalFunctionLine
       i = IndexOfLastTokenType(GetType(AsToken))
 
       ' With no As clause after the parameter list the line still parses, with no return type.
-      If i = -1 OrElse i < IndexOfClosingParen(Me, IndexOfFirstTokenType(GetType(LeftParenToken), 0)) Then Return True
+      Dim leftParen As Integer = IndexOfFirstTokenType(GetType(LeftParenToken), 0)
+      If i = -1 OrElse (leftParen <> -1 AndAlso leftParen < i AndAlso i < IndexOfClosingParen(Me, leftParen)) Then Return True
 
       ' A trailing As with nothing after it fails the parse.
       If i = Tokens.ContentsCount - 1 Then Return False
